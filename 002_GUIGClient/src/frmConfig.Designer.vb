@@ -1,0 +1,56 @@
+Partial Class frmConfig
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents GComboCause As GXComboBox.GComboBox
+    Public WithEvents GComboHeading As GXComboBox.GComboBox
+    Public WithEvents lblHeading As System.Windows.Forms.Label
+    Public WithEvents lblCause As System.Windows.Forms.Label
+    Public WithEvents lblCountry As System.Windows.Forms.Label
+    Public WithEvents lblNationality As System.Windows.Forms.Label
+    Public WithEvents lblIdentity As System.Windows.Forms.Label
+    Public WithEvents optBadge As System.Windows.Forms.RadioButton
+    Public WithEvents chkSaleHisto As System.Windows.Forms.CheckBox
+    Public WithEvents optCashDesk As System.Windows.Forms.RadioButton
+    Public WithEvents chkWarnIfNotValid As System.Windows.Forms.CheckBox
+    Public WithEvents chkNVCClientSelection As System.Windows.Forms.CheckBox
+    Public WithEvents optMoreCard As System.Windows.Forms.RadioButton
+    Public WithEvents optOneCard As System.Windows.Forms.RadioButton
+    Public WithEvents cboCardSystem As System.Windows.Forms.ComboBox
+    Public WithEvents lblCardSystem As System.Windows.Forms.Label
+    Public WithEvents _SSTab1_TabPage0 As System.Windows.Forms.TabPage
+    Public WithEvents GcboFamilyType As GXComboBox.GComboBox
+    Public WithEvents GcboFamilyLink As GXComboBox.GComboBox
+    Public WithEvents lblFamilyType As System.Windows.Forms.Label
+    Public WithEvents lblFamilyLink As System.Windows.Forms.Label
+    Public WithEvents _SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents mskBeforeSend As GXMask.GMask
+    Public WithEvents mskBeforeSale As GXMask.GMask
+    Public WithEvents GcboEndPaymentType As GXComboBox.GComboBox
+    Public WithEvents GcboCreditPaymentType As GXComboBox.GComboBox
+    Public WithEvents GcboCancelReason As GXComboBox.GComboBox
+    Public WithEvents GcboSource As GXComboBox.GComboBox
+    Public WithEvents GcboStatus As GXComboBox.GComboBox
+    Public WithEvents GcboSupport As GXComboBox.GComboBox
+    Public WithEvents lblSupport As System.Windows.Forms.Label
+    Public WithEvents lblStatus As System.Windows.Forms.Label
+    Public WithEvents lblSource As System.Windows.Forms.Label
+    Public WithEvents lblNbDaysBeforeSending As System.Windows.Forms.Label
+    Public WithEvents lblNbDaysBeforeSale As System.Windows.Forms.Label
+    Public WithEvents lblCancelReason As System.Windows.Forms.Label
+    Public WithEvents lblCreditPaymentType As System.Windows.Forms.Label
+    Public WithEvents lblEndPaymentType As System.Windows.Forms.Label
+    Public WithEvents _SSTab1_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents lstMoreInfo As System.Windows.Forms.ListBox
+    Public WithEvents cmdAdd As System.Windows.Forms.Button
+    Public WithEvents cmdDelete As System.Windows.Forms.Button
+    Public WithEvents ListMoreInfo As C1.Win.C1TrueDBGrid.C1TrueDBGrid
+    Public WithEvents lblIn As System.Windows.Forms.Label
+    Public WithEvents lblOut As System.Windows.Forms.Label
+    Public WithEvents _SSTab1_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents cmdSearch As System.Windows.Forms.Button
+    Public WithEvents mskLogo As System.Windows.Forms.TextBox
+    Public WithEvents chkReturnList As System.Windows.Forms.CheckBox
+    Public WithEvents lblLogo As System.Windows.Forms.Label
+    Public WithEvents _SSTab1_TabPage5 As System.Windows.Forms.TabPage
+    Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+End Class
