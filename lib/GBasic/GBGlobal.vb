@@ -1,0 +1,101 @@
+Option Strict Off
+Option Explicit On
+
+Namespace GBasic
+
+    Public Class GBGlobal
+        Private Shared ReadOnly mGB As New GBLib
+
+        Public Shared ReadOnly Property GB As GBLib
+            Get
+                Return mGB
+            End Get
+        End Property
+    End Class
+
+    Public Class GSQLConverter
+        ''' <summary>Quotes a reserved column name for PostgreSQL.</summary>
+        Public Function GReserveWord(ByVal baseType As Object, ByVal word As String) As String
+            Return """" & word & """"
+        End Function
+    End Class
+
+    ''' <summary>Stand-in for the hardware licence key: no key exists here, so it always refuses.</summary>
+    Public Class GDongle
+        Public Function CheckDongleMsgBox(ByVal companyCode As Object, ByVal showMsg As Boolean, ByVal n As Integer) As Boolean
+            MsgBox("No hardware licence key was found for company " & CStr(companyCode) & ".", MsgBoxStyle.Critical)
+            Return False
+        End Function
+    End Class
+
+    ''' <summary>The basic library's shared object: paths, error, SQL helpers.</summary>
+    Public Class GBLib
+        Private mLastRef As Double
+        Public ReadOnly Property SQLConverter As New GSQLConverter
+        Public ReadOnly Property Dongle As New GDongle
+        Public Property Language As String = "EN"
+
+        Public ReadOnly Property GLocalPath As String
+            Get
+                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
+            End Get
+        End Property
+
+        Public ReadOnly Property G7Path As String
+            Get
+                Return GLocalPath
+            End Get
+        End Property
+
+        Public ReadOnly Property GHelpPath As String
+            Get
+                Return GLocalPath
+            End Get
+        End Property
+
+        Public ReadOnly Property [Error] As GError
+            Get
+                Return GError.Current
+            End Get
+        End Property
+
+        ''' <summary>A new unique key on each read, from the clock in milliseconds.</summary>
+        Public ReadOnly Property InternalRef As Double
+            Get
+                SyncLock Me
+                    mLastRef = Math.Max(mLastRef + 1, Math.Floor((Date.UtcNow - New Date(2000, 1, 1)).TotalMilliseconds))
+                    Return mLastRef
+                End SyncLock
+            End Get
+        End Property
+
+        ''' <summary>Pads the text to the width; the result always ends in a space.</summary>
+        Public Function Tabul(ByVal text As String, ByVal width As Integer) As String
+            Return text.PadRight(Math.Max(width, Len(text) + 1))
+        End Function
+    End Class
+
+    ''' <summary>Stand-in help viewer: shows the help file's text in a window.</summary>
+    Public Class GMHelp
+        Public Property FileName As String = ""
+
+        Public Sub Display(ByVal ownerHwnd As Integer)
+            DisplayTopic(ownerHwnd, "")
+        End Sub
+
+        Public Sub DisplayTopic(ByVal ownerHwnd As Integer, ByVal topic As String)
+            Dim path As String = GConfig.LocalPath(FileName)
+            Dim frm As New Form With {.Text = "Help" & If(topic = "", "", " - " & topic), .Width = 600, .Height = 450, .StartPosition = FormStartPosition.CenterScreen}
+            frm.Controls.Add(New TextBox With {.Name = "txtHelp", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill,
+                             .Text = If(IO.File.Exists(path), IO.File.ReadAllText(path).Replace(vbLf, vbCrLf), "Help file not found: " & path)})
+            frm.Show()
+        End Sub
+    End Class
+End Namespace
+
+Namespace ErrorsManagement
+    ''' <summary>Error kinds of the error-management namespace that frmCodeCli imports.</summary>
+    Public Enum EErrorKind
+        None
+    End Enum
+End Namespace
