@@ -69,6 +69,20 @@ Namespace GBasic
             End Get
         End Property
 
+        ''' <summary>A setting of LocalINI\G7.ini, the file that all the libraries share ("" when missing).</summary>
+        Public Function G7Setting(ByVal section As String, ByVal key As String) As String
+            Dim ini As New GConfig
+            Dim value As String = ""
+            ini.Init(GLocalPath & "\LocalINI\G7.ini")
+            ini.ReadString(section, key, "", value, False)
+            Return value
+        End Function
+
+        ''' <summary>A file named by a setting, relative to the program's folder.</summary>
+        Public Function LocalFile(ByVal relativePath As String) As String
+            Return GConfig.LocalPath(GLocalPath & "\" & relativePath)
+        End Function
+
         ''' <summary>Pads the text to the width; the result always ends in a space.</summary>
         Public Function Tabul(ByVal text As String, ByVal width As Integer) As String
             Return text.PadRight(Math.Max(width, Len(text) + 1))

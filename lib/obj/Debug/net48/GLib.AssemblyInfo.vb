@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("GLib"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+81bcddfc4e097f6a09c5a3c7210ddff60f2a5eb0"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+e7d68825b881655d44a40e603ea3fe7bf1e72a16"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("GLib"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("GLib"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
