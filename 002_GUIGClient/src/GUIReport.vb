@@ -43,7 +43,7 @@ Friend Class GUIReport
 	'//----------------------------------------------------------------
 
 
-	Friend Function AddNew(ByRef GCommit As Boolean) As Boolean
+	Friend Function AddNew(Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		' ************************************************************
 		' * Method : AddNew                                          *
@@ -71,7 +71,7 @@ Friend Class GUIReport
 	''' at most 64 characters, and each piece is stored with its own link call. CVALUE is changed in
 	''' place, so on return it holds the last piece sent, not the full list.
 	''' </summary>
-	Friend Function AddLinkCriteria(ByRef CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByRef CVALUE As GReportClient.GCriteria, ByRef CriteriaType As GUIGeski.GDeclaration.ECriteriaType, ByRef GCommit As Boolean) As Boolean
+	Friend Function AddLinkCriteria(ByRef CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByRef CVALUE As GReportClient.GCriteria, Optional ByRef CriteriaType As GUIGeski.GDeclaration.ECriteriaType = GUIGeski.GDeclaration.ECriteriaType.ClientCriteria, Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		' ************************************************************
 		' * Method : AddLinkCriteria                                 *
@@ -179,7 +179,7 @@ Friend Class GUIReport
 		
 	End Function
 	
-	Friend Function Delete(ByRef GCommit As Boolean) As Boolean
+	Friend Function Delete(Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		' ************************************************************
 		' * Method : Delete                                          *
@@ -200,7 +200,7 @@ Friend Class GUIReport
 		
 	End Function
 	
-	Friend Function DeleteAllCriteria(ByRef GCommit As Boolean) As Boolean
+	Friend Function DeleteAllCriteria(Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		Dim GResult As Boolean
 		
@@ -215,7 +215,7 @@ Friend Class GUIReport
 		
 	End Function
 	
-	Function Update(ByRef GCommit As Boolean) As Boolean
+	Function Update(Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		' ************************************************************
 		' * Method : Update                                          *

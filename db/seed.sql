@@ -1,0 +1,1 @@
+-- Seed: what a first start needs. Safe to load again.
