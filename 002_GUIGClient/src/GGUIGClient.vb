@@ -57,6 +57,7 @@ Friend Class GGUIGClient
         If RetValue Then RetValue = UpgradeSupport.GGGUISaleGUISaleGlobal_definst.GGUISale.Init
         If RetValue Then RetValue = UpgradeSupport.GWGCardSystemGWGCSGlobal_definst.GWGCS.Init
         If RetValue And UpgradeSupport.GGCLientGGCGlobal_definst.GGC.IsConnected Then RetValue = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CopyUnitValues
+        If RetValue Then RetValue = GGlobal.MDB.Connect(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DSN)
 
         If RetValue Then Config.Init(UpgradeSupport.GBasicGBGlobal_definst.GB.GLocalPath & "\LocalINI\GUIGClient.ini")
 
@@ -151,6 +152,7 @@ Friend Class GGUIGClient
         GGlobal.MMessage = New GBasic.GMMessage
         MGUIGClient = New GMGUIGClient
         GGlobal.MHelp = New GBasic.GMHelp
+        GGlobal.MDB = New GBasic.GMDB
     End Sub
 
     Public Sub New()

@@ -48,8 +48,13 @@ Module GDeclaration
     ''' Until assigned, this holds 0, which is not a named member of EPrintReport.
     ''' </summary>
     Public PrintList As EPrintReport
+    Public Const ES_MESSAGE As Short = 1
 
 #Region "Enums"
+    Public Enum ECalendarType
+        EWeekly = GBasic.EPeriodType.EPTCalendar
+    End Enum
+
     ''' <summary>
     ''' Pinned to 15 rather than the default 0, so code passing or comparing the number depends on
     ''' it staying 15.

@@ -172,6 +172,16 @@ Namespace GBasic
         EPTCalendar = 3
     End Enum
 
+    Public Enum GCalendarType
+        EPeriod = EPeriodType.EPTCalendar
+    End Enum
+
+    Public Class GCalendarBase
+        Public Enum EType
+            EPaymentDate = EPeriodType.EPTCalendar
+        End Enum
+    End Class
+
     ''' <summary>Message groups of the libraries in the message catalogue.</summary>
     Public Class GMessage
         Public Const EcfcPaymentHisto As Integer = 11

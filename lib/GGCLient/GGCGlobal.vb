@@ -1,0 +1,189 @@
+Option Strict Off
+Option Explicit On
+Imports GBasic
+
+Namespace GGCLient
+
+    ''' <summary>Holds the client library's one shared object.</summary>
+    Public Class GGCGlobal
+        Public Shared ReadOnly Property GGC As New GGCLib
+    End Class
+
+    ''' <summary>The client library: its own connection, the session's codes, the client
+    ''' configuration and the operations on clients, families and translations.</summary>
+    Public Class GGCLib
+        ''' <summary>Message group of the client libraries' texts.</summary>
+        Friend Const MessageGroup As Integer = 210
+        Private ReadOnly mMDB As New GMDB
+        ''' <summary>The items of the info lists that CConfig refers to, by owning company and list code (see CopyInfolist).</summary>
+        Private ReadOnly mInfoLists As New Dictionary(Of String, GItemList)
+
+        Public ReadOnly Property CConfig As New GClientConfig
+        Public ReadOnly Property UserCode As New GBString
+        Public ReadOnly Property CompanyCode As New GBString
+        Public ReadOnly Property CashDeskCode As New GBString
+        ''' <summary>The last number used for generated client codes.</summary>
+        Public Property LastClientCode As Integer
+        Public Property DelPrintClient As Boolean
+        Public Property DelPrintOrder As Boolean
+        Public Property DelPrintPay As Boolean
+        ''' <summary>The database kind, for GReserveWord and GBBoolean.VBtoSQL.</summary>
+        Public ReadOnly Property BaseType As GData.EBaseType = GData.EBaseType.PostgreSQL
+        ''' <summary>The value lists of the report grouping lists.</summary>
+        Public ReadOnly Property MDataBaseName As String = ""
+        ''' <summary>Folder of the client photos, without a trailing separator.</summary>
+        Public ReadOnly Property PathPhoto As String = ""
+        Friend ReadOnly Property Messages As New GMMessage
+
+        Friend ReadOnly Property MDB As GMDB
+            Get
+                Return mMDB
+            End Get
+        End Property
+
+        Public ReadOnly Property IsConnected As Boolean
+            Get
+                Return mMDB.IsConnected
+            End Get
+        End Property
+
+        Public ReadOnly Property DSN As String
+            Get
+                Return mMDB.DSN
+            End Get
+        End Property
+
+        Public ReadOnly Property [Error] As GError
+            Get
+                Return GError.Current
+            End Get
+        End Property
+
+        ''' <summary>Reads the settings of LocalINI\G7.ini and connects.</summary>
+        Public Function Init(ByVal Query As Boolean, ByVal AppName As String) As Boolean
+            Dim gb As GBLib = GBGlobal.GB
+            _MDataBaseName = gb.LocalFile(gb.G7Setting("Database", "ClientLists"))
+            _PathPhoto = gb.LocalFile(gb.G7Setting("Database", "PathPhoto"))
+            Messages.Init(gb.LocalFile(gb.G7Setting("Database", "Message")))
+            Return mMDB.Connect(gb.G7Setting("Database", "ConnectionString"))
+        End Function
+
+        ''' <summary>Runs one statement; with commit True inside its own transaction.</summary>
+        Friend Function Run(ByVal commit As Boolean, ByVal sql As String, ByVal ParamArray params() As Object) As Boolean
+            If commit AndAlso Not mMDB.BeginTransaction() Then Return False
+            Dim ok As Boolean = mMDB.Execute(sql, params)
+            If commit Then mMDB.EndTransaction(ok)
+            Return ok
+        End Function
+
+        Public Function BeginTransaction() As Boolean
+            Return mMDB.BeginTransaction()
+        End Function
+
+        Public Sub EndTransaction(ByVal Commit As Boolean)
+            mMDB.EndTransaction(Commit)
+        End Sub
+
+        Public Function ExecuteQuery(ByVal SQL As String) As Boolean
+            Return mMDB.ExecuteQuery(SQL)
+        End Function
+
+        Public Function ExecuteQueryWithResult(ByVal SQL As String, ByRef Rs As GMDBResultSet, Optional ByRef NbRow As Integer = 0) As Boolean
+            Return mMDB.ExecuteQueryWithResult(SQL, Rs, NbRow)
+        End Function
+
+        ''' <summary>Turns the bracket quoting [Name] into this database's "Name".</summary>
+        Public Function MakeQueryUnicode(ByVal SQL As String) As String
+            Return Text.RegularExpressions.Regex.Replace(SQL, "\[([^\]]*)\]", """$1""")
+        End Function
+
+        ''' <summary>Nothing to copy: no unit values exist in this database.</summary>
+        Public Function CopyUnitValues() As Boolean
+            Return True
+        End Function
+
+        ''' <summary>Copies the items of the info lists that CConfig refers to.</summary>
+        Public Function CopyInfolist(ByVal CompanyCode As GBString) As Boolean
+            Dim c As GClientConfig = CConfig
+            ' Pairs of owning company and list code.
+            Dim pairs() As GBString = {c.ILCountry_CompanyCode, c.InfoListCountry, c.ILNationality_CompanyCode, c.InfoListNationality,
+                c.ILIdentity_CompanyCode, c.InfoListIdentity, c.ILCause_CompanyCode, c.InfoListCause, c.ILHeading_CompanyCode, c.InfoListHeading,
+                c.OCancelReason_CompanyCode, c.OrderCancelReasonList, c.OSource_CompanyCode, c.OrderSourceList, c.OStatus_CompanyCode, c.OrderStatusList,
+                c.FamilyType_CompanyCode, c.FamilyTypeList, c.FamilyLink_CompanyCode, c.FamilyLinkList}
+            ResetInfoListItemIsEmpty()
+            For i As Integer = 0 To pairs.Length - 1 Step 2
+                Dim key As String = pairs(i).Value & "|" & pairs(i + 1).Value
+                If pairs(i + 1).Value = "" OrElse mInfoLists.ContainsKey(key) Then Continue For
+                Dim rs As GMDBResultSet = Nothing
+                If Not mMDB.Query("SELECT Code, Label FROM InfoListItem WHERE CompanyCode=@p0 AND InfoList_Code=@p1 ORDER BY Code", rs, pairs(i).Value, pairs(i + 1).Value) Then Return False
+                Dim items As New GItemList
+                While Not rs.EOF
+                    items.Add(New GItem With {.Code = CStr(rs("Code").Value), .Suffix = pairs(i).Value, .Label = CStr(rs("Label").Value)})
+                    rs.MoveNext()
+                End While
+                mInfoLists(key) = items
+            Next
+            Return True
+        End Function
+
+        ''' <summary>Forgets the copied info-list items, so that a new configuration is read again.</summary>
+        Public Sub ResetInfoListItemIsEmpty()
+            mInfoLists.Clear()
+        End Sub
+
+        ''' <summary>Deletes the company's families that have no member.</summary>
+        Public Function ClearEmptyFamilies(ByVal CompanyCode As GBString) As Boolean
+            Return mMDB.Execute("DELETE FROM Family f WHERE f.CompanyCode=@p0 AND NOT EXISTS (SELECT 1 FROM Client c WHERE c.CompanyCode=f.CompanyCode AND c.FamilyCode=f.Code)", CompanyCode.Value)
+        End Function
+
+        ''' <summary>Gives the clients of CompanyCode, in code order, the codes CashDeskCode + 0000001,
+        ''' 0000002 ...; orders follow. LastClientCode becomes the last number given. Selects is left as given.</summary>
+        Public Function RenumClient(ByVal Selects As Collection) As Boolean
+            Dim rs As GMDBResultSet = Nothing
+            If Not mMDB.BeginTransaction() Then Return False
+            ' The first step moves every code out of the way, so that no new code meets an old one.
+            Dim ok As Boolean = mMDB.Execute("UPDATE Client SET Code='~' || Code WHERE CompanyCode=@p0", CompanyCode.Value)
+            If ok Then ok = mMDB.Execute("UPDATE Client c SET Code=@p1 || lpad(CAST(r.n AS text), 7, '0') FROM " &
+                                        "(SELECT Code, row_number() OVER (ORDER BY Code) AS n FROM Client WHERE CompanyCode=@p0) r " &
+                                        "WHERE c.CompanyCode=@p0 AND c.Code=r.Code", CompanyCode.Value, CashDeskCode.Value)
+            If ok Then ok = mMDB.Query("SELECT COUNT(*) AS n FROM Client WHERE CompanyCode=@p0", rs, CompanyCode.Value)
+            mMDB.EndTransaction(ok)
+            If ok Then LastClientCode = CInt(rs("n").Value)
+            Return ok
+        End Function
+
+        Public Function FindClient(ByVal CompanyCode As GBString, ByVal Code As GBString, ByRef Cli As GClient) As Boolean
+            Cli = New GClient
+            Return Cli.Load("Code", CompanyCode.Value, Code.Value)
+        End Function
+
+        Public Function FindClientFromRef(ByVal CompanyCode As GBString, ByVal ExternalRef As GBString, ByRef Cli As GClient) As Boolean
+            Cli = New GClient
+            Return Cli.Load("CExternalRef", CompanyCode.Value, ExternalRef.Value)
+        End Function
+
+        ''' <summary>MaxCode gets the highest number of the 9-character codes made of the prefix and
+        ''' 7 digits, 0 when there is none.</summary>
+        Public Function FindLastClientCodeInDB(ByVal Prefix As GBString, ByRef MaxCode As Integer) As Boolean
+            Dim rs As GMDBResultSet = Nothing
+            MaxCode = 0
+            If Not mMDB.Query("SELECT COALESCE(MAX(CAST(substr(Code, 3) AS integer)), 0) AS n FROM Client WHERE left(Code, 2)=@p0 AND Code ~ '^..[0-9]{7}$'", rs, Prefix.Value) Then Return False
+            MaxCode = CInt(rs("n").Value)
+            Return True
+        End Function
+
+        ''' <summary>Deletes the company's configured-list to DTA links, inside the caller's transaction.</summary>
+        Public Function DeleteAllFlex2DTATranslation(ByVal FCompanyCode As GBString) As Boolean
+            Return mMDB.Execute("DELETE FROM Flex2DTATranslation WHERE FCompanyCode=@p0", FCompanyCode.Value)
+        End Function
+
+        ''' <summary>Deletes the DTA to configured-list links of a list type, inside the caller's transaction.</summary>
+        Public Function DeleteAllDTA2FlexTranslation(ByVal DListType As GBString) As Boolean
+            Return mMDB.Execute("DELETE FROM DTA2FlexTranslation WHERE DListType=@p0", DListType.Value)
+        End Function
+
+        Public Function DeleteAllMoreInfoAutorised(ByVal CompanyCode As GBString, ByVal GCommit As Boolean) As Boolean
+            Return Run(GCommit, "DELETE FROM MoreInfoAutorised WHERE CompanyCode=@p0", CompanyCode.Value)
+        End Function
+    End Class
+End Namespace
