@@ -24,8 +24,8 @@ fi
 psql() { command psql -h 127.0.0.1 -p 5432 -U postgres -v ON_ERROR_STOP=1 -q "$@"; }
 psql -tc "SELECT 1 FROM pg_roles WHERE rolname='gclient'" | grep -q 1 || psql -c "CREATE ROLE gclient LOGIN PASSWORD 'gclient'"
 psql -tc "SELECT 1 FROM pg_database WHERE datname='gclient'" | grep -q 1 || psql -c "CREATE DATABASE gclient OWNER gclient"
-export PGPASSWORD=gclient
-for f in db/schema.sql db/parts/*.schema.sql db/seed.sql db/parts/*.seed.sql; do
+export PGPASSWORD=gclient PGOPTIONS="-c client_min_messages=warning"
+for f in db/schema.sql db/seed.sql; do
   [ -f "$f" ] && command psql -h 127.0.0.1 -p 5432 -U gclient -d gclient -v ON_ERROR_STOP=1 -q -f "$f" >/dev/null
 done
 echo "database ready"
