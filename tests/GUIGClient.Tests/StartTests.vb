@@ -1,0 +1,57 @@
+Option Strict Off
+Option Explicit On
+Imports Xunit
+
+''' <summary>The start: the libraries' Init on the shipped settings, and the sign-in.</summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub InitReadsTheShippedSettings()
+        EnsureStarted()
+        Dim UI = GUIGClient.GGlobal.UI
+        Assert.True(GGCLient.GGCGlobal.GGC.IsConnected)
+        Assert.Equal("OK", GUIGClient.GGlobal.MMessage.FindMessage(3, 1).Replace("&", ""))
+        Assert.True(UI.ReturnList)
+        Assert.EndsWith("GUIGClient.hlp.txt", GUIGClient.GGlobal.MHelp.FileName)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectChecksThePasswordAndFillsTheCashier()
+        EnsureStarted()
+        Dim cashier As New GData.GCashier
+        Dim code As New GBasic.GBString("1")
+        Assert.False(GData.GDGlobal.GD.Connect(code, New GBasic.GBString("CRM"), New GBasic.GBString("wrong"), True, cashier, New GData.GCashDesk))
+        Assert.NotEqual("", GBasic.GError.Current.Message.Message)
+        Assert.True(GData.GDGlobal.GD.Connect(code, New GBasic.GBString("CRM"), New GBasic.GBString("crm"), True, cashier, New GData.GCashDesk))
+        Assert.False(cashier.IsAdmin)
+        Assert.True(cashier.Allow("SCustomerRelationshipManagement"))
+        Assert.False(cashier.Allow("SNoSuchRight"))
+    End Sub
+
+    ''' <summary>frmConnect: a wrong password shows the error and keeps the dialog open; a cashier
+    ''' without the CRM right is refused; the right password closes it with OK.</summary>
+    <Fact>
+    Public Sub ConnectDialogSignsIn()
+        EnsureStarted()
+        Exec("INSERT INTO Cashier (CompanyCode, Code, Password, Name, Surname, IsAdmin) VALUES ('1', 'NORIG', 'x', 'No', 'Right', false) ON CONFLICT DO NOTHING")
+        Dim frm As New GUIGClient.frmConnect
+        frm.Show()
+        Pump()
+        frm.GComboExp.BoundText = "1"
+        For Each attempt In {({"CRM", "bad"}), ({"NORIG", "x"})}
+            frm.mskUserCode.Text = attempt(0)
+            frm.mskPassword.Text = attempt(1)
+            Dim shown = Answering(DialogResult.OK, Sub() frm.cmdOK.PerformClick())
+            Assert.Single(shown)
+            Assert.False(frm.IsDisposed)
+        Next
+        Assert.Contains("SCustomerRelationshipManagement", GBasic.GError.Current.Message.Message)
+        frm.mskUserCode.Text = "CRM"
+        frm.mskPassword.Text = "crm"
+        frm.cmdOK.PerformClick()
+        Pump()
+        Assert.Equal(DialogResult.OK, frm.DialogResult)
+        Assert.Equal("CRM", GUIGClient.GGlobal.UI.Cashier.Code.Value)
+        Assert.Equal("Demo company", GUIGClient.GGlobal.UI.Company.Name.Value)
+    End Sub
+End Class
