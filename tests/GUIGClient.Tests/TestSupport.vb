@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>Starts the libraries once, as GGlobal.main does, and signs in; answers the modal
 ''' dialogs that a step opens; writes test rows.</summary>
-Public Module TestSupport
+Friend Module TestSupport
     Private mStarted As Boolean
     Private ReadOnly mDB As New GBasic.GMDB
 
@@ -35,6 +35,14 @@ Public Module TestSupport
             GUIGClient.GGlobal.CurRows.Add("", key)
         Next
     End Sub
+
+    ''' <summary>The main window, shown (list windows write to its status bar).</summary>
+    Public Function MainWindow() As GUIGClient.frmClient
+        Dim frm = GUIGClient.frmClient.DefInstance
+        If Not frm.Visible Then frm.Show()
+        Pump()
+        Return frm
+    End Function
 
     ''' <summary>Runs an action; every modal window that opens meanwhile (message boxes, dialogs)
     ''' gets the answer (or, when given, is handled by the answerer) and is closed. Returns the
