@@ -287,3 +287,72 @@ CREATE TABLE IF NOT EXISTS DTA2FlexTranslation (
   FCode varchar(20),
   PRIMARY KEY (DListType, DCode)
 );
+
+-- Histories that the journal reports read (GReportClient): one row per sale, payment, order,
+-- payment on an order, miles operation and cloned badge, with the date, one column per criterion
+-- the report filters or groups by, and the value it totals. Code: the row's own code.
+CREATE TABLE IF NOT EXISTS SaleHisto (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  SaleDate timestamp NOT NULL,
+  ClientCode varchar(20), Name varchar(64), Surname varchar(64), SaleType varchar(20),
+  Badge varchar(32), Card varchar(32), Ticket varchar(20), Unit varchar(20), ProductType varchar(20),
+  CustomerType varchar(20), CardValidity varchar(20), GroupCode varchar(20), CostCentre varchar(20),
+  FamilyCard varchar(20),
+  Amount numeric(12,2) NOT NULL DEFAULT 0,
+  PRIMARY KEY (CompanyCode, Code)
+);
+CREATE TABLE IF NOT EXISTS PaymentHisto (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  PaymentDate timestamp NOT NULL,
+  Country varchar(20), ClientCode varchar(20), Name varchar(64), Surname varchar(64), CardType varchar(20),
+  CostCentre varchar(20), CustomerType varchar(20), PaymentType varchar(20),
+  Amount numeric(12,2) NOT NULL DEFAULT 0,
+  PRIMARY KEY (CompanyCode, Code)
+);
+-- PartiallyProduced, IsOrder: '1' yes, '0' no.
+CREATE TABLE IF NOT EXISTS OrderHisto (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  OrderDate timestamp NOT NULL,
+  OrderCode varchar(20), ClientCode varchar(20), Name varchar(64), Surname varchar(64), OrderType varchar(20),
+  Status varchar(20), Product varchar(20), Unit varchar(20), ProductType varchar(20), CustomerType varchar(20),
+  Validity varchar(20), GroupCode varchar(20), CostCentre varchar(20), PartiallyProduced varchar(1), IsOrder varchar(1),
+  Amount numeric(12,2) NOT NULL DEFAULT 0,
+  PRIMARY KEY (CompanyCode, Code)
+);
+CREATE TABLE IF NOT EXISTS PaymentOrderHisto (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  PaymentDate timestamp NOT NULL,
+  PaymentType varchar(20), ClientCode varchar(20), Name varchar(64), Surname varchar(64), OrderType varchar(20),
+  Status varchar(20), CostCentre varchar(20), CustomerType varchar(20),
+  Amount numeric(12,2) NOT NULL DEFAULT 0,
+  PRIMARY KEY (CompanyCode, Code)
+);
+CREATE TABLE IF NOT EXISTS MilesHisto (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  OperationDate timestamp NOT NULL,
+  ClientCode varchar(20), Name varchar(64), Surname varchar(64), CustomerType varchar(20), MilesCard varchar(32),
+  Ticket varchar(20), GroupCode varchar(20), CostCentre varchar(20), OperationType varchar(20),
+  Miles integer NOT NULL DEFAULT 0,
+  PRIMARY KEY (CompanyCode, Code)
+);
+-- Badge: the badge that was found cloned.
+CREATE TABLE IF NOT EXISTS ClonedBadge (
+  CompanyCode varchar(20) NOT NULL,
+  Code varchar(20) NOT NULL,
+  CloneDate timestamp NOT NULL,
+  Badge varchar(32), ClientCode varchar(20),
+  PRIMARY KEY (CompanyCode, Code)
+);
+-- The periods (whole days) that a calendar of table Calendar stands for in the reports.
+CREATE TABLE IF NOT EXISTS CalendarPeriod (
+  CompanyCode text NOT NULL,
+  Calendar_Code text NOT NULL,
+  StartDate date NOT NULL,
+  EndDate date NOT NULL,
+  PRIMARY KEY (CompanyCode, Calendar_Code, StartDate)
+);

@@ -175,3 +175,53 @@ INSERT INTO WebLogin (CompanyCode, "User", Password, CashDeskCode) VALUES
   ('1', 'web', 'web1', '01'),
   ('2', 'shop', 'shop2', '01')
 ON CONFLICT DO NOTHING;
+
+-- Histories of the journal reports (March 2024) and the periods of the seeded calendars.
+INSERT INTO SaleHisto (CompanyCode, Code, SaleDate, ClientCode, Name, Surname, SaleType, Badge, Card, Ticket, Unit, ProductType, CustomerType, CardValidity, GroupCode, CostCentre, FamilyCard, Amount) VALUES
+  ('1', 'S0001', '2024-03-02 10:15', 'CL0000001', 'Martin', 'Paul', 'SALE', 'B0001', 'C0001', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', 'F01', 45.00),
+  ('1', 'S0002', '2024-03-02 11:00', 'CL0000002', 'Martin', 'Anne', 'SALE', 'B0002', 'C0002', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', 'F01', 45.00),
+  ('1', 'S0003', '2024-03-09 09:30', 'CL0000003', 'Durand', 'Marc', 'SALE', 'B0003', 'C0003', 'WEEK', 'U2', 'SKI', 'VIP', 'V2', 'G2', 'CC2', 'F02', 210.00),
+  ('1', 'S0004', '2024-03-21 16:45', 'CL0000004', 'Bernard', 'Julie', 'REFUND', 'B0004', 'C0004', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', '', -45.00),
+  ('2', 'S0001', '2024-03-03 10:00', 'CL0000001', 'Garcia', 'Luis', 'SALE', 'B0001', 'C0001', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', 'F01', 40.00)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO PaymentHisto (CompanyCode, Code, PaymentDate, Country, ClientCode, Name, Surname, CardType, CostCentre, CustomerType, PaymentType, Amount) VALUES
+  ('1', 'P0001', '2024-03-02 10:16', 'FR', 'CL0000001', 'Martin', 'Paul', 'LOY', 'CC1', 'STD', 'CASH', 45.00),
+  ('1', 'P0002', '2024-03-02 11:01', 'FR', 'CL0000002', 'Martin', 'Anne', 'LOY', 'CC1', 'STD', 'CARD', 45.00),
+  ('1', 'P0003', '2024-03-09 09:31', 'CH', 'CL0000003', 'Durand', 'Marc', 'SEAS', 'CC2', 'VIP', 'CARD', 210.00),
+  ('2', 'P0001', '2024-03-03 10:01', 'PT', 'CL0000001', 'Garcia', 'Luis', 'LOY', 'CC1', 'STD', 'CASH', 40.00)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO OrderHisto (CompanyCode, Code, OrderDate, OrderCode, ClientCode, Name, Surname, OrderType, Status, Product, Unit, ProductType, CustomerType, Validity, GroupCode, CostCentre, PartiallyProduced, IsOrder, Amount) VALUES
+  ('1', 'O0001', '2024-03-01 09:00', 'O0001', 'CL0000001', 'Martin', 'Paul', 'WEB', 'NEW', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', '0', '1', 120.00),
+  ('1', 'O0002', '2024-03-05 14:20', 'O0002', 'CL0000003', 'Durand', 'Marc', 'DESK', 'DONE', 'WEEK', 'U2', 'SKI', 'VIP', 'V2', 'G2', 'CC2', '0', '1', 45.50),
+  ('1', 'O0003', '2024-03-09 17:05', 'O0003', 'CL0000004', 'Bernard', 'Julie', 'WEB', 'NEW', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', '1', '0', 300.00),
+  ('2', 'O0001', '2024-03-02 10:00', 'O0001', 'CL0000001', 'Garcia', 'Luis', 'WEB', 'NEW', 'DAY', 'U1', 'SKI', 'STD', 'V1', 'G1', 'CC1', '0', '1', 80.00)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO PaymentOrderHisto (CompanyCode, Code, PaymentDate, PaymentType, ClientCode, Name, Surname, OrderType, Status, CostCentre, CustomerType, Amount) VALUES
+  ('1', 'P0001', '2024-03-15 10:00', 'CASH', 'CL0000001', 'Martin', 'Paul', 'WEB', 'NEW', 'CC1', 'STD', 60.00),
+  ('1', 'P0002', '2024-03-20 12:30', 'CARD', 'CL0000003', 'Durand', 'Marc', 'DESK', 'DONE', 'CC2', 'VIP', 45.50),
+  ('1', 'P0003', '2024-03-22 08:45', 'CARD', 'CL0000001', 'Martin', 'Paul', 'WEB', 'NEW', 'CC1', 'STD', 60.00),
+  ('2', 'P0001', '2024-03-16 11:00', 'CASH', 'CL0000001', 'Garcia', 'Luis', 'WEB', 'NEW', 'CC1', 'STD', 80.00)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO MilesHisto (CompanyCode, Code, OperationDate, ClientCode, Name, Surname, CustomerType, MilesCard, Ticket, GroupCode, CostCentre, OperationType, Miles) VALUES
+  ('1', 'M0001', '2024-03-02 10:15', 'CL0000001', 'Martin', 'Paul', 'STD', 'MC0001', 'DAY', 'G1', 'CC1', 'EARN', 45),
+  ('1', 'M0002', '2024-03-09 09:30', 'CL0000003', 'Durand', 'Marc', 'VIP', 'MC0003', 'WEEK', 'G2', 'CC2', 'EARN', 210),
+  ('1', 'M0003', '2024-03-21 15:00', 'CL0000001', 'Martin', 'Paul', 'STD', 'MC0001', 'DAY', 'G1', 'CC1', 'SPEND', -30),
+  ('2', 'M0001', '2024-03-03 10:00', 'CL0000001', 'Garcia', 'Luis', 'STD', 'MC0001', 'DAY', 'G1', 'CC1', 'EARN', 40)
+ON CONFLICT DO NOTHING;
+
+INSERT INTO ClonedBadge (CompanyCode, Code, CloneDate, Badge, ClientCode) VALUES
+  ('1', 'D0001', '2024-03-04 08:10', 'B0001', 'CL0000001'),
+  ('1', 'D0002', '2024-03-18 13:40', 'B0003', 'CL0000003'),
+  ('2', 'D0001', '2024-03-05 09:00', 'B0001', 'CL0000001')
+ON CONFLICT DO NOTHING;
+
+INSERT INTO CalendarPeriod (CompanyCode, Calendar_Code, StartDate, EndDate) VALUES
+  ('1', 'STD', '2024-03-01', '2024-03-07'),
+  ('1', 'STD', '2024-03-15', '2024-03-31'),
+  ('1', 'SEAS', '2024-01-01', '2024-06-30'),
+  ('2', 'OTH', '2024-03-01', '2024-03-31')
+ON CONFLICT DO NOTHING;

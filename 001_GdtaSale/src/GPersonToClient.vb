@@ -217,7 +217,7 @@ Public Class GPersonToClient
         If (Status And Not Contact.Photo Is Nothing) Then
             If (Contact.Photo.Length > 0) Then
                 Try
-                    Dim StrImgFile As String = GGlobal.GGC.PathPhoto & "\" & Cli.Code.Value & ".jpg"
+                    Dim StrImgFile As String = GGlobal.GGC.PathPhoto & IO.Path.DirectorySeparatorChar & Cli.Code.Value & ".jpg"
                     Dim Img As System.Drawing.Bitmap = GBasicCS.Tool.BitmapFromByteArray(Contact.Photo)
                     Img.Save(StrImgFile, System.Drawing.Imaging.ImageFormat.Jpeg)
                 Catch ex As Exception

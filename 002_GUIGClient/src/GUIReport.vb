@@ -111,7 +111,7 @@ Friend Class GUIReport
 				' piece. Example: three 30-character criteria give 30, then 61, then 92. The
 				' 61-character piece holding the first two is saved, and the third is taken again
 				' and saved alone.
-				If Len(GSaveCriteria) <= 64 Then
+				If Len(GSaveCriteria) <= 64 Or GSaveCriteria = GCriteria Then
 					CVALUE.Value.Value = GSaveCriteria
 					GCommaListCriteria.Value = GExtractCriteria
 				End If
@@ -125,7 +125,7 @@ Friend Class GUIReport
 					
 					' Stops after the piece that ends the list, or on the first failed link.
 					' Pieces saved before a failure are not removed here.
-					If GExtractCriteria = "" Or Not GResult Then
+					If GCommaListCriteria.Value = "" Or Not GResult Then
 						Exit Do
 					End If
 					

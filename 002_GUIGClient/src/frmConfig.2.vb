@@ -65,6 +65,7 @@ Partial Friend Class frmConfig
 			Z.Value(NbrMI - 1, 1) = MMessage.FindMessage(2, 43)
 			Z.Value(NbrMI - 1, 2) = Frm.Code
 			Z.Value(NbrMI - 1, 3) = MMessage.FindMessage(18, Frm.Code)
+			ListMoreInfo.Refresh()
 			ListMoreInfo.Bookmark = NbrMI - 1
 			' The added entry leaves the list of available entries, so it cannot be added twice;
 			' deleting the row puts its text back. A selection is required here, since

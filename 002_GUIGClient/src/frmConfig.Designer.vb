@@ -212,27 +212,28 @@ Partial Class frmConfig
         Me.SSTab1.Controls.Add(Me._SStab1_TabPage7)
         Me.SSTab1.Controls.Add(Me.SSTab1_TabPage8)
         Me.SSTab1.Location = New System.Drawing.Point(8, 8)
+        Me.SSTab1.Multiline = True
         Me.SSTab1.Name = "SSTab1"
-        Me.SSTab1.Size = New System.Drawing.Size(584, 436)
+        Me.SSTab1.Size = New System.Drawing.Size(584, 460)
         Me.SSTab1.TabIndex = 0
         '
         'cmdOK
         '
-        Me.cmdOK.Location = New System.Drawing.Point(406, 452)
+        Me.cmdOK.Location = New System.Drawing.Point(406, 476)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(90, 27)
         Me.cmdOK.TabIndex = 1
         '
         'cmdCancel
         '
-        Me.cmdCancel.Location = New System.Drawing.Point(502, 452)
+        Me.cmdCancel.Location = New System.Drawing.Point(502, 476)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(90, 27)
         Me.cmdCancel.TabIndex = 2
         '
         'cmdHelp
         '
-        Me.cmdHelp.Location = New System.Drawing.Point(8, 452)
+        Me.cmdHelp.Location = New System.Drawing.Point(8, 476)
         Me.cmdHelp.Name = "cmdHelp"
         Me.cmdHelp.Size = New System.Drawing.Size(90, 27)
         Me.cmdHelp.TabIndex = 3
@@ -909,38 +910,44 @@ Partial Class frmConfig
         Me.lstMoreInfo.Font = New System.Drawing.Font("Courier New", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lstMoreInfo.Location = New System.Drawing.Point(12, 32)
         Me.lstMoreInfo.Name = "lstMoreInfo"
-        Me.lstMoreInfo.Size = New System.Drawing.Size(200, 340)
+        Me.lstMoreInfo.Size = New System.Drawing.Size(184, 340)
         Me.lstMoreInfo.TabIndex = 1
         '
         'cmdAdd
         '
         Me.cmdAdd.Enabled = False
-        Me.cmdAdd.Location = New System.Drawing.Point(220, 150)
+        Me.cmdAdd.Location = New System.Drawing.Point(204, 150)
         Me.cmdAdd.Name = "cmdAdd"
         Me.cmdAdd.Size = New System.Drawing.Size(80, 27)
         Me.cmdAdd.TabIndex = 2
         '
         'cmdDelete
         '
-        Me.cmdDelete.Location = New System.Drawing.Point(220, 186)
+        Me.cmdDelete.Location = New System.Drawing.Point(204, 186)
         Me.cmdDelete.Name = "cmdDelete"
         Me.cmdDelete.Size = New System.Drawing.Size(80, 27)
         Me.cmdDelete.TabIndex = 3
         '
         'lblIn
         '
-        Me.lblIn.Location = New System.Drawing.Point(308, 10)
+        Me.lblIn.Location = New System.Drawing.Point(292, 10)
         Me.lblIn.Name = "lblIn"
-        Me.lblIn.Size = New System.Drawing.Size(260, 20)
+        Me.lblIn.Size = New System.Drawing.Size(276, 20)
         Me.lblIn.TabIndex = 4
         '
         'ListMoreInfo
         '
         Me.ListMoreInfo.AllowUpdate = False
-        Me.ListMoreInfo.Location = New System.Drawing.Point(308, 32)
+        Me.ListMoreInfo.Location = New System.Drawing.Point(292, 32)
         Me.ListMoreInfo.Name = "ListMoreInfo"
-        Me.ListMoreInfo.Size = New System.Drawing.Size(260, 340)
+        Me.ListMoreInfo.RecordSelectors = False
+        Me.ListMoreInfo.Size = New System.Drawing.Size(276, 340)
         Me.ListMoreInfo.TabIndex = 5
+        ' Columns of Z: 0 code and label, 1 "corresponds to", 2 the client field's number (hidden), 3 its name.
+        Me.ListMoreInfo.Columns(0).Width = 92
+        Me.ListMoreInfo.Columns(1).Width = 86
+        Me.ListMoreInfo.Columns(2).Visible = False
+        Me.ListMoreInfo.Columns(3).Width = 94
         '
         'chkReturnList
         '
@@ -1160,7 +1167,7 @@ Partial Class frmConfig
         'frmConfig
         '
         Me.AcceptButton = Me.cmdOK
-        Me.ClientSize = New System.Drawing.Size(600, 487)
+        Me.ClientSize = New System.Drawing.Size(600, 511)
         Me.Controls.Add(Me.SSTab1)
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.cmdCancel)

@@ -878,7 +878,7 @@ CmdDelete_Click_Error:
         ' Sizes X for the rows about to be loaded.
         nbList = Codes.Count + Names.Count + Surnames.Count + _
                 Types.Count + MilesCards.Count + _
-                Tickets.Count + PGs.Count + CCS.Count
+                Tickets.Count + PGs.Count + CCS.Count + TypeOpe.Count
         '-------------------------------------------
         'Dimmensionmenet du tableau
         '-------------------------------------------

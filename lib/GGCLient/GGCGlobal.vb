@@ -64,6 +64,7 @@ Namespace GGCLient
             Dim gb As GBLib = GBGlobal.GB
             _MDataBaseName = gb.LocalFile(gb.G7Setting("Database", "ClientLists"))
             _PathPhoto = gb.LocalFile(gb.G7Setting("Database", "PathPhoto"))
+            IO.Directory.CreateDirectory(_PathPhoto) ' person2Client writes the photos into it
             Messages.Init(gb.LocalFile(gb.G7Setting("Database", "Message")))
             Return mMDB.Connect(gb.G7Setting("Database", "ConnectionString"))
         End Function
@@ -162,12 +163,12 @@ Namespace GGCLient
             Return Cli.Load("CExternalRef", CompanyCode.Value, ExternalRef.Value)
         End Function
 
-        ''' <summary>MaxCode gets the highest number of the 9-character codes made of the prefix and
-        ''' 7 digits, 0 when there is none.</summary>
+        ''' <summary>MaxCode gets the highest number after the prefix among the codes made of the prefix
+        ''' and 7 digits (8 or 9 once the numbers pass 9999999), 0 when there is none.</summary>
         Public Function FindLastClientCodeInDB(ByVal Prefix As GBString, ByRef MaxCode As Integer) As Boolean
             Dim rs As GMDBResultSet = Nothing
             MaxCode = 0
-            If Not mMDB.Query("SELECT COALESCE(MAX(CAST(substr(Code, 3) AS integer)), 0) AS n FROM Client WHERE left(Code, 2)=@p0 AND Code ~ '^..[0-9]{7}$'", rs, Prefix.Value) Then Return False
+            If Not mMDB.Query("SELECT COALESCE(MAX(CAST(substr(Code, 3) AS integer)), 0) AS n FROM Client WHERE left(Code, 2)=@p0 AND Code ~ '^..[0-9]{7,9}$'", rs, Prefix.Value) Then Return False
             MaxCode = CInt(rs("n").Value)
             Return True
         End Function

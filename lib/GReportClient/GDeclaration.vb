@@ -18,6 +18,10 @@ Namespace GReportClient
         ''' <summary>Payment grouping (domain 18): 1 customer, 2 customer type, 3 cost centre,
         ''' 4 payment type, 12 none.</summary>
         Public Enum EPaymentHistoGrpCriteria
+            EPHCustomer = 1
+            EPHCustomerType = 2
+            EPHCostCentre = 3
+            EPHPaymentType = 4
             NoGPaymentHistoGroup = 12
         End Enum
 

@@ -23,6 +23,7 @@ Namespace GUI
             frm.Controls.Add(grid)
             frm.Controls.Add(header)
             frm.Show()
+            grid.AutoResizeColumns()
             Return frm
         End Function
     End Class

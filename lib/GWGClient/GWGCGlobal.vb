@@ -98,8 +98,10 @@ Namespace GWGClient
             Dim rs As GMDBResultSet = Nothing
             If Not GGC.MDB.Query(sql, rs, params) Then Return False
             Dim frm As New frmGList(GGC.Messages.FindMessage(GGCLib.MessageGroup, captionNumber), columns, rs)
+            Dim status As String = frm.grdList.Rows.Count & " " & GGC.Messages.FindMessage(GGCLib.MessageGroup, 26)
+            frm.stbStatus.Items.Add(status)
             frm.Show()
-            If callback IsNot Nothing Then callback(frm.grdList.Rows.Count & " " & GGC.Messages.FindMessage(GGCLib.MessageGroup, 26))
+            If callback IsNot Nothing Then callback(status)
             Return True
         End Function
     End Class

@@ -15,6 +15,8 @@ Namespace GWGClient
             .AllowUserToDeleteRows = False, .RowHeadersVisible = False,
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
             .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells}
+        ''' <summary>Shows the status text, since the limitation lists have no status callback.</summary>
+        Friend ReadOnly stbStatus As New StatusStrip With {.Name = "stbStatus", .SizingGrip = False}
 
         Friend Sub New(ByVal caption As String, ByVal columns() As String, ByVal rs As GMDBResultSet)
             Text = caption
@@ -30,6 +32,7 @@ Namespace GWGClient
             End While
             rs.Close()
             Controls.Add(grdList)
+            Controls.Add(stbStatus)
         End Sub
     End Class
 End Namespace

@@ -16,6 +16,8 @@ Namespace C1.Win.C1TrueDBGrid
         Private mData As IGridData
         Private mPos As Integer
         Private mFilling As Boolean
+        ' Set while the enabled state changes: Mono then calls Refresh only to repaint.
+        Private mRepaintOnly As Boolean
         ' Value of the cell being edited before the edit, and the column edited in the drop-down.
         Private mOldValue As Object
         Private mDropCol As Integer = -1
@@ -188,6 +190,10 @@ Namespace C1.Win.C1TrueDBGrid
 #Region "Data"
         ''' <summary>Reloads every row from the data, keeping the current row index.</summary>
         Public Overrides Sub Refresh()
+            If mRepaintOnly Then
+                MyBase.Refresh()
+                Return
+            End If
             View.EndEdit()
             mDropCol = -1
             mDrop.Visible = False
@@ -214,6 +220,17 @@ Namespace C1.Win.C1TrueDBGrid
             mFilling = False
             ShowPosition()
             MyBase.Refresh()
+        End Sub
+
+        ''' <summary>A modal window opening or closing changes the enabled state; the rows and the
+        ''' selection stay.</summary>
+        Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
+            mRepaintOnly = True
+            Try
+                MyBase.OnEnabledChanged(e)
+            Finally
+                mRepaintOnly = False
+            End Try
         End Sub
 
         ''' <summary>Commits the cell being edited and writes the row's edited cells into the data.</summary>
@@ -247,8 +264,13 @@ Namespace C1.Win.C1TrueDBGrid
             If Not mDirtyCols.Contains(col) Then mDirtyCols.Add(col)
         End Sub
 
+        ''' <summary>Values compared as text; an enum member counts as its number.</summary>
         Private Shared Function SameValue(ByVal a As Object, ByVal b As Object) As Boolean
-            Return Convert.ToString(a) = Convert.ToString(b)
+            Return Convert.ToString(Plain(a)) = Convert.ToString(Plain(b))
+        End Function
+
+        Private Shared Function Plain(ByVal value As Object) As Object
+            Return If(TypeOf value Is [Enum], Convert.ToInt64(value), value)
         End Function
 
         Friend Shared Function FindItem(ByVal items As ValueItems, ByVal value As Object) As Integer
