@@ -4,7 +4,9 @@
 set -uo pipefail
 cd "$(dirname "$0")/.."
 bash scripts/setup.sh || exit 1
-export MONO_IOMAP=all
+# MONO_MWF_SCALING: the windows keep their designed size (Mono's scaling to the designers'
+# font, missing here, stretches the tab pages' panels and hides their buttons).
+export MONO_IOMAP=all MONO_MWF_SCALING=disable
 dotnet build GUIGClient.sln -nologo -v q 2>&1 | grep -E " error |Build succeeded" | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "0 passed, 1 failed"; exit 1; }
 out=$(mktemp)

@@ -921,7 +921,7 @@ CmdDelete_Click_Error:
 		If OK Then
 			Dim CC As New GReportClient.GCollectionGCriteria
 			OK = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCompanys, CC)
-			If OK Then
+			If OK And CC.Count > 0 Then
 				' Only the first stored company criterion is used; the collection is indexed from
 				' 1.
 				Companys.Value = CC.Item(1).Value.Value

@@ -959,7 +959,7 @@ L0:
 		If Ok Then
 			Crit = New GReportClient.GCollectionGCriteria
 			Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCCompanyCode, Crit)
-			If Ok Then
+			If Ok And Crit.Count > 0 Then
 				' Only the first stored company criterion is used to preselect lstExp.
 				Companys.Value = Crit.Item(CShort(1)).Value.Value
 			End If

@@ -483,7 +483,7 @@ EndFor:
             Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCompany, Criterias)
             ' The collections are 1-based. If the company criterion fails to load, Ok stays False
             ' and none of the other criteria are loaded.
-            If Ok Then Me.Companys.Value = Criterias.Item(1).Value.Value
+            If Ok And Criterias.Count > 0 Then Me.Companys.Value = Criterias.Item(1).Value.Value
         End If
 
         If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCode, Codes)

@@ -562,7 +562,7 @@ err_del:
         If bresult Then
             Dim criterias As New GReportClient.GCollectionGCriteria
             bresult = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.ECompanyCode, criterias)
-            If bresult Then
+            If bresult And criterias.Count > 0 Then
                 ' Only the first stored company criterion is used.
                 Companys.Value = criterias.Item(1).Value.Value
             End If

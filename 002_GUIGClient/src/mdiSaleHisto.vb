@@ -818,7 +818,7 @@ LINE0:
             Dim Crit As New GReportClient.GCollectionGCriteria
             Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCompany, GUIGeski.GDeclaration.EReportCriteria), Crit)
             ' Only the first company criterion is used, and the collection is indexed from 1.
-            If Ok Then Companys.Value = Crit.Item(1).Value.Value
+            If Ok And Crit.Count > 0 Then Companys.Value = Crit.Item(1).Value.Value
         End If
         If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, GUIGeski.GDeclaration.EReportCriteria), Codes)
         If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, GUIGeski.GDeclaration.EReportCriteria), Names)

@@ -11,7 +11,7 @@ Namespace GReportClient
     ''' Header keeps the lines printed above the rows; Edit shows both in the report viewer.
     ''' Texts: catalogue group 225, criterion names group 201.</summary>
     Friend Class GHisto
-        Friend Const Texts As Integer = 225
+        Private Const Texts As Integer = 225
         Private Const TTotal As Integer = 1
         Private Const TDate As Integer = 2
         Private Const TCalendar As Integer = 6
@@ -101,7 +101,7 @@ Namespace GReportClient
                 Next
             End If
             For Each i As Integer In levels.Where(Function(l) l >= 0)
-                order = order & "h." & mColumns(i) & ", "
+                order = order & "COALESCE(h." & mColumns(i) & ", ''), "
             Next
             If Not GData.GDGlobal.GD.MDB.Query(sql & " ORDER BY " & order & "h." & mDateColumn, rs, params.ToArray()) Then Return False
 

@@ -72,13 +72,12 @@ Namespace GXMask
             End Set
         End Property
 
-        ''' <summary>False locks the text against editing.</summary>
         Public Property GEnabled As Boolean
             Get
-                Return Not [ReadOnly]
+                Return Enabled
             End Get
             Set(ByVal value As Boolean)
-                [ReadOnly] = Not value
+                Enabled = value
             End Set
         End Property
 

@@ -63,7 +63,6 @@ Namespace C1.Win.C1TrueDBGrid
         Public Property AllowRowSizing As RowSizingEnum
         Public Property AllowSort As Boolean
         Public Property CaptionHeight As Integer
-        Public Property ExtendRightColumn As Boolean
         Public Property GroupByCaption As String
         Public ReadOnly Property Images As New List(Of Image)
         Public Property MarqueeStyle As MarqueeEnum
@@ -76,6 +75,9 @@ Namespace C1.Win.C1TrueDBGrid
 
         Public ReadOnly Property Columns As C1DataColumnCollection
         Public ReadOnly Property Splits As List(Of GridSplit)
+
+        ''' <summary>The last column fills the width left (applied when the rows are loaded).</summary>
+        Public Property ExtendRightColumn As Boolean
 
         ''' <summary>When set, FetchRowStyle is raised for each row as the rows are loaded.</summary>
         Public Property FetchRowStyles As Boolean
@@ -171,7 +173,8 @@ Namespace C1.Win.C1TrueDBGrid
 
         Private Sub ShowPosition()
             Dim col As DataGridViewColumn = If(View.CurrentCell Is Nothing, Nothing, View.Columns(View.CurrentCell.ColumnIndex))
-            If col Is Nothing OrElse Not col.Visible Then col = View.Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+            ' (Mono's Columns.GetFirstColumn does not see the Visible state.)
+            If col Is Nothing OrElse Not col.Visible Then col = View.Columns.Cast(Of DataGridViewColumn)().FirstOrDefault(Function(c) c.Visible)
             If mPos >= 0 AndAlso mPos < View.RowCount AndAlso col IsNot Nothing Then
                 View.CurrentCell = View(col.Index, mPos)
             Else
@@ -203,6 +206,7 @@ Namespace C1.Win.C1TrueDBGrid
             mDirtyCols.Clear()
             If mData IsNot Nothing Then
                 Columns.Ensure(mData.ColumnCount)
+                If ExtendRightColumn AndAlso View.ColumnCount > 0 Then View.Columns(View.ColumnCount - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
                 Dim shown As Integer = Math.Min(mData.ColumnCount, View.ColumnCount)
                 For r As Integer = 0 To If(View.ColumnCount = 0, -1, mData.RowCount - 1)
                     Dim cells(View.ColumnCount - 1) As Object

@@ -66,7 +66,7 @@ Public Class HistoTests
     ''' and a grouping; Save asks for the model's code; the model list opens it again with the same
     ''' rows, calendar and grouping (then more runs on that window); once it is closed, Delete in
     ''' the list removes the model with its criteria.</summary>
-    Private Shared Sub RoundTrip(ByVal rtype As Integer, ByVal newWindow As Func(Of Form), ByVal newList As Func(Of Form), ByVal crit1 As Integer, ByVal crit2 As Integer, ByVal grp As String, Optional ByVal more As Action(Of Object) = Nothing)
+    Private Shared Sub RoundTrip(ByVal rtype As Integer, ByVal newWindow As Func(Of Form), ByVal newList As Func(Of Form), ByVal crit1 As Integer, ByVal crit2 As Integer, ByVal grp As String, Optional ByVal company As String = "1", Optional ByVal more As Action(Of Object) = Nothing)
         SignIn()
         MainWindow()
         Dim code = "HT" & rtype
@@ -81,20 +81,22 @@ Public Class HistoTests
         Answering(DialogResult.OK, Sub() w.cmdNew.PerformClick(), Criterion(crit2, False, "B1", ""))
         w.GcmbCalendar.BoundText = "STD"
         w.lstGrp1.BoundText = grp
+        w.lstExp.BoundText = company
         Dim shown = Rows(Grid(w, "List"), 4)
         Assert.Equal(2, shown.Length)
         Answering(DialogResult.OK, Sub() w.cmdSave.PerformClick(), NewModel(code))
-        Assert.Equal(103L, Count(rtype, code))
+        Assert.Equal(If(company = "", 102L, 103L), Count(rtype, code))
         w.Close()
 
         Dim lst = ListAt(newList, code)
-        lst.cmdOpen.PerformClick()
+        Assert.Empty(Answering(DialogResult.OK, Sub() lst.cmdOpen.PerformClick()))
         Pump()
         w = Application.OpenForms.Cast(Of Form)().Last(Function(f) f.GetType() Is w.GetType())
         w.SSTab1.SelectedIndex = 1
         Assert.Equal(shown, Rows(Grid(w, "List"), 4))
         Assert.Equal("STD", w.GcmbCalendar.BoundText)
         Assert.Equal(grp, w.lstGrp1.BoundText)
+        Assert.Equal(company, w.lstExp.BoundText)
         Assert.EndsWith(code, w.Text)
         If more IsNot Nothing Then more(w)
         w.Close()
@@ -110,7 +112,7 @@ Public Class HistoTests
     ''' code (Save as).</summary>
     <Fact>
     Public Sub SalesJournalModels()
-        RoundTrip(0, Function() New mdiSaleHisto, Function() New frmSaleHistoList, 38, 41, "41",
+        RoundTrip(0, Function() New mdiSaleHisto, Function() New frmSaleHistoList, 38, 41, "41", ,
                   Sub(w As mdiSaleHisto)
                       Assert.Equal({"Client code|Equal|A1,A2|First", "Type|Not equal|B1|"}, Rows(w.List, 4))
                       w.List.Bookmark = 0
@@ -128,7 +130,7 @@ Public Class HistoTests
     ''' not equal; the period dialog fills the dates, and Cancel leaves them.</summary>
     <Fact>
     Public Sub PaymentJournalModels()
-        RoundTrip(1, Function() New mdiPaymentHisto, Function() New frmPaymentHistoList, 2, 5, "1",
+        RoundTrip(1, Function() New mdiPaymentHisto, Function() New frmPaymentHistoList, 2, 5, "1", ,
                   Sub(w As mdiPaymentHisto)
                       Assert.Equal({"Client code|Equal|A1,A2|First", "Card type|Not equal|B1|"}, Rows(w.List, 4))
                       w.GcmbCalendar.BoundText = ""
@@ -145,9 +147,10 @@ Public Class HistoTests
                   End Sub)
     End Sub
 
+    ''' <summary>Orders: a model saved for no company (empty choice) opens again.</summary>
     <Fact>
     Public Sub OrderJournalModels()
-        RoundTrip(2, Function() New mdiOrderHisto, Function() New frmOrderHistoList, 61, 66, "65")
+        RoundTrip(2, Function() New mdiOrderHisto, Function() New frmOrderHistoList, 61, 66, "65", "")
     End Sub
 
     <Fact>
@@ -200,16 +203,7 @@ Public Class HistoTests
         Dim x = New String("x"c, 70)
         crit.Value.Value = x
         Assert.True(r.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, crit, , True))
-        Dim rs As GBasic.GMDBResultSet = Nothing
-        Dim db As New GBasic.GMDB
-        db.Connect(GBasic.GBGlobal.GB.G7Setting("Database", "ConnectionString"))
-        Assert.True(db.Query("SELECT CValue FROM ReportCriteria WHERE Report_Code='HTPACK' ORDER BY InternalRef", rs))
-        Dim pieces As New List(Of String)
-        While Not rs.EOF
-            pieces.Add(rs("CValue").Value)
-            rs.MoveNext()
-        End While
-        Assert.Equal({a & "," & b, c, x}, pieces.ToArray())
+        Assert.Equal(a & "," & b & "|" & c & "|" & x, Scalar("SELECT string_agg(CValue, '|' ORDER BY InternalRef) AS v FROM ReportCriteria WHERE Report_Code='HTPACK'"))
         Assert.True(r.Delete(True))
     End Sub
 
