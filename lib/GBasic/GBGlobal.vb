@@ -23,7 +23,7 @@ Namespace GBasic
     ''' <summary>Stand-in for the hardware licence key: no key exists here, so it always refuses.</summary>
     Public Class GDongle
         Public Function CheckDongleMsgBox(ByVal companyCode As Object, ByVal showMsg As Boolean, ByVal n As Integer) As Boolean
-            MsgBox("No hardware licence key was found for company " & CStr(companyCode) & ".", MsgBoxStyle.Critical)
+            MsgBox(GBGlobal.GB.Text(5, companyCode), MsgBoxStyle.Critical)
             Return False
         End Function
     End Class
@@ -78,6 +78,11 @@ Namespace GBasic
             Return value
         End Function
 
+        ''' <summary>A text of the libraries' messages (catalogue group 101), with {0}, {1} ... filled.</summary>
+        Public Function Text(ByVal number As Integer, ByVal ParamArray args() As Object) As String
+            Return String.Format(GMMessage.Open(LocalFile(G7Setting("Database", "Message"))).FindMessage(101, number), args)
+        End Function
+
         ''' <summary>A file named by a setting, relative to the program's folder.</summary>
         Public Function LocalFile(ByVal relativePath As String) As String
             Return GConfig.LocalPath(GLocalPath & "\" & relativePath)
@@ -99,7 +104,7 @@ Namespace GBasic
 
         Public Sub DisplayTopic(ByVal ownerHwnd As Integer, ByVal topic As String)
             Dim path As String = GConfig.LocalPath(FileName)
-            Dim frm As New Form With {.Text = "Help" & If(topic = "", "", " - " & topic), .Width = 600, .Height = 450, .StartPosition = FormStartPosition.CenterScreen}
+            Dim frm As New Form With {.Text = GBGlobal.GB.Text(7) & If(topic = "", "", " - " & topic), .Width = 600, .Height = 450, .StartPosition = FormStartPosition.CenterScreen}
             frm.Controls.Add(New TextBox With {.Name = "txtHelp", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill,
                              .Text = If(IO.File.Exists(path), IO.File.ReadAllText(path).Replace(vbLf, vbCrLf), "Help file not found: " & path)})
             frm.Show()

@@ -60,7 +60,7 @@ Namespace GData
         ''' <summary>True for an admin or when the cashier holds the right; otherwise records why.</summary>
         Public Function Allow(ByVal right As String) As Boolean
             If mIsAdmin OrElse mRights.Contains(right) Then Return True
-            GError.Current.Fail("GCashier", "Allow", "The user " & Code.Value & " does not have the right " & right & ".", right)
+            GError.Current.Fail("GCashier", "Allow", GBGlobal.GB.Text(3, Code.Value, right), right)
             Return False
         End Function
 

@@ -57,7 +57,7 @@ Namespace GData
         ''' <summary>True when the data connection is up; otherwise records why for the library named.</summary>
         Friend Function CheckConnected(ByVal className As String) As Boolean
             If mMDB.IsConnected Then Return True
-            GError.Current.Fail(className, "Init", "The data library is not connected to the database.")
+            GError.Current.Fail(className, "Init", GBGlobal.GB.Text(4))
             Return False
         End Function
 
@@ -85,7 +85,7 @@ Namespace GData
             Dim rs As GMDBResultSet = Nothing
             If Not mMDB.Query("SELECT Code, Name, WithDongle FROM Company WHERE Code=@p0", rs, Trim(code.Value)) Then Return False
             If rs.EOF Then
-                GError.Current.Fail("GDLib", "FindCompany", "Unknown company: " & code.Value, code.Value)
+                GError.Current.Fail("GDLib", "FindCompany", GBGlobal.GB.Text(2, code.Value), code.Value)
                 Return False
             End If
             company.Code.SQLToVB(rs("Code"))
@@ -101,7 +101,7 @@ Namespace GData
             Dim sql As String = "SELECT Code, Name, Surname, CompanyCode, IsAdmin FROM Cashier WHERE CompanyCode=@p0 AND Code=@p1 AND Password=@p2"
             If Not mMDB.Query(sql, rs, companyCode.Value, userCode.Value, password.Value) Then Return False
             If rs.EOF Then
-                GError.Current.Fail("GDLib", "Connect", "Wrong user code or password.", userCode.Value)
+                GError.Current.Fail("GDLib", "Connect", GBGlobal.GB.Text(1), userCode.Value)
                 Return False
             End If
             cashier.Disconnect()

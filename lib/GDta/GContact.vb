@@ -56,7 +56,7 @@ Namespace GDta
             Dim sql As String = "SELECT ContactID, CompanyCode, ClientCode, UpdateNeeded, LastName, FirstName, Gender, MobilePhone, Phone, EMail, AcceptsMailing, BirthDate, Photo, DTAContactID FROM Contact WHERE ContactID=@p0"
             If Not GData.GDGlobal.GD.MDB.Query(sql, rs, id) Then Return False
             If rs.EOF Then
-                GError.Current.Fail("GB2CContact", "Load", "Unknown contact: " & id, id)
+                GError.Current.Fail("GB2CContact", "Load", GBGlobal.GB.Text(6, id), id)
                 Return False
             End If
             ContactID.SQLToVB(rs("ContactID"))
