@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Installs what the program and its tests need (Mono, Xvfb, PostgreSQL), starts PostgreSQL and
 # creates the database from db/schema.sql and db/seed.sql. Safe to run again.
+# Usage: setup.sh [database [fresh]]: the database (default gclient), dropped first with "fresh".
 set -euo pipefail
 cd "$(dirname "$0")/.."
 need=()
@@ -21,11 +22,14 @@ if ! su postgres -c "$pgbin/pg_isready -q -h 127.0.0.1 -p 5432" 2>/dev/null; the
   fi
   su postgres -c "$pgbin/pg_ctl -D $pgdata -l $pgdata/server.log -o '-c listen_addresses=127.0.0.1 -p 5432' -w start" >/dev/null
 fi
+export PGOPTIONS="-c client_min_messages=warning"
 psql() { command psql -h 127.0.0.1 -p 5432 -U postgres -v ON_ERROR_STOP=1 -q "$@"; }
 psql -tc "SELECT 1 FROM pg_roles WHERE rolname='gclient'" | grep -q 1 || psql -c "CREATE ROLE gclient LOGIN PASSWORD 'gclient'"
-psql -tc "SELECT 1 FROM pg_database WHERE datname='gclient'" | grep -q 1 || psql -c "CREATE DATABASE gclient OWNER gclient"
-export PGPASSWORD=gclient PGOPTIONS="-c client_min_messages=warning"
+db=${1:-gclient}
+[ "${2:-}" = fresh ] && psql -c "DROP DATABASE IF EXISTS $db"
+psql -tc "SELECT 1 FROM pg_database WHERE datname='$db'" | grep -q 1 || psql -c "CREATE DATABASE $db OWNER gclient"
+export PGPASSWORD=gclient
 for f in db/schema.sql db/seed.sql; do
-  [ -f "$f" ] && command psql -h 127.0.0.1 -p 5432 -U gclient -d gclient -v ON_ERROR_STOP=1 -q -f "$f" >/dev/null
+  [ -f "$f" ] && command psql -h 127.0.0.1 -p 5432 -U gclient -d "$db" -v ON_ERROR_STOP=1 -q -f "$f" >/dev/null
 done
-echo "database ready"
+echo "database $db ready"

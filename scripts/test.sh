@@ -3,12 +3,14 @@
 # The last line is "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")/.."
-bash scripts/setup.sh || exit 1
+# The tests run on their own database, made anew each time.
+bash scripts/setup.sh gclient_test fresh || exit 1
 # MONO_MWF_SCALING: the windows keep their designed size (Mono's scaling to the designers'
 # font, missing here, stretches the tab pages' panels and hides their buttons).
 export MONO_IOMAP=all MONO_MWF_SCALING=disable
 dotnet build GUIGClient.sln -nologo -v q 2>&1 | grep -E " error |Build succeeded" | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "0 passed, 1 failed"; exit 1; }
+sed -i 's/Database=gclient$/Database=gclient_test/' tests/GUIGClient.Tests/bin/Debug/net48/LocalINI/G7.ini
 out=$(mktemp)
 xvfb-run -a dotnet test tests/GUIGClient.Tests/GUIGClient.Tests.vbproj --no-build -nologo 2>&1 | tee "$out"
 rc=${PIPESTATUS[0]}
