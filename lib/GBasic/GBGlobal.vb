@@ -20,14 +20,6 @@ Namespace GBasic
         End Function
     End Class
 
-    ''' <summary>Stand-in for the hardware licence key: no key exists here, so it always refuses.</summary>
-    Public Class GDongle
-        Public Function CheckDongleMsgBox(ByVal companyCode As Object, ByVal showMsg As Boolean, ByVal n As Integer) As Boolean
-            MsgBox(GBGlobal.GB.Text(5, companyCode), MsgBoxStyle.Critical)
-            Return False
-        End Function
-    End Class
-
     ''' <summary>The basic library's shared object: paths, error, SQL helpers.</summary>
     Public Class GBLib
         Private mLastRef As Double
@@ -93,28 +85,4 @@ Namespace GBasic
             Return text.PadRight(Math.Max(width, Len(text) + 1))
         End Function
     End Class
-
-    ''' <summary>Stand-in help viewer: shows the help file's text in a window.</summary>
-    Public Class GMHelp
-        Public Property FileName As String = ""
-
-        Public Sub Display(ByVal ownerHwnd As Integer)
-            DisplayTopic(ownerHwnd, "")
-        End Sub
-
-        Public Sub DisplayTopic(ByVal ownerHwnd As Integer, ByVal topic As String)
-            Dim path As String = GConfig.LocalPath(FileName)
-            Dim frm As New Form With {.Text = GBGlobal.GB.Text(7) & If(topic = "", "", " - " & topic), .Width = 600, .Height = 450, .StartPosition = FormStartPosition.CenterScreen}
-            frm.Controls.Add(New TextBox With {.Name = "txtHelp", .Multiline = True, .ReadOnly = True, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill,
-                             .Text = If(IO.File.Exists(path), IO.File.ReadAllText(path).Replace(vbLf, vbCrLf), "Help file not found: " & path)})
-            frm.Show()
-        End Sub
-    End Class
-End Namespace
-
-Namespace ErrorsManagement
-    ''' <summary>Error kinds of the error-management namespace that frmCodeCli imports.</summary>
-    Public Enum EErrorKind
-        None
-    End Enum
 End Namespace

@@ -5,7 +5,7 @@ Imports GBasic
 Namespace GData
 
     ''' <summary>A company, filled by GD.FindCompany.</summary>
-    Public Class GCompany
+    Partial Public Class GCompany
         Public ReadOnly Property Code As New GBString
         Public ReadOnly Property Name As New GBString
         Public ReadOnly Property WithDongle As New GBBoolean
@@ -28,11 +28,6 @@ Namespace GData
             End Get
         End Property
 
-        ''' <summary>Stand-in for the company licence options: no licence source exists here, so it
-        ''' always answers False. No setting turns it on.</summary>
-        Public Function Allow(ByVal [option] As String) As Boolean
-            Return False
-        End Function
     End Class
 
     ''' <summary>The cash desk filled by GD.Connect.</summary>
