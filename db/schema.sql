@@ -27,12 +27,6 @@ CREATE TABLE IF NOT EXISTS CashierRight (
   RightCode text NOT NULL,
   PRIMARY KEY (CompanyCode, Cashier_Code, RightCode)
 );
-CREATE TABLE IF NOT EXISTS CashDesk (
-  CompanyCode text NOT NULL,
-  Code text NOT NULL,
-  Label text NOT NULL DEFAULT '',
-  PRIMARY KEY (CompanyCode, Code)
-);
 CREATE TABLE IF NOT EXISTS PaymentType (
   CompanyCode text NOT NULL,
   Code text NOT NULL,

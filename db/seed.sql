@@ -25,11 +25,6 @@ FROM (VALUES ('1', 'CRM'), ('2', 'OTHER')) AS c (CompanyCode, Code),
              ('SCRMCMDeleteCard'), ('SGDConfigurationUpd')) AS r (RightCode)
 ON CONFLICT DO NOTHING;
 
-INSERT INTO CashDesk (CompanyCode, Code, Label) VALUES
-  ('1', '01', 'Main cash desk'),
-  ('2', '01', 'Cash desk')
-ON CONFLICT DO NOTHING;
-
 INSERT INTO PaymentType (CompanyCode, Code, Label) VALUES
   ('1', 'CASH', 'Cash'),
   ('1', 'CARD', 'Credit card'),

@@ -55,7 +55,6 @@ Partial Class frmConfig
     Public WithEvents SSTab1 As System.Windows.Forms.TabControl
 
     ' Layout written by hand: the upgraded designer code was missing. Texts are set by LoadMessage.
-    ' TableLayoutPanel1/2, Panel1 and Panel2 are declared but never used, so they are created and left unplaced.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.SSTab1 = New System.Windows.Forms.TabControl()
         Me._SSTab1_TabPage0 = New System.Windows.Forms.TabPage()
@@ -173,10 +172,6 @@ Partial Class frmConfig
         Me.cmdHelp = New System.Windows.Forms.Button()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
-        Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
-        Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
-        Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.Panel2 = New System.Windows.Forms.Panel()
         Me.SSTab1.SuspendLayout()
         Me._SSTab1_TabPage0.SuspendLayout()
         Me.fraLoyalty.SuspendLayout()
@@ -1147,22 +1142,6 @@ Partial Class frmConfig
         Me.txtQuoteBody.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.txtQuoteBody.Size = New System.Drawing.Size(548, 300)
         Me.txtQuoteBody.TabIndex = 4
-        '
-        'TableLayoutPanel1
-        '
-        Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
-        '
-        'TableLayoutPanel2
-        '
-        Me.TableLayoutPanel2.Name = "TableLayoutPanel2"
-        '
-        'Panel1
-        '
-        Me.Panel1.Name = "Panel1"
-        '
-        'Panel2
-        '
-        Me.Panel2.Name = "Panel2"
         '
         'frmConfig
         '

@@ -96,67 +96,21 @@ Namespace GBasic
     End Class
 
     Public Class GItemList
-        Implements IEnumerable(Of GItem)
-        Private ReadOnly mItems As New List(Of GItem)
-
-        Public Sub Add(ByVal item As GItem)
-            mItems.Add(item)
-        End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As GItem
-            Get
-                Return mItems(index)
-            End Get
-        End Property
+        Inherits List(Of GItem)
 
         ''' <summary>0-based index of the first item with that code, -1 when absent.</summary>
         Public Function SearchItem(ByVal code As String) As Integer
-            Return mItems.FindIndex(Function(i) i.Code = code)
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of GItem) Implements IEnumerable(Of GItem).GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
+            Return FindIndex(Function(i) i.Code = code)
         End Function
     End Class
 
-    ''' <summary>A 1-based list of integers.</summary>
+    ''' <summary>A list of integers; Add takes the key and position of a VB collection, which the callers leave empty.</summary>
     Public Class GCollectionInteger
-        Implements IEnumerable(Of Integer)
-        Private ReadOnly mItems As New List(Of Integer)
+        Inherits List(Of Integer)
 
-        Public Sub Add(ByVal value As Integer, Optional ByVal key As Object = Nothing, Optional ByVal before As Object = Nothing, Optional ByVal after As Object = Nothing)
-            mItems.Add(value)
+        Public Overloads Sub Add(ByVal value As Integer, ByVal key As Object, ByVal before As Object, ByVal after As Object)
+            MyBase.Add(value)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mItems.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Integer
-            Get
-                Return mItems(index - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of Integer) Implements IEnumerable(Of Integer).GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mItems.GetEnumerator()
-        End Function
     End Class
 
     Public Class GDeclaration

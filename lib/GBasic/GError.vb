@@ -19,11 +19,8 @@ Namespace GBasic
         Public Property Message As New GErrorText
 
         Public Sub Init(ByVal msg As GMMessage, ByVal group As Integer, ByVal number As Integer, ByVal level As GDeclaration.EErrorLevel, ByVal className As String, ByVal methodName As String, Optional ByVal info As String = "", Optional ByVal p8 As String = "", Optional ByVal p9 As Integer = 0, Optional ByVal p10 As String = "")
-            Me.Class = className
-            Me.Method = methodName
-            Me.Info = info
+            Fail(className, methodName, If(msg Is Nothing, "", msg.FindMessage(group, number)), info)
             Me.Level = level
-            Message.Message = If(msg Is Nothing, "", msg.FindMessage(group, number))
         End Sub
 
         ''' <summary>Records a failure whose text is already known, such as a database error.</summary>

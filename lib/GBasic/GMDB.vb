@@ -5,7 +5,6 @@ Imports Npgsql
 Namespace GBasic
 
     Public Class GMDBColumn
-        Public Property Name As String
         Public Property Value As Object
     End Class
 
@@ -42,7 +41,7 @@ Namespace GBasic
             Get
                 Dim i As Integer = mNames.FindIndex(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase))
                 If i < 0 Then Throw New ArgumentException("Unknown column " & name)
-                Return New GMDBColumn With {.Name = mNames(i), .Value = If(EOF, Nothing, mRows(mPos)(i))}
+                Return New GMDBColumn With {.Value = If(EOF, Nothing, mRows(mPos)(i))}
             End Get
         End Property
 
@@ -129,10 +128,6 @@ Namespace GBasic
             Dim ok As Boolean = Query(sql, rs)
             rowCount = If(ok, rs.RowCount, 0)
             Return ok
-        End Function
-
-        Public Function ExecuteQuery(ByVal sql As String) As Boolean
-            Return Execute(sql)
         End Function
 
         Public Function BeginTransaction() As Boolean

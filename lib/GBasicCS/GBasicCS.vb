@@ -6,7 +6,6 @@ Namespace GBasicCS
     Public Enum TraceLevel
         [Error]
         Warning
-        Info
     End Enum
 
     Public Class HandleException
@@ -18,9 +17,9 @@ Namespace GBasicCS
         End Sub
 
         Private Shared Sub Report(ByVal ex As Exception)
-            Dim text As String = If(ex Is Nothing, "Unknown error", ex.ToString())
+            Dim text As String = If(ex Is Nothing, GBasic.GBGlobal.GB.Text(10), ex.ToString())
             GTrace.Trace.Print(TraceLevel.Error, text)
-            MessageBox.Show(If(ex Is Nothing, text, ex.Message), "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(If(ex Is Nothing, text, ex.Message), GBasic.GBGlobal.GB.Text(9), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Sub
     End Class
 
@@ -40,12 +39,6 @@ Namespace GBasicCS
         Public Sub New(ByVal fileName As String)
             mFile = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, fileName)
         End Sub
-
-        Public ReadOnly Property FilePath As String
-            Get
-                Return mFile
-            End Get
-        End Property
 
         Public Sub Print(ByVal level As TraceLevel, ByVal text As String)
             Write(level.ToString() & ControlChars.Tab & text)

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports GBasic
 
 Namespace GCard
 
@@ -17,13 +16,6 @@ Namespace GCard
 
     ''' <summary>The card library.</summary>
     Partial Public Class GCLib
-        ''' <summary>True when the data connection is up.</summary>
-        Public Function Init() As Boolean
-            Return GData.GDGlobal.GD.CheckConnected("GCLib")
-        End Function
-
-        ''' <summary>The card library keeps nothing per cashier here.</summary>
-        Public Sub InitAfterConnect(ByVal cashier As GData.GCashier)
-        End Sub
+        Inherits GData.GConnectedLib
     End Class
 End Namespace

@@ -30,10 +30,8 @@ Namespace GData
 
     End Class
 
-    ''' <summary>The cash desk filled by GD.Connect.</summary>
+    ''' <summary>The cash desk that the sign-in dialog hands GD.Connect; nothing reads it.</summary>
     Public Class GCashDesk
-        Public ReadOnly Property Code As New GBString
-        Public ReadOnly Property Label As New GBString
     End Class
 
     ''' <summary>The signed-in cashier, filled by GD.Connect.</summary>

@@ -20,14 +20,23 @@ Namespace GData
         End Property
     End Class
 
-    ''' <summary>The data library: its own connection, companies, cashiers and info lists.</summary>
-    Public Class GDLib
-        Private ReadOnly mMDB As New GMDB
-        Private mItemCursor As GMDBResultSet
+    ''' <summary>A library that needs only the data connection and keeps nothing per cashier
+    ''' (the card, card-system, card-system windows and sale windows libraries).</summary>
+    Public Class GConnectedLib
+        ''' <summary>True when the data connection is up; otherwise records why.</summary>
+        Public Function Init() As Boolean
+            If GDGlobal.GD.IsConnected Then Return True
+            GError.Current.Fail(Me.GetType().Name, "Init", GBGlobal.GB.Text(4))
+            Return False
+        End Function
 
-        Public ReadOnly Property MMessage As New GMMessage
-        Public ReadOnly Property NumberOfCompany As Integer
-        Public ReadOnly Property CompanyCode As New GBString
+        Public Sub InitAfterConnect(ByVal cashier As GCashier)
+        End Sub
+    End Class
+
+    ''' <summary>A library with its own connection: the data and client libraries.</summary>
+    Public Class GDBLib
+        Protected ReadOnly mMDB As New GMDB
 
         Public ReadOnly Property [Error] As GError
             Get
@@ -41,9 +50,12 @@ Namespace GData
             End Get
         End Property
 
-        Public ReadOnly Property BaseType As EBaseType
+        ''' <summary>The database kind, for GReserveWord and GBBoolean.VBtoSQL.</summary>
+        Public ReadOnly Property BaseType As EBaseType = EBaseType.PostgreSQL
+
+        Public ReadOnly Property IsConnected As Boolean
             Get
-                Return EBaseType.PostgreSQL
+                Return mMDB.IsConnected
             End Get
         End Property
 
@@ -54,12 +66,19 @@ Namespace GData
             End Get
         End Property
 
-        ''' <summary>True when the data connection is up; otherwise records why for the library named.</summary>
-        Friend Function CheckConnected(ByVal className As String) As Boolean
-            If mMDB.IsConnected Then Return True
-            GError.Current.Fail(className, "Init", GBGlobal.GB.Text(4))
-            Return False
+        Public Function ExecuteQueryWithResult(ByVal sql As String, ByRef rs As GMDBResultSet, Optional ByRef nbRow As Integer = 0) As Boolean
+            Return mMDB.ExecuteQueryWithResult(sql, rs, nbRow)
         End Function
+    End Class
+
+    ''' <summary>The data library: its own connection, companies, cashiers and info lists.</summary>
+    Public Class GDLib
+        Inherits GDBLib
+        Private mItemCursor As GMDBResultSet
+
+        Public ReadOnly Property MMessage As New GMMessage
+        Public ReadOnly Property NumberOfCompany As Integer
+        Public ReadOnly Property CompanyCode As New GBString
 
         ''' <summary>Connects to the database of LocalINI\G7.ini and loads the companies and the message catalogue.</summary>
         Public Function Init() As Boolean
@@ -74,10 +93,6 @@ Namespace GData
             _NumberOfCompany = rs.RowCount
             CompanyCode.SQLToVB(rs("Code")) ' the first company; "" when there is none
             Return MMessage.Init(GBGlobal.GB.LocalFile(GBGlobal.GB.G7Setting("Database", "Message")))
-        End Function
-
-        Public Function ExecuteQueryWithResult(ByVal sql As String, ByRef rs As GMDBResultSet, ByRef nbRow As Integer) As Boolean
-            Return mMDB.ExecuteQueryWithResult(sql, rs, nbRow)
         End Function
 
         ''' <summary>Loads the company of that code into company.</summary>
@@ -95,7 +110,8 @@ Namespace GData
         End Function
 
         ''' <summary>Signs the cashier in: checks the code and password for the company, then fills the
-        ''' cashier (with its rights) and the company's cash desk. flag is always True; its meaning is unknown.</summary>
+        ''' cashier (with its rights). flag is always True; its meaning is unknown. cashDesk is left as given:
+        ''' nothing reads it.</summary>
         Public Function Connect(ByVal companyCode As GBString, ByVal userCode As GBString, ByVal password As GBString, ByVal flag As Boolean, ByVal cashier As GCashier, ByVal cashDesk As GCashDesk) As Boolean
             Dim rs As GMDBResultSet = Nothing
             Dim sql As String = "SELECT Code, Name, Surname, CompanyCode, IsAdmin FROM Cashier WHERE CompanyCode=@p0 AND Code=@p1 AND Password=@p2"
@@ -117,11 +133,6 @@ Namespace GData
                 cashier.mRights.Add(CStr(rs("RightCode").Value))
                 rs.MoveNext()
             End While
-
-            If Not mMDB.Query("SELECT Code, Label FROM CashDesk WHERE CompanyCode=@p0 ORDER BY Code LIMIT 1", rs, cashier.CompanyCode.Value) Then Return False
-            ' The company's first cash desk; blank when it has none.
-            cashDesk.Code.SQLToVB(rs("Code"))
-            cashDesk.Label.SQLToVB(rs("Label"))
             Return True
         End Function
 

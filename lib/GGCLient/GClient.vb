@@ -51,7 +51,7 @@ Namespace GGCLient
         Public Function AddNew(ByVal GCommit As Boolean, ByVal OrderDate As GBDate) As Boolean
             Dim values As List(Of Object) = GRecord.Values(Me, Cols)
             values.Add(OrderDate.Value)
-            Dim sql As String = "INSERT INTO Client (" & GRecord.Columns(Cols) & ",CreationDate) VALUES (" & GRecord.Placeholders(0, values.Count) & ")"
+            Dim sql As String = "INSERT INTO Client (" & GRecord.Columns(Cols) & ",CreationDate) VALUES (" & GRecord.Placeholders(values.Count) & ")"
             Return GGCGlobal.GGC.Run(GCommit, sql, values.ToArray())
         End Function
 

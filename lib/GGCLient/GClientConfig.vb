@@ -111,9 +111,9 @@ Namespace GGCLient
             Dim values As New List(Of Object) From {CompanyCode.Value}
             values.AddRange(GRecord.Values(Me, Cols))
             values.AddRange(GRecord.Values(MandatoryFields, MFCols))
-            Dim names() As String = (GRecord.Columns(Cols) & "," & GRecord.Columns(MFCols, "MF_")).Split(","c)
+            Dim names() As String = Cols.Concat(MFCols.Select(Function(n) "MF_" & n)).ToArray()
             Dim sql As String = "INSERT INTO ClientConfig (CompanyCode," & String.Join(",", names) & ") VALUES (" &
-                GRecord.Placeholders(0, values.Count) & ") ON CONFLICT (CompanyCode) DO UPDATE SET " &
+                GRecord.Placeholders(values.Count) & ") ON CONFLICT (CompanyCode) DO UPDATE SET " &
                 String.Join(",", names.Select(Function(n) n & "=EXCLUDED." & n))
             Return GGCGlobal.GGC.Run(False, sql, values.ToArray())
         End Function

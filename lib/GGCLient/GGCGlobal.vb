@@ -12,11 +12,9 @@ Namespace GGCLient
     ''' <summary>The client library: its own connection, the session's codes, the client
     ''' configuration and the operations on clients, families and translations.</summary>
     Public Class GGCLib
+        Inherits GData.GDBLib
         ''' <summary>Message group of the client libraries' texts.</summary>
         Friend Const MessageGroup As Integer = 210
-        Private ReadOnly mMDB As New GMDB
-        ''' <summary>The items of the info lists that CConfig refers to, by owning company and list code (see CopyInfolist).</summary>
-        Private ReadOnly mInfoLists As New Dictionary(Of String, GItemList)
 
         Public ReadOnly Property CConfig As New GClientConfig
         Public ReadOnly Property UserCode As New GBString
@@ -27,37 +25,11 @@ Namespace GGCLient
         Public Property DelPrintClient As Boolean
         Public Property DelPrintOrder As Boolean
         Public Property DelPrintPay As Boolean
-        ''' <summary>The database kind, for GReserveWord and GBBoolean.VBtoSQL.</summary>
-        Public ReadOnly Property BaseType As GData.EBaseType = GData.EBaseType.PostgreSQL
         ''' <summary>The value lists of the report grouping lists.</summary>
         Public ReadOnly Property MDataBaseName As String = ""
         ''' <summary>Folder of the client photos, without a trailing separator.</summary>
         Public ReadOnly Property PathPhoto As String = ""
         Friend ReadOnly Property Messages As New GMMessage
-
-        Friend ReadOnly Property MDB As GMDB
-            Get
-                Return mMDB
-            End Get
-        End Property
-
-        Public ReadOnly Property IsConnected As Boolean
-            Get
-                Return mMDB.IsConnected
-            End Get
-        End Property
-
-        Public ReadOnly Property DSN As String
-            Get
-                Return mMDB.DSN
-            End Get
-        End Property
-
-        Public ReadOnly Property [Error] As GError
-            Get
-                Return GError.Current
-            End Get
-        End Property
 
         ''' <summary>Reads the settings of LocalINI\G7.ini and connects.</summary>
         Public Function Init(ByVal Query As Boolean, ByVal AppName As String) As Boolean
@@ -86,11 +58,7 @@ Namespace GGCLient
         End Sub
 
         Public Function ExecuteQuery(ByVal SQL As String) As Boolean
-            Return mMDB.ExecuteQuery(SQL)
-        End Function
-
-        Public Function ExecuteQueryWithResult(ByVal SQL As String, ByRef Rs As GMDBResultSet, Optional ByRef NbRow As Integer = 0) As Boolean
-            Return mMDB.ExecuteQueryWithResult(SQL, Rs, NbRow)
+            Return mMDB.Execute(SQL)
         End Function
 
         ''' <summary>Turns the bracket quoting [Name] into this database's "Name".</summary>
@@ -103,33 +71,14 @@ Namespace GGCLient
             Return True
         End Function
 
-        ''' <summary>Copies the items of the info lists that CConfig refers to.</summary>
+        ''' <summary>Nothing to copy: the screens here read the info lists that CConfig refers to
+        ''' straight from the database.</summary>
         Public Function CopyInfolist(ByVal CompanyCode As GBString) As Boolean
-            Dim c As GClientConfig = CConfig
-            ' Pairs of owning company and list code.
-            Dim pairs() As GBString = {c.ILCountry_CompanyCode, c.InfoListCountry, c.ILNationality_CompanyCode, c.InfoListNationality,
-                c.ILIdentity_CompanyCode, c.InfoListIdentity, c.ILCause_CompanyCode, c.InfoListCause, c.ILHeading_CompanyCode, c.InfoListHeading,
-                c.OCancelReason_CompanyCode, c.OrderCancelReasonList, c.OSource_CompanyCode, c.OrderSourceList, c.OStatus_CompanyCode, c.OrderStatusList,
-                c.FamilyType_CompanyCode, c.FamilyTypeList, c.FamilyLink_CompanyCode, c.FamilyLinkList}
-            ResetInfoListItemIsEmpty()
-            For i As Integer = 0 To pairs.Length - 1 Step 2
-                Dim key As String = pairs(i).Value & "|" & pairs(i + 1).Value
-                If pairs(i + 1).Value = "" OrElse mInfoLists.ContainsKey(key) Then Continue For
-                Dim rs As GMDBResultSet = Nothing
-                If Not mMDB.Query("SELECT Code, Label FROM InfoListItem WHERE CompanyCode=@p0 AND InfoList_Code=@p1 ORDER BY Code", rs, pairs(i).Value, pairs(i + 1).Value) Then Return False
-                Dim items As New GItemList
-                While Not rs.EOF
-                    items.Add(New GItem With {.Code = CStr(rs("Code").Value), .Suffix = pairs(i).Value, .Label = CStr(rs("Label").Value)})
-                    rs.MoveNext()
-                End While
-                mInfoLists(key) = items
-            Next
             Return True
         End Function
 
-        ''' <summary>Forgets the copied info-list items, so that a new configuration is read again.</summary>
+        ''' <summary>Nothing to forget: CopyInfolist keeps no copy.</summary>
         Public Sub ResetInfoListItemIsEmpty()
-            mInfoLists.Clear()
         End Sub
 
         ''' <summary>Deletes the company's families that have no member.</summary>

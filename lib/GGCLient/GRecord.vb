@@ -53,19 +53,19 @@ Namespace GGCLient
             Return names.Select(Function(n) DbValue(target, n)).ToList()
         End Function
 
-        ''' <summary>"a,b,c", each name with the prefix.</summary>
-        Friend Function Columns(ByVal names() As String, Optional ByVal prefix As String = "") As String
-            Return String.Join(",", names.Select(Function(n) prefix & n))
+        ''' <summary>"a,b,c".</summary>
+        Friend Function Columns(ByVal names() As String) As String
+            Return String.Join(",", names)
         End Function
 
-        ''' <summary>"@p{first},@p{first+1},..." for count parameters.</summary>
-        Friend Function Placeholders(ByVal first As Integer, ByVal count As Integer) As String
-            Return String.Join(",", Enumerable.Range(first, count).Select(Function(i) "@p" & i))
+        ''' <summary>"@p0,@p1,..." for count parameters.</summary>
+        Friend Function Placeholders(ByVal count As Integer) As String
+            Return String.Join(",", Enumerable.Range(0, count).Select(Function(i) "@p" & i))
         End Function
 
         ''' <summary>Inserts one row holding the properties of target.</summary>
         Friend Function Insert(ByVal commit As Boolean, ByVal table As String, ByVal target As Object, ByVal names() As String) As Boolean
-            Dim sql As String = "INSERT INTO " & table & " (" & Columns(names) & ") VALUES (" & Placeholders(0, names.Length) & ")"
+            Dim sql As String = "INSERT INTO " & table & " (" & Columns(names) & ") VALUES (" & Placeholders(names.Length) & ")"
             Return GGCGlobal.GGC.Run(commit, sql, Values(target, names).ToArray())
         End Function
 

@@ -17,16 +17,8 @@ Namespace GGCardSystem
 
     ''' <summary>The card-system library: the card systems of the signed-in cashier's company.</summary>
     Public Class GCSLib
+        Inherits GData.GConnectedLib
         Private ReadOnly mCardSystems As New GCollectionGCardSystem
-
-        ''' <summary>True when the data connection is up.</summary>
-        Public Function Init() As Boolean
-            Return GData.GDGlobal.GD.CheckConnected("GCSLib")
-        End Function
-
-        ''' <summary>The card-system library keeps nothing per cashier beyond LoadCardSystemList.</summary>
-        Public Sub InitAfterConnect(ByVal cashier As GData.GCashier)
-        End Sub
 
         ''' <summary>Loads the card systems of the cashier's company from table CardSystem.</summary>
         Public Function LoadCardSystemList(ByVal cashier As GData.GCashier) As Boolean

@@ -16,9 +16,6 @@ Namespace GGGUISale
 
     ''' <summary>The sale windows library.</summary>
     Public Class GUISaleLib
-        ''' <summary>True when the data connection is up.</summary>
-        Public Function Init() As Boolean
-            Return GData.GDGlobal.GD.CheckConnected("GUISaleLib")
-        End Function
+        Inherits GData.GConnectedLib
     End Class
 End Namespace

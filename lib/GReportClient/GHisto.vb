@@ -81,18 +81,14 @@ Namespace GReportClient
                 order = "p.StartDate, "
             End If
             For i As Integer = 0 To colls.Length - 1
-                If colls(i) IsNot Nothing Then
-                    For Each egal As Boolean In {True, False}
-                        Dim values As New List(Of String)
-                        For Each crit As GCriteria In colls(i)
-                            If crit.Egality.Value = egal Then values.AddRange(crit.Value.Value.Split(","c).Select(Function(v) Trim(v)).Where(Function(v) v <> "" And v <> "*"))
-                        Next
-                        If values.Count > 0 Then
-                            sql = sql & " AND " & If(egal, "", "NOT ") & "COALESCE(h." & mColumns(i) & ", '') = ANY(@p" & params.Count & ")"
-                            params.Add(values.ToArray())
-                        End If
-                    Next
-                End If
+                For Each egal As Boolean In {True, False}
+                    Dim values() As String = If(colls(i), New Coll).Where(Function(c) c.Egality.Value = egal).SelectMany(Function(c) c.Value.Value.Split(","c)).
+                        Select(Function(v) Trim(v)).Where(Function(v) v <> "" And v <> "*").ToArray()
+                    If values.Length > 0 Then
+                        sql = sql & " AND " & If(egal, "", "NOT ") & "COALESCE(h." & mColumns(i) & ", '') = ANY(@p" & params.Count & ")"
+                        params.Add(values)
+                    End If
+                Next
             Next
             If detailGroup Then
                 For Each code As Integer In {grp1, grp2, grp3}.Take(groups)

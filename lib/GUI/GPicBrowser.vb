@@ -6,7 +6,7 @@ Namespace GUI
         ''' <summary>Lets the user choose a picture file; path starts the dialog and receives the
         ''' choice (it is left as it was on Cancel).</summary>
         Public Sub PicBrowser(ByRef path As String)
-            Using dlg As New OpenFileDialog With {.Filter = "Pictures|*.bmp;*.jpg;*.jpeg;*.gif;*.png|*.*|*.*", .FileName = path}
+            Using dlg As New OpenFileDialog With {.Filter = GCatalogue.Text(GCatalogue.Captions, GCatalogue.CaptionPictures) & "|*.bmp;*.jpg;*.jpeg;*.gif;*.png|*.*|*.*", .FileName = path}
                 If path <> "" AndAlso IO.File.Exists(path) Then dlg.InitialDirectory = IO.Path.GetDirectoryName(path)
                 If dlg.ShowDialog() = DialogResult.OK Then path = dlg.FileName
             End Using

@@ -28,6 +28,7 @@ Namespace GUI
         Public Const CaptionAbout As Integer = 7
         Public Const CaptionVersion As Integer = 8
         Public Const CaptionError As Integer = 9
+        Public Const CaptionPictures As Integer = 10
 
         Private Shared mMessages As GBasic.GMMessage
 

@@ -16,14 +16,7 @@ Namespace GWGCardSystem
 
     ''' <summary>The card-system windows library.</summary>
     Public Class GWGCSLib
-        ''' <summary>True when the data connection is up.</summary>
-        Public Function Init() As Boolean
-            Return GData.GDGlobal.GD.CheckConnected("GWGCSLib")
-        End Function
-
-        ''' <summary>The library keeps nothing per cashier here.</summary>
-        Public Sub InitAfterConnect(ByVal cashier As GData.GCashier)
-        End Sub
+        Inherits GData.GConnectedLib
     End Class
 End Namespace
 

@@ -85,8 +85,10 @@ Namespace GWGClient
                     Login.User.Value = frm.txtUser.Text.Trim()
                     Login.Password.Value = frm.txtPassword.Text
                     Login.CashDeskCode.Value = frm.txtCashDesk.Text.Trim()
-                    If Login.User.Value <> "" AndAlso Login.Save() Then Exit Sub
-                    If Login.User.Value <> "" Then MsgBox(GError.Current.Message.Message, MsgBoxStyle.Exclamation, frm.Text)
+                    If Login.User.Value <> "" Then
+                        If Login.Save() Then Exit Sub
+                        MsgBox(GError.Current.Message.Message, MsgBoxStyle.Exclamation, frm.Text)
+                    End If
                 End If
             End Using
             Login.User.Value = ""

@@ -130,16 +130,14 @@ Namespace GXCombo
             If mDSN = "" OrElse mSQL = "" OrElse mBoundColumn = "" OrElse mListField = "" Then Return
             If Not (mDB.IsConnected AndAlso mDB.DSN = mDSN) AndAlso Not mDB.Connect(mDSN) Then Return
             If Not mDB.Query(mSQL, rs) Then Return
-            Dim code As String = BoundText
-            mLoading = True
-            Items.Clear()
-            Items.Add(New GItem)
+            Dim rows As New List(Of GItem) From {New GItem}
             While Not rs.EOF
-                Items.Add(New GItem With {.Code = Convert.ToString(rs(mBoundColumn).Value), .Label = Convert.ToString(rs(mListField).Value)})
+                rows.Add(New GItem With {.Code = Convert.ToString(rs(mBoundColumn).Value), .Label = Convert.ToString(rs(mListField).Value)})
                 rs.MoveNext()
             End While
             rs.Close()
-            BoundText = code
+            mLoading = True
+            SelectedIndex = Refill(Items, SelectedItem, rows)
             mLoading = False
         End Sub
     End Class

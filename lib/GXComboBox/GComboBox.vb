@@ -47,14 +47,8 @@ Namespace GXComboBox
         End Function
 
         Public Function GetSelectedSuffix() As String
-            Return If(SelectedItem Is Nothing, "", SelectedItem.Suffix)
+            Return If(SelectedItem Is Nothing, "", CType(SelectedItem, GItem).Suffix)
         End Function
-
-        Public Shadows ReadOnly Property SelectedItem As GItem
-            Get
-                Return MyBase.SelectedItem
-            End Get
-        End Property
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)

@@ -78,11 +78,8 @@ Namespace GXECombo
 
         ''' <summary>Refills the list, keeping the selected entry, without raising Change.</summary>
         Private Sub LoadDomain()
-            Dim code As String = BoundText
             mLoading = True
-            Items.Clear()
-            Items.AddRange(DomainItems(mDatabaseName, mDomain, EmptyAllowed))
-            BoundText = code
+            SelectedIndex = Refill(Items, SelectedItem, DomainItems(mDatabaseName, mDomain, EmptyAllowed))
             mLoading = False
         End Sub
     End Class

@@ -66,10 +66,7 @@ Namespace GXEList
         End Sub
 
         Private Sub LoadDomain()
-            Dim code As String = BoundText
-            Items.Clear()
-            Items.AddRange(DomainItems(mDatabaseName, mDomain, False))
-            BoundText = code
+            SelectedIndex = Refill(Items, SelectedItem, DomainItems(mDatabaseName, mDomain, False))
         End Sub
     End Class
 End Namespace

@@ -20,6 +20,17 @@ Namespace GXEList
             Return items.ToArray()
         End Function
 
+        ''' <summary>Replaces the items of a list by newItems and returns the index of the item with
+        ''' the code of selected (-1 when there is none), for the list to select it again.</summary>
+        Function Refill(ByVal items As IList, ByVal selected As Object, ByVal newItems As IEnumerable(Of GItem)) As Integer
+            Dim code As String = CodeOf(selected)
+            items.Clear()
+            For Each item As GItem In newItems
+                items.Add(item)
+            Next
+            Return IndexOfCode(items, code)
+        End Function
+
         ''' <summary>Index of the first item with that code, -1 when none.</summary>
         Function IndexOfCode(ByVal items As IList, ByVal code As String) As Integer
             For i As Integer = 0 To items.Count - 1

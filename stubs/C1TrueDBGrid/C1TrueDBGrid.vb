@@ -207,10 +207,9 @@ Namespace C1.Win.C1TrueDBGrid
             If mData IsNot Nothing Then
                 Columns.Ensure(mData.ColumnCount)
                 If ExtendRightColumn AndAlso View.ColumnCount > 0 Then View.Columns(View.ColumnCount - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
-                Dim shown As Integer = Math.Min(mData.ColumnCount, View.ColumnCount)
                 For r As Integer = 0 To If(View.ColumnCount = 0, -1, mData.RowCount - 1)
                     Dim cells(View.ColumnCount - 1) As Object
-                    For c As Integer = 0 To shown - 1
+                    For c As Integer = 0 To Math.Min(mData.ColumnCount, View.ColumnCount) - 1
                         cells(c) = mData.Cell(r, c)
                     Next
                     View.Rows.Add(cells)

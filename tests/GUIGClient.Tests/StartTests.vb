@@ -15,19 +15,6 @@ Public Class StartTests
         Assert.EndsWith("GUIGClient.hlp.txt", GUIGClient.GGlobal.MHelp.FileName)
     End Sub
 
-    <Fact>
-    Public Sub ConnectChecksThePasswordAndFillsTheCashier()
-        EnsureStarted()
-        Dim cashier As New GData.GCashier
-        Dim code As New GBasic.GBString("1")
-        Assert.False(GData.GDGlobal.GD.Connect(code, New GBasic.GBString("CRM"), New GBasic.GBString("wrong"), True, cashier, New GData.GCashDesk))
-        Assert.NotEqual("", GBasic.GError.Current.Message.Message)
-        Assert.True(GData.GDGlobal.GD.Connect(code, New GBasic.GBString("CRM"), New GBasic.GBString("crm"), True, cashier, New GData.GCashDesk))
-        Assert.False(cashier.IsAdmin)
-        Assert.True(cashier.Allow("SCustomerRelationshipManagement"))
-        Assert.False(cashier.Allow("SNoSuchRight"))
-    End Sub
-
     ''' <summary>frmConnect: a wrong password shows the error and keeps the dialog open; a cashier
     ''' without the CRM right is refused; the right password closes it with OK.</summary>
     <Fact>
@@ -52,6 +39,7 @@ Public Class StartTests
         Pump()
         Assert.Equal(DialogResult.OK, frm.DialogResult)
         Assert.Equal("CRM", GUIGClient.GGlobal.UI.Cashier.Code.Value)
+        Assert.False(GUIGClient.GGlobal.UI.Cashier.IsAdmin)
         Assert.Equal("Demo company", GUIGClient.GGlobal.UI.Company.Name.Value)
     End Sub
 End Class
