@@ -7,7 +7,7 @@ Namespace GBasic
 
     Public Class GDongle
         Public Function CheckDongleMsgBox(ByVal companyCode As Object, ByVal showMsg As Boolean, ByVal n As Integer) As Boolean
-            MsgBox(GBGlobal.GB.Text(5, companyCode), MsgBoxStyle.Critical)
+            MsgBox(GBGlobal.GB.Text(5, companyCode), MsgBoxStyle.Critical, GBGlobal.GB.Text(9))
             Return False
         End Function
     End Class

@@ -6,7 +6,7 @@ Namespace GUI
     ''' <summary>Yes/No question boxes whose text comes from the message catalogue.</summary>
     Public Class GMessageBox
         Public Shared Function Display(Optional ByVal kind As GDeclaration.ETypeMessageBox = GDeclaration.ETypeMessageBox.EDelete) As MsgBoxResult
-            Return MsgBox(GCatalogue.Text(GCatalogue.MessageBoxTexts, kind), MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
+            Return MsgBox(GCatalogue.Text(GCatalogue.MessageBoxTexts, kind), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Application.ProductName)
         End Function
     End Class
 
