@@ -123,7 +123,7 @@ VALUES ('1', '',
   'COUNTRY', '1', 'NATIONALITY', '1', 'IDENTITY', '1', 'CAUSE', '1', 'HEADING', '1',
   'CASH', '1', 'CARD', '1', 'CANCEL', '1', 'SOURCE', '1', 'DESK', 'STATUS', '1', 'A4', '1',
   'FTYPE', '1', 'FLINK', '1',
-  FALSE, 0, 0, FALSE, FALSE, 0, 0, 0, 0, 1024, 'Delivery note', 'Quote', 1, 30, 1, '',
+  FALSE, 0, 0, FALSE, FALSE, 0, 0, 1, 0, 1024, 'Delivery note', 'Quote', 1, 30, 1, '',
   TRUE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE, FALSE)
 ON CONFLICT DO NOTHING;
 

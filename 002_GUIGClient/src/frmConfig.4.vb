@@ -13,7 +13,6 @@ Imports GXComboBox
 Imports GUIGeski
 Imports GUIGWGCardSystem
 Imports GUIGGCardSystem
-Imports GGCLient.GGCGlobal
 Partial Friend Class frmConfig
 	Inherits System.Windows.Forms.Form
 

@@ -974,6 +974,9 @@ Partial Class frmConfig
         '
         'chkMF_Name
         '
+        Me.chkMF_Name.Checked = True
+        Me.chkMF_Name.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.chkMF_Name.Enabled = False
         Me.chkMF_Name.Location = New System.Drawing.Point(12, 10)
         Me.chkMF_Name.Name = "chkMF_Name"
         Me.chkMF_Name.Size = New System.Drawing.Size(270, 22)

@@ -47,21 +47,22 @@ Friend Class frmNewModel
 		
 		Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 		
-		' Report must be set by the caller before OK. Its fields are written even when the code is
-		' then rejected.
-		Report.CompanyCode.Value = GGlobal.UI.Company.Code.Value
-		Report.Code.Value = Trim(mskCode.Text)
-		Report.Label.Value = Trim(mskLabel.Text)
-		Report.RType = RType
 		' The duplicate check keys on company, report type and code only, and the label is not
 		' compared.
-		If GGlobal.MGUIGClient.FindReport(Report.CompanyCode, Report.RType, Report.Code, tmpReport) Then
+		If GGlobal.MGUIGClient.FindReport(GGlobal.UI.Company.Code, RType, New GBasic.GBString(Trim(mskCode.Text)), tmpReport) Then
             GUI.GErrorMessage.DisplaySingleMessage(GGlobal.MMessage.FindMessage(9, 6))
 			mskCode.Focus()
 			' Restore the cursor before leaving, since the dialog stays open for another try.
 			Me.Cursor = System.Windows.Forms.Cursors.Default
 			Exit Sub
 		End If
+		
+		' Report must be set by the caller before OK. Its fields are written only once the code
+		' is accepted.
+		Report.CompanyCode.Value = GGlobal.UI.Company.Code.Value
+		Report.Code.Value = Trim(mskCode.Text)
+		Report.Label.Value = Trim(mskLabel.Text)
+		Report.RType = RType
 		
 		Me.Cursor = System.Windows.Forms.Cursors.Default
 		Me.Close()

@@ -9,8 +9,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports GUI.GReportViewer.DestinationEnum
 Imports System.Drawing
 Imports GUI.GDeclaration
-Imports GUI
-Imports GBasic
 
 ''' <summary>
 ''' MDI child form that edits and runs a miles-history report model. Criteria rows live in X, a

@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports C1.Win.C1TrueDBGrid
-Imports GBasic
 Friend Class mdiPaymentHisto
     Inherits System.Windows.Forms.Form
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

@@ -14,10 +14,10 @@ Namespace GData
             End Get
         End Property
 
-        ''' <summary>The layout of the new cash desk is not used by this program.</summary>
+        ''' <summary>The layout of the new cash desk: [Parameters] NewCashDesk=1 in LocalINI\G7.ini.</summary>
         Public ReadOnly Property IsNewCashDesk As Boolean
             Get
-                Return False
+                Return GBGlobal.GB.G7Setting("Parameters", "NewCashDesk") = "1"
             End Get
         End Property
 
@@ -52,8 +52,4 @@ Namespace GData
             EDGeskiReportGroup = 1
         End Enum
     End Module
-
-    ''' <summary>Named only by an Imports of frmCodeCli; nothing in it is used.</summary>
-    Public NotInheritable Class [Global]
-    End Class
 End Namespace

@@ -63,15 +63,3 @@ Namespace GGCardSystem
         End Enum
     End Class
 End Namespace
-
-Namespace GCardSystem
-    ''' <summary>Named only by an Imports of frmConfig; nothing in it is used.</summary>
-    Public NotInheritable Class GCardSystemNames
-    End Class
-End Namespace
-
-Namespace GUIGGCardSystem
-    ''' <summary>Named only by an Imports of frmConfig; nothing in it is used.</summary>
-    Public NotInheritable Class GUIGGCardSystemNames
-    End Class
-End Namespace

@@ -4,7 +4,7 @@ Option Explicit On
 Namespace GUI
 
     ''' <summary>A two-dimensional array (rows by columns) that a grid can show: grid row = array row,
-    ''' grid column = array column. A cell never set holds DBNull.</summary>
+    ''' grid column = array column. A cell never set, or set to Nothing (emptied), holds DBNull.</summary>
     Public Class GXArray
         Implements C1.Win.C1TrueDBGrid.IGridData
 
@@ -47,7 +47,7 @@ Namespace GUI
                 Return mRows(row - mRow0)(col - mCol0)
             End Get
             Set(ByVal value As Object)
-                mRows(row - mRow0)(col - mCol0) = value
+                mRows(row - mRow0)(col - mCol0) = If(value, DBNull.Value)
             End Set
         End Property
 

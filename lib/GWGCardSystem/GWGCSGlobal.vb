@@ -19,9 +19,3 @@ Namespace GWGCardSystem
         Inherits GData.GConnectedLib
     End Class
 End Namespace
-
-Namespace GUIGWGCardSystem
-    ''' <summary>Named only by an Imports of frmConfig; nothing in it is used.</summary>
-    Public NotInheritable Class GUIGWGCardSystemNames
-    End Class
-End Namespace

@@ -13,10 +13,4 @@ Namespace Skidata.Internationalization
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
     End Class
-
-    Namespace My.Resources
-        ''' <summary>The settings form imports this namespace but uses none of its names.</summary>
-        Public NotInheritable Class ResourceNames
-        End Class
-    End Namespace
 End Namespace

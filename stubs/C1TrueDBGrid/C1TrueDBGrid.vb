@@ -320,6 +320,20 @@ Namespace C1.Win.C1TrueDBGrid
             EndColUpdate(col)
         End Sub
 
+        ''' <summary>Delete or Backspace empties a cell edited through value items (the drop-down has
+        ''' no empty entry), through the same update as a pick.</summary>
+        Private Sub View_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles View.KeyDown, mDrop.KeyDown
+            If (e.KeyCode <> Keys.Delete AndAlso e.KeyCode <> Keys.Back) OrElse View.CurrentCell Is Nothing Then Return
+            Dim col As Integer = View.CurrentCell.ColumnIndex
+            If Columns(col).ValueItems.Values.Count = 0 OrElse View.CurrentCell.ReadOnly Then Return
+            e.Handled = True
+            If mDropCol < 0 Then mOldValue = View(col, mPos).Value
+            mDropCol = -1
+            mDrop.Visible = False
+            View(col, mPos).Value = Nothing
+            EndColUpdate(col)
+        End Sub
+
         ''' <summary>After a cell of the current row was edited: BeforeColUpdate, then AfterColUpdate
         ''' unless cancelled (the old value then comes back).</summary>
         Private Sub EndColUpdate(ByVal col As Integer)

@@ -22,7 +22,8 @@ Public Class CtryAdapterTests
     End Sub
 
     ''' <summary>Picks for AT and CH, OK: every row with a value is linked (DE by the same-code
-    ''' default), NL stays unlinked, GFlexTranslater finds the pick, and the window shows it again.</summary>
+    ''' default), NL stays unlinked, GFlexTranslater finds the pick, and the window shows it again;
+    ''' Delete on AT's cell, OK: its link is gone, and the window shows it empty.</summary>
     <Fact>
     Public Sub SaveLinksTheDTACountriesToTheListItems()
         SignIn("1", "ADMIN", "admin")
@@ -46,6 +47,15 @@ Public Class CtryAdapterTests
         frm.Show()
         Pump()
         Assert.Equal("FR (France)", frm.tdbCtry.Columns(1).CellText(0))
+        Dim view = frm.tdbCtry.Controls.OfType(Of DataGridView)().First()
+        view.CurrentCell = view(1, 0)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(view, {New KeyEventArgs(Keys.Delete)})
+        Assert.Single(Answering(DialogResult.OK, Sub() frm.cmdOK.PerformClick()))
+        Assert.Null(Scalar("SELECT FCode AS v FROM DTA2FlexTranslation WHERE DListType='COUNT' AND DCode='AT'"))
+        frm = New GUIGClient.frmCtryAdapter
+        frm.Show()
+        Pump()
+        Assert.Equal("", frm.tdbCtry.Columns(1).CellText(0))
         Assert.Empty(Answering(DialogResult.Yes, Sub() frm.Close()))
     End Sub
 

@@ -118,7 +118,7 @@ Public Class HistoTests
                       w.List.Bookmark = 0
                       Answering(DialogResult.Yes, Sub() w.cmdDelete.PerformClick())
                       Answering(DialogResult.OK, Sub() w.cmdEdit.PerformClick(), Criterion(39, True, "B2", "Edited"))
-                      Assert.Equal({"First name|Equal|B2|Edited"}, Rows(w.List, 4))
+                      Assert.Equal({"Name|Equal|B2|Edited"}, Rows(w.List, 4))
                       w.cmdSave.PerformClick()
                       Assert.Equal(102L, Count(0, "HT0"))
                       Answering(DialogResult.OK, Sub() w.cmdCopy.PerformClick(), NewModel("HT0COPY"))
@@ -164,12 +164,14 @@ Public Class HistoTests
         RoundTrip(5, Function() New mdiMilesHisto, Function() New frmMilesHistoList, 91, 99, "94")
     End Sub
 
-    ''' <summary>frmNewModel refuses a code that exists (message, dialog stays open) and takes a free one.</summary>
+    ''' <summary>frmNewModel refuses a code that exists (message, dialog stays open, the caller's model
+    ''' left as it was) and takes a free one.</summary>
     <Fact>
     Public Sub NewModelRefusesAnExistingCode()
         SignIn()
         Exec("INSERT INTO Report (CompanyCode, RType, Code, Label, Detail, ""Check"", CumulType, CumulType2, CumulType3, CalendarCode) VALUES ('1', 0, 'HTDUP', 'Taken', false, false, 0, 0, 0, '') ON CONFLICT DO NOTHING")
         Dim report As New GUIReport
+        report.Code.Value = "HTMINE"
         Dim f As New frmNewModel With {.Report = report, .RType = GDeclaration.EReportType.ERTSaleHisto}
         f.Show()
         Pump()
@@ -177,6 +179,8 @@ Public Class HistoTests
         f.mskLabel.Text = "Other"
         Assert.Single(Answering(DialogResult.OK, Sub() f.cmdOK.PerformClick()))
         Assert.False(f.IsDisposed)
+        Assert.Equal("HTMINE", report.Code.Value)
+        Assert.Equal("", report.Label.Value)
         f.mskCode.Text = "HTFREE"
         f.cmdOK.PerformClick()
         Assert.True(f.IsDisposed)
