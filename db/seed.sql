@@ -220,3 +220,17 @@ INSERT INTO CalendarPeriod (CompanyCode, Calendar_Code, StartDate, EndDate) VALU
   ('1', 'SEAS', '2024-01-01', '2024-06-30'),
   ('2', 'OTH', '2024-03-01', '2024-03-31')
 ON CONFLICT DO NOTHING;
+
+-- The contact of the README's example (examples/PersonToClient), with its address; its DTA
+-- country is linked to company 1's country list.
+INSERT INTO Contact (ContactID, CompanyCode, LastName, FirstName, Gender, EMail) VALUES
+  ('CT-0001', '1', 'Lefebvre', 'Claire', 0, 'claire.lefebvre@example.com')
+ON CONFLICT DO NOTHING;
+
+INSERT INTO Address (ContactID, FirstAddress, City, PostalCode, Country)
+  SELECT 'CT-0001', '12 rue des Lilas', 'Grenoble', '38000', 'FR'
+  WHERE NOT EXISTS (SELECT 1 FROM Address WHERE ContactID = 'CT-0001');
+
+INSERT INTO DTA2FlexTranslation (DListType, DCode, FCompanyCode, FListCode, FCode) VALUES
+  ('COUNT', 'FR', '1', 'COUNTRY', 'FR')
+ON CONFLICT DO NOTHING;

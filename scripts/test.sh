@@ -6,8 +6,8 @@ cd "$(dirname "$0")/.."
 # The tests run on their own database, made anew each time.
 bash scripts/setup.sh gclient_test fresh || exit 1
 # MONO_MWF_SCALING: the windows keep their designed size (Mono's scaling to the designers'
-# font, missing here, stretches the tab pages' panels and hides their buttons).
-export MONO_IOMAP=all MONO_MWF_SCALING=disable
+# font stretches the tab pages' panels and hides their buttons).
+export MONO_MWF_SCALING=disable
 dotnet build GUIGClient.sln -nologo -v q 2>&1 | grep -E " error |Build succeeded" | sort -u
 [ "${PIPESTATUS[0]}" -eq 0 ] || { echo "0 passed, 1 failed"; exit 1; }
 sed -i 's/Database=gclient$/Database=gclient_test/' tests/GUIGClient.Tests/bin/Debug/net48/LocalINI/G7.ini

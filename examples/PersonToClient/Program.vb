@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ''' <summary>Turns the contact whose id is given on the command line into a client, on the shipped
-''' settings (LocalINI\G7.ini), and prints the client code and the result.</summary>
+''' settings (LocalINI\G7.ini), and prints the client code, its country and the result.</summary>
 Module Program
     Function Main(ByVal args() As String) As Integer
         Dim Contact As New GDta.GB2CContact
@@ -19,6 +19,7 @@ Module Program
         GGCLient.GGCGlobal.GGC.CConfig.Find(Contact.CompanyCode)
         Dim Result As Boolean = GdtaSale.GPersonToClient.person2Client(Contact, Cli, New GBasic.GBDate(Date.Today))
         Console.WriteLine("Client code: " & Cli.Code.Value)
+        Console.WriteLine("Country: " & Cli.Country_ListCode.Value)
         Console.WriteLine("Result: " & Result)
         Return If(Result, 0, 1)
     End Function

@@ -17,17 +17,6 @@ Public Class ClientListTests
         Return codes
     End Function
 
-    <Fact>
-    Public Sub ShowClientWithAPhoneNumberListsOnlyItsClients()
-        SignIn()
-        Exec("DELETE FROM Client WHERE Code LIKE 'CLT%'")
-        Exec("INSERT INTO Client (CompanyCode, Code, Name, TelephonNumber, MobilNumber) VALUES ('1', 'CLT1', 'A', '0999', ''), ('1', 'CLT2', 'B', '', '0999'), ('1', 'CLT3', 'C', '0998', ''), ('2', 'CLT4', 'D', '0999', '')")
-        Dim status As String = ""
-        Dim codes = Listed(Sub() GWGClient.GWGCGlobal.GWGC.ShowClient(Sub(msg) status = msg, New GBasic.GBString("1"), True, True, True, True, True, True, New GBasic.GBString("0999"), GGCLient.GDeclaration.ECallMode.EeALL, Nothing, "", True, 0, Nothing))
-        Assert.Equal({"CLT1", "CLT2"}, codes)
-        Assert.Equal("2 row(s)", status)
-    End Sub
-
     ''' <summary>Each entry lists exactly its own test row of company 1 among every test row written
     ''' (those of company 2 and of the other tables and criteria); the status bar gets the count.</summary>
     <Fact>

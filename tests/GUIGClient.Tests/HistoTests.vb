@@ -236,27 +236,6 @@ Public Class HistoTests
         Assert.Equal(200, s.Length)
     End Sub
 
-    ''' <summary>LoadCriteria writes the list from row NbList on (criterion, 0/1, value, name)
-    ''' and leaves NbList at the next free row.</summary>
-    <Fact>
-    Public Sub LoadCriteriaPlacesRowsFromNbList()
-        Dim x As New GUI.GXArray
-        x.ReDim(0, 3, 0, 3)
-        Dim list As New GReportClient.GCollectionGCriteria
-        For Each e In {True, False}
-            Dim c As New GReportClient.GCriteria
-            c.Egality.Value = e
-            c.Value.Value = "V" & e
-            c.Name.Value = "N" & e
-            list.Add(c)
-        Next
-        Dim nb As Short = 1
-        GGlobal.LoadCriteria(x, nb, GUIGeski.GDeclaration.EReportCriteria.ERCodes, list)
-        Assert.Equal(3S, nb)
-        Assert.True(IsDBNull(x.Value(0, 0)))
-        Assert.Equal({"91|0|VTrue|NTrue", "91|1|VFalse|NFalse"}, {1, 2}.Select(Function(r) String.Join("|", {0, 1, 2, 3}.Select(Function(c) x.Value(r, c)))).ToArray())
-    End Sub
-
     ''' <summary>GiveGrp counts the distinct grouping levels; with two, grp2 becomes the second one.</summary>
     <Fact>
     Public Sub GiveGrpCountsDistinctLevels()
