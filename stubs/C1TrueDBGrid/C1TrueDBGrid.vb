@@ -327,7 +327,11 @@ Namespace C1.Win.C1TrueDBGrid
             Dim col As Integer = View.CurrentCell.ColumnIndex
             If Columns(col).ValueItems.Values.Count = 0 OrElse View.CurrentCell.ReadOnly Then Return
             e.Handled = True
-            If mDropCol < 0 Then mOldValue = View(col, mPos).Value
+            If mDropCol >= 0 Then
+                mDrop.DroppedDown = False
+            Else
+                mOldValue = View(col, mPos).Value
+            End If
             mDropCol = -1
             mDrop.Visible = False
             View(col, mPos).Value = Nothing
