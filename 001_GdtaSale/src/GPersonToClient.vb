@@ -218,8 +218,9 @@ Public Class GPersonToClient
             If (Contact.Photo.Length > 0) Then
                 Try
                     Dim StrImgFile As String = GGlobal.GGC.PathPhoto & IO.Path.DirectorySeparatorChar & Cli.Code.Value & ".jpg"
-                    Dim Img As System.Drawing.Bitmap = GBasicCS.Tool.BitmapFromByteArray(Contact.Photo)
-                    Img.Save(StrImgFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    Using Img As System.Drawing.Bitmap = GBasicCS.Tool.BitmapFromByteArray(Contact.Photo)
+                        Img.Save(StrImgFile, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    End Using
                 Catch ex As Exception
                     GGlobal.trace.Print(GBasicCS.TraceLevel.Error, ex.ToString)
                 End Try

@@ -116,6 +116,7 @@ Partial Public Class frmCtryAdapter
             UpgradeSupport.GDataGDGlobal_definst.GD.Error.Info = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELErrNoConfig)
             GUI.GErrorMessage.Display((UpgradeSupport.GDataGDGlobal_definst.GD.Error), True)
             Me.Close()
+            Exit Sub
 
         End If
 

@@ -44,7 +44,7 @@ Friend Class GGUIGClient
         Dim vReportName As Short
         RetValue = True
         RetValue = UpgradeSupport.GGPLApplication_definst.Init
-        RetValue = UpgradeSupport.GUIGUIGlobal_definst.GU.Init
+        RetValue = UpgradeSupport.GUIGUIGlobal_definst.GU.Init And RetValue
         UpgradeSupport.GUIGUIGlobal_definst.GU.ShowSplash(GPLApplication.ApplicationEnum.GUIGClient)
         If RetValue Then RetValue = UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.Init
         If RetValue Then RetValue = UpgradeSupport.GDataGDGlobal_definst.GD.Init

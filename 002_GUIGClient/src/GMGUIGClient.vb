@@ -207,7 +207,7 @@ Friend Class GMGUIGClient
                 Report.CumulType = CType(MMDBResultSet.rdoColumns("CumulType").Value, Byte)
                 Report.CumulType2 = CType(MMDBResultSet.rdoColumns("CumulType2").Value, Byte)
                 Report.CumulType3 = CType(MMDBResultSet.rdoColumns("CumulType3").Value, Byte)
-                Report.CalendarCode.SQLToVB(MMDBResultSet.rdoColumns("CalendarCode"))
+                Report.CalendarCode.SQLToVB(MMDBResultSet.rdoColumns("CalendarCode").Value)
             End If
         End If
         If Not MMDBResultSet Is Nothing Then MMDBResultSet.Close()

@@ -378,6 +378,7 @@ Partial Friend Class frmClient
         Dim frm As mdiOrderHisto = IsOpenOrderHisto("")
         Cursor = System.Windows.Forms.Cursors.WaitCursor
         If Not frm Is Nothing Then
+            Cursor = System.Windows.Forms.Cursors.Default
             frm.WindowState = System.Windows.Forms.FormWindowState.Normal
             frm.Focus()
         Else
@@ -701,8 +702,8 @@ Private Function CountModels(ByRef ReportType As GDeclaration.EReportType, ByRef
     ' The enum is concatenated as its number; a type value of 3 gives " AND RType=3".
     SqlString = SqlString & " AND RType=" & ReportType
     CountModels = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.ExecuteQueryWithResult(SqlString, Rs, nbr)
-    nbr = Rs.rdoColumns("nbr").Value
     If Rs IsNot Nothing Then
+        nbr = Rs.rdoColumns("nbr").Value
         Rs.Close()
     End If
 End Function

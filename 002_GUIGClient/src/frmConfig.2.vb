@@ -110,8 +110,9 @@ Partial Friend Class frmConfig
 				End If
 			End If
 			ListMoreInfo.Refresh()
-			If MoreInfos.Count <> 0 Then 
-				' Collection indexes start at 1, while grid rows start at 0.
+			If MoreInfos.Count > nLigne Then 
+				' Collection indexes start at 1, while grid rows start at 0. Rows added in the
+				' dialog come after the loaded ones and have no entry.
 				MoreInfos.Remove(nLigne + 1)
 			End If
 			lstMoreInfo.Items.Add(Code)
@@ -188,6 +189,8 @@ L0:
 				Dim KC As GGCLient.GMoreInfoAutorised
 				Ok = GGCLientGGCGlobal_definst.GGC.DeleteAllMoreInfoAutorised(UI.Company.Code, True)
 				For j = 0 To NbrMI - 1
+					' The first failure, the delete's included, ends the loop and is reported.
+					If Not Ok Then Exit For
 					' Column 0 is split at its first space: the part before becomes the code and
 					' the trimmed rest the label, e.g. "C1 Loyalty" gives code "C1" and label
 					' "Loyalty". With no space InStr returns 0 and Left is given -1, which raises
@@ -211,6 +214,7 @@ L0:
 				' Only non-admin cashiers get the logo as the client form background. An image
 				' that cannot be loaded clears the background rather than failing the save.
 				If Not UI.Cashier.IsAdmin Then
+					If frmClient.DefInstance.BackgroundImage IsNot Nothing Then frmClient.DefInstance.BackgroundImage.Dispose()
 					If UI.PictureName <> "" Then
 						Try
 							frmClient.DefInstance.BackgroundImage = System.Drawing.Image.FromFile(UI.PictureName)
@@ -331,7 +335,7 @@ L0:
 		
 		GetMandatoryFields()
 
-		GGCLientGGCGlobal_definst.GGC.CConfig.QuoteValidityNumberOfRU = CInt(mskQuoteValidity.Text)
+		GGCLientGGCGlobal_definst.GGC.CConfig.QuoteValidityNumberOfRU = CInt(Val(mskQuoteValidity.Text))
 		If Not String.IsNullOrEmpty(GEComboDuration.BoundText) Then
 			GGCLientGGCGlobal_definst.GGC.CConfig.QuoteValidityRefUnit = CType(CInt(GEComboDuration.BoundText), GData.GDeclaration.ERefUnit)
 		End If

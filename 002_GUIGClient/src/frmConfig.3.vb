@@ -449,10 +449,9 @@ Partial Friend Class frmConfig
 		grpDetail.Enabled = bValue
 		grpProduction.Enabled = bValue
 		If Not bValue Then
-			' Choosing no invoice clears both titles in the shared configuration right away, not
-			' only on this form. The title text boxes keep their text.
-			GGCLientGGCGlobal_definst.GGC.CConfig.OrderInvoiceTitle.Value = String.Empty
-			GGCLientGGCGlobal_definst.GGC.CConfig.QuoteInvoiceTitle.Value = String.Empty
+			' Choosing no invoice clears both titles on this form; OK saves them so.
+			txtOrderInvoiceTitle.Text = String.Empty
+			txtQuoteInvoiceTitle.Text = String.Empty
 		End If
 		
 		Modify = True

@@ -116,11 +116,12 @@ Private Sub TextlstMoreInfo(ByRef Code As String, ByRef Label As String)
 	CodeLabel = VB6.GetItemString(lstMoreInfo, lstMoreInfo.SelectedIndex)
 	' With an empty item text, Code and Label are left as the caller passed them.
 	If CodeLabel <> "" Then
-        n = VB.InStr(CodeLabel, " ")
-		Code = VB.Left(CodeLabel, n - 1)
-		Label = VB.Mid(CodeLabel, n + 1)
-		' After a split at the first space, the padding stays on the label, so "AB    Label"
-		' yields Code "AB" and a trimmed Label "Label".
+        ' Formatlst pads or cuts the code to six characters, so the label starts at the seventh.
+        n = 7
+		Code = Trim(VB.Left(CodeLabel, n - 1))
+		Label = VB.Mid(CodeLabel, n)
+		' The label is trimmed too, so "AB    Label" yields Code "AB" and Label "Label", and
+		' "ABCDEFLabel" yields Code "ABCDEF" and Label "Label".
 		Label = Trim(Label)
 	End If
 End Sub

@@ -156,6 +156,7 @@ Me.Cursor = System.Windows.Forms.Cursors.Default
 Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
 Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
 Me.Location = New System.Drawing.Point(3, 22)
+Me.KeyPreview = True
 Me.MaximizeBox = False
 Me.MinimizeBox = False
 Me.MinimumSize = New System.Drawing.Size(502, 327)

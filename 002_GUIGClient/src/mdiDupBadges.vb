@@ -198,10 +198,10 @@ Friend Class mdiDupBadges
 			GGlobal.UI.EndDate.Value = GEndDate.Value
 			
 			frmClient.DefInstance.MyStatusBar.State(1, "")
-			
-			' Enlever le sablier
-			Me.Cursor = System.Windows.Forms.Cursors.Default
 		End If
+		
+		' Enlever le sablier
+		Me.Cursor = System.Windows.Forms.Cursors.Default
 		
 	End Sub
 	

@@ -320,8 +320,8 @@ CmdDelete_Click_Error:
                 GErrorMessage.Display(GReportClientGRCGlobal_definst.GRC.Error)
             End If
             frmClient.DefInstance.MyStatusBar.State(GStatusBar.PaneEnum.EPState, "")
-            Me.Cursor = System.Windows.Forms.Cursors.Default
         End If
+        Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 	
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
@@ -498,12 +498,12 @@ CmdDelete_Click_Error:
         '----------------------------------------
         'Remise à jour des dates de l'application
         '----------------------------------------
-        UI.StartDate.Value = CDate(mskDateDeb.Text)
-        UI.EndDate.Value = CDate(mskDateEnd.Text)
+        If IsDate(mskDateDeb.Text) Then UI.StartDate.Value = CDate(mskDateDeb.Text)
+        If IsDate(mskDateEnd.Text) Then UI.EndDate.Value = CDate(mskDateEnd.Text)
 
-        ' Create is cleared whatever the outcome, so the next Save goes through Update on the same
-        ' Report.
-        Create = False
+        ' Create is cleared once the model is stored, so the next Save goes through Update on the
+        ' same Report.
+        If Ok_Renamed Then Create = False
         frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 	
@@ -786,7 +786,7 @@ CmdDelete_Click_Error:
 
     Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles List.DoubleClick
         'Edit Line
-        cmdEdit_Click(Me, EventArgs.Empty)
+        If cmdEdit.Enabled Then cmdEdit_Click(Me, EventArgs.Empty)
     End Sub
 
     Private Sub mskDateDeb_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mskDateDeb.Change

@@ -305,14 +305,14 @@ L0:
                 UI.EndDate.Value = DateFin.Value
             End If
 
-            ' The status bar and cursor are reset whether or not Make succeeded. The error is
-            ' shown only on failure.
+            ' The status bar is reset whether or not Make succeeded, and the cursor on every
+            ' path. The error is shown only on failure.
             frmClient.DefInstance.MyStatusBar.State(1, "")
-			Me.Cursor = System.Windows.Forms.Cursors.Default
             If Not bOk Then
                 GUI.GErrorMessage.Display(GBasicGBGlobal_definst.GB.Error, True, "", "", Nothing)
             End If
 		End If
+		Me.Cursor = System.Windows.Forms.Cursors.Default
 	End Sub
 	
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
@@ -530,13 +530,14 @@ L0:
 		
 		GGCLientGGCGlobal_definst.GGC.EndTransaction(Ok)
 		
-		' Each save also makes the typed dates the session defaults for the next screen.
-		UI.StartDate.Value = CDate(mskDateDeb.Text)
-		UI.EndDate.Value = CDate(mskDateEnd.Text)
+		' Each save also makes the typed dates, when they are dates, the session defaults for the
+		' next screen.
+		If IsDate(mskDateDeb.Text) Then UI.StartDate.Value = CDate(mskDateDeb.Text)
+		If IsDate(mskDateEnd.Text) Then UI.EndDate.Value = CDate(mskDateEnd.Text)
 
-        ' After the first save the form edits the stored model, so later saves call Update, not
-        ' AddNew.
-        Create = False
+        ' After the first successful save the form edits the stored model, so later saves call
+        ' Update, not AddNew.
+        If Ok Then Create = False
 		frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.Default
 		
 	End Sub
@@ -831,7 +832,7 @@ L0:
 	''' A double-click does the same as the edit button, on the current bookmark row.
 	''' </summary>
 	Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles List.DoubleClick
-		cmdEdit_Click(Me, System.EventArgs.Empty)
+		If cmdEdit.Enabled Then cmdEdit_Click(Me, System.EventArgs.Empty)
 	End Sub
     Private Sub mskDateDeb_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mskDateDeb.Change
         UpdateContext()

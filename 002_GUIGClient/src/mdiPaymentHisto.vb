@@ -413,7 +413,7 @@ EndProcedure:
 
 
     Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles List.DoubleClick
-        Me.cmdEdit_Click(Me, System.EventArgs.Empty)
+        If cmdEdit.Enabled Then Me.cmdEdit_Click(Me, System.EventArgs.Empty)
     End Sub
 
     ''''''''''''''''''''''''''''''''''''''''''
@@ -771,13 +771,13 @@ EndFor:
         End If
 
 
-        ' Create is cleared whatever retour is, so the next save updates this report instead of
-        ' adding a new one.
-        Create = False
+        ' Create is cleared once the report is stored, so the next save updates this report
+        ' instead of adding a new one.
+        If retour Then Create = False
         UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction(retour)
 
-        GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
-        GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
+        If IsDate(mskDateDeb.Text) Then GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
+        If IsDate(mskDateEnd.Text) Then GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
 
 
         MyBase.Text = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.ETitle)

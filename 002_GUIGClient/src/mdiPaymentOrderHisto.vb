@@ -630,8 +630,8 @@ err_del:
 
 #Region "Chargement list"
     Private Sub List_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles List.DoubleClick
-        ' A double-click edits the row selected through List.Bookmark.
-        cmdEdit_Click(Me, EventArgs.Empty)
+        ' A double-click edits the row selected through List.Bookmark, as Edit does when enabled.
+        If cmdEdit.Enabled Then cmdEdit_Click(Me, EventArgs.Empty)
     End Sub
 #End Region
 
@@ -954,15 +954,15 @@ err_del:
         End If
 
         'plus en mode create
-        Create = False
+        If bresult Then Create = False
 
         ' The combined outcome of all the steps is passed to EndTransaction. Once bresult turns
         ' False, every later write step is skipped.
         UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction((bresult))
 
         'maj de la periode en cours
-        GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
-        GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
+        If IsDate(mskDateDeb.Text) Then GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
+        If IsDate(mskDateEnd.Text) Then GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
         ' The title is rebuilt from the base message before the code is appended, so repeated
         ' saves do not stack the suffix.
         Text = GGlobal.MMessage.FindMessage(16, 0)

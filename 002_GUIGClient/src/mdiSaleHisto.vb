@@ -299,8 +299,8 @@ LINE0:
             End If
             ' Runs whether or not Make succeeded.
             frmClient.DefInstance.MyStatusBar.State(GPLApplication.EStatus.ESWaiting, "")
-            Cursor = System.Windows.Forms.Cursors.Default
         End If
+        Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
     Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
@@ -443,11 +443,11 @@ LINE0:
         ' EndTransaction receives the final Value. Any failed step sets Value to False, and every
         ' later block is skipped, so the whole save is reported to it once.
         GGCLientGGCGlobal_definst.GGC.EndTransaction(Value)
-        GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
-        GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
+        If IsDate(mskDateDeb.Text) Then GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
+        If IsDate(mskDateEnd.Text) Then GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
         ' Once saved, the form works on a stored model, so later saves go through Update instead
         ' of AddNew.
-        Create = False
+        If Value Then Create = False
         frmClient.DefInstance.Cursor = Cursors.Default
     End Sub
 
@@ -709,7 +709,7 @@ LINE0:
     Private Sub List_DoubleClick(ByVal sender As Object, _
             ByVal e As EventArgs) Handles List.DoubleClick
 
-        cmdEdit_Click(Me, EventArgs.Empty)
+        If cmdEdit.Enabled Then cmdEdit_Click(Me, EventArgs.Empty)
     End Sub
 
     Private Sub mskDateDeb_Change(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mskDateDeb.Change

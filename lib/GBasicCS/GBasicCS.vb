@@ -25,8 +25,8 @@ Namespace GBasicCS
 
     Public Class Tool
         Public Shared Function BitmapFromByteArray(ByVal bytes As Byte()) As Bitmap
-            Using ms As New IO.MemoryStream(bytes)
-                Return New Bitmap(New Bitmap(ms))
+            Using ms As New IO.MemoryStream(bytes), decoded As New Bitmap(ms)
+                Return New Bitmap(decoded)
             End Using
         End Function
     End Class

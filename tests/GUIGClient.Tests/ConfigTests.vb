@@ -12,7 +12,7 @@ Public Class ConfigTests
         Exec("INSERT INTO Company (Code, Name) VALUES ('57', 'Config tests') ON CONFLICT DO NOTHING")
         Exec("INSERT INTO Cashier (CompanyCode, Code, Password, IsAdmin) VALUES ('57', 'CFG', 'cfg', true) ON CONFLICT DO NOTHING")
         Exec("INSERT INTO CardSystem (CompanyCode, Code, Label) VALUES ('57', 7, 'CF card') ON CONFLICT DO NOTHING")
-        Exec("INSERT INTO MoreInfo (CompanyCode, Code, Label, InfoSys) VALUES ('57', 'CFA', 'Config A', false), ('57', 'CFB', 'Config B', false) ON CONFLICT DO NOTHING")
+        Exec("INSERT INTO MoreInfo (CompanyCode, Code, Label, InfoSys) VALUES ('57', 'CFAAAA', 'Config A', false), ('57', 'CFB', 'Config B', false) ON CONFLICT DO NOTHING")
         Exec("DELETE FROM ClientConfig WHERE CompanyCode='57'")
         Exec("DELETE FROM MoreInfoAutorised WHERE CompanyCode='57'")
         SignIn("57", "CFG", "cfg")
@@ -33,8 +33,8 @@ Public Class ConfigTests
         Return c
     End Function
 
-    ''' <summary>Cancel after a change asks and saves nothing; OK saves the changes of three tabs,
-    ''' which the window shows again when reopened.</summary>
+    ''' <summary>Cancel after a change asks and saves nothing; OK saves the changes of three tabs
+    ''' (an empty quote validity as 0), which the window shows again when reopened.</summary>
     <Fact>
     Public Sub OkSavesTheTabsAndCancelAsksAndDiscards()
         SignInTestCompany()
@@ -51,6 +51,7 @@ Public Class ConfigTests
         frm.chkMF_Town.Checked = True
         frm.GEcboOrderInvoice.BoundText = "1"
         frm.txtOrderInvoiceTitle.Text = "CF note"
+        frm.mskQuoteValidity.Text = ""
         frm.cmdOK.PerformClick()
         Pump()
         Assert.True(frm.IsDisposed)
@@ -60,6 +61,7 @@ Public Class ConfigTests
         Assert.True(c.MandatoryFields.Town)
         Assert.Equal(EOrderInvoice.Invoice, c.OrderInvoice)
         Assert.Equal("CF note", c.OrderInvoiceTitle.Value)
+        Assert.Equal(0, c.QuoteValidityNumberOfRU)
 
         frm = OpenConfig()
         Assert.Equal("CF card", frm.cboCardSystem.Text)
@@ -107,14 +109,15 @@ Public Class ConfigTests
     End Sub
 
     ''' <summary>The more-info tab: the authorised rows in the grid, the others in the list; Add asks
-    ''' frmInfoClient for the client field and shows the row, Delete removes one; OK saves the grid.</summary>
+    ''' frmInfoClient for the client field and shows the row (a six-character code stays whole),
+    ''' Delete removes one; OK saves the grid.</summary>
     <Fact>
     Public Sub MoreInfoAddAndDelete()
         SignInTestCompany()
         Exec("INSERT INTO MoreInfoAutorised (CompanyCode, Code, Label, InfoClient) VALUES ('57', 'CFB', 'Config B', 7)")
         Dim frm = OpenConfig()
         Assert.Equal("CFB Config B", frm.ListMoreInfo.Columns(0).CellText(0))
-        Assert.Equal({"CFA   Config A"}, frm.lstMoreInfo.Items.Cast(Of String)())
+        Assert.Equal({"CFAAAAConfig A"}, frm.lstMoreInfo.Items.Cast(Of String)())
 
         frm.SSTab1.SelectedTab = frm._SSTab1_TabPage4
         frm.lstMoreInfo.SelectedIndex = 0
@@ -136,6 +139,6 @@ Public Class ConfigTests
         Assert.Equal(1, frm.ListMoreInfo.VisibleRows)
         Assert.Equal("CFB Config B", frm.lstMoreInfo.Items(0))
         frm.cmdOK.PerformClick()
-        Assert.Equal("CFA Config A 6", Scalar("SELECT string_agg(Code || ' ' || Label || ' ' || InfoClient, ',') AS v FROM MoreInfoAutorised WHERE CompanyCode='57'"))
+        Assert.Equal("CFAAAA Config A 6", Scalar("SELECT string_agg(Code || ' ' || Label || ' ' || InfoClient, ',') AS v FROM MoreInfoAutorised WHERE CompanyCode='57'"))
     End Sub
 End Class

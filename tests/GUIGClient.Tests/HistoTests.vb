@@ -77,6 +77,8 @@ Public Class HistoTests
         w.Show()
         Pump()
         w.SSTab1.SelectedIndex = 1
+        ' A double-click on the empty grid does nothing, as the disabled Edit.
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Grid(w, "List"), {EventArgs.Empty})
         Answering(DialogResult.OK, Sub() w.cmdNew.PerformClick(), Criterion(crit1, True, "A1,A2", "First"))
         Answering(DialogResult.OK, Sub() w.cmdNew.PerformClick(), Criterion(crit2, False, "B1", ""))
         w.GcmbCalendar.BoundText = "STD"
@@ -147,10 +149,22 @@ Public Class HistoTests
                   End Sub)
     End Sub
 
-    ''' <summary>Orders: a model saved for no company (empty choice) opens again.</summary>
+    ''' <summary>Orders: a model saved for no company (empty choice) opens again. A save that fails
+    ''' (a value too long for its column), with a start date half typed, stores nothing and
+    ''' leaves the window on a new model.</summary>
     <Fact>
     Public Sub OrderJournalModels()
         RoundTrip(2, Function() New mdiOrderHisto, Function() New frmOrderHistoList, 61, 66, "65", "")
+        Dim w As New mdiOrderHisto With {.Create = True}
+        w.Show()
+        Pump()
+        w.SSTab1.SelectedIndex = 1
+        Answering(DialogResult.OK, Sub() w.cmdNew.PerformClick(), Criterion(61, True, New String("z"c, 130), ""))
+        w.mskDateDeb.Text = "12/"
+        Answering(DialogResult.OK, Sub() w.cmdSave.PerformClick(), NewModel("HT2BAD"))
+        Assert.Equal(0L, Count(2, "HT2BAD"))
+        Assert.True(w.Create)
+        w.Close()
     End Sub
 
     <Fact>
@@ -189,7 +203,7 @@ Public Class HistoTests
     End Sub
 
     ''' <summary>AddLinkCriteria packs a comma list into pieces of at most 64 characters, one row
-    ''' each; a value longer than that is saved alone.</summary>
+    ''' each; a value longer than that is saved alone, and the list goes on after it.</summary>
     <Fact>
     Public Sub AddLinkCriteriaPacksPiecesOf64()
         SignIn()
@@ -205,9 +219,9 @@ Public Class HistoTests
         crit.Value.Value = a & "," & b & "," & c
         Assert.True(r.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, crit, , True))
         Dim x = New String("x"c, 70)
-        crit.Value.Value = x
+        crit.Value.Value = x & ",y"
         Assert.True(r.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, crit, , True))
-        Assert.Equal(a & "," & b & "|" & c & "|" & x, Scalar("SELECT string_agg(CValue, '|' ORDER BY InternalRef) AS v FROM ReportCriteria WHERE Report_Code='HTPACK'"))
+        Assert.Equal(a & "," & b & "|" & c & "|" & x & "|y", Scalar("SELECT string_agg(CValue, '|' ORDER BY InternalRef) AS v FROM ReportCriteria WHERE Report_Code='HTPACK'"))
         Assert.True(r.Delete(True))
     End Sub
 
