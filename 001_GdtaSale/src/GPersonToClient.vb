@@ -12,7 +12,7 @@ Public Class GPersonToClient
         Dim Find As Boolean = False
         Dim Address As New GDta.GAddress
         Dim NoRegion As Boolean = False
-        Dim NoRegion2 As Boolean = False
+        Dim ExternalRefRead As Boolean = False
         Cli = New GGCLient.GClient()
         Dim CAttrib As GDta.GContactAttribute
         If Not String.IsNullOrEmpty(Contact.ClientCode.Value) Then
@@ -20,15 +20,15 @@ Public Class GPersonToClient
             ' is: no fields are copied, nothing is saved and the contact is left untouched. If
             ' that client is missing, the stored code is reused and a new client is added under
             ' it.
-            If Not CType(Contact, GDta.GContact).UpdateNeeded.Value Then
-                Status = GGlobal.GGC.FindClient(CType(Contact, GDta.GContact).CompanyCode, Contact.ClientCode, Cli)
+            If Not Contact.UpdateNeeded.Value Then
+                Status = GGlobal.GGC.FindClient(Contact.CompanyCode, Contact.ClientCode, Cli)
                 If Status Then
                     Return True
                 End If
                 Find = False
                 Cli.Code.Value = Contact.ClientCode.Value
             Else
-                Find = GGlobal.GGC.FindClient(CType(Contact, GDta.GContact).CompanyCode, Contact.ClientCode, Cli)
+                Find = GGlobal.GGC.FindClient(Contact.CompanyCode, Contact.ClientCode, Cli)
                 Cli.Code.Value = Contact.ClientCode.Value
             End If
         Else
@@ -36,7 +36,7 @@ Public Class GPersonToClient
             CAttrib = New GDta.GContactAttribute
             ' The G7CRMCODE attribute takes priority over EXTERNALREF. EXTERNALREF is only looked
             ' up for the client match when G7CRMCODE is absent.
-            Status = CAttrib.Find(CType(Contact, GDta.GContact), New GBasic.GBString("G7CRMCODE"))
+            Status = CAttrib.Find(Contact, New GBasic.GBString("G7CRMCODE"))
             If Status Then
                 ' A valid flexible code has exactly 9 characters, the same length as a generated
                 ' code. Any other length logs a warning and falls back to a freshly generated
@@ -49,38 +49,38 @@ Public Class GPersonToClient
                     GGlobal.Error.Level = GBasic.GDeclaration.EErrorLevel.Warning
                     GGlobal.HistoryLog.Log(GGlobal.Error.message.Message, True, True)
                     GGlobal.trace.Print(GBasicCS.TraceLevel.Warning, GGlobal.Error.message.Message)
-                    GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2)), MaxCode)
+                    GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(Contact.ContactID.Value.Substring(0, 2)), MaxCode)
                     MaxCode = MaxCode + 1
                     ' Generated code: first two characters of ContactID plus the highest stored
                     ' number + 1, zero-padded to 7 digits. For example, "AB" with a highest of 41
                     ' gives "AB0000042". A ContactID shorter than 2 characters makes Substring
                     ' throw. A number above 9999999 is not truncated and gives a longer code.
-                    Cli.Code.Value = CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
+                    Cli.Code.Value = Contact.ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
                     Find = False
                 Else
-                    Find = (GGlobal.GGC.FindClient(CType(Contact, GDta.GContact).CompanyCode, CAttrib.StringValue, Cli))
+                    Find = GGlobal.GGC.FindClient(Contact.CompanyCode, CAttrib.StringValue, Cli)
                     Cli.Code.Value = CAttrib.StringValue.Value
                 End If
             Else
                 '---------------------------- External ref
-                Status = CAttrib.Find(CType(Contact, GDta.GContact), New GBasic.GBString("EXTERNALREF"))
+                Status = CAttrib.Find(Contact, New GBasic.GBString("EXTERNALREF"))
                 If Status Then
                     ' Marks that EXTERNALREF has already been read, so the later lookup of the
                     ' same attribute is skipped.
-                    NoRegion2 = True
-                    Find = GGlobal.GGC.FindClientFromRef(CType(Contact, GDta.GContact).CompanyCode, CAttrib.StringValue, Cli)
+                    ExternalRefRead = True
+                    Find = GGlobal.GGC.FindClientFromRef(Contact.CompanyCode, CAttrib.StringValue, Cli)
                     If Not Find Then
-                        GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2)), MaxCode)
+                        GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(Contact.ContactID.Value.Substring(0, 2)), MaxCode)
                         MaxCode = MaxCode + 1
-                        Cli.Code.Value = CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
+                        Cli.Code.Value = Contact.ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
                         ' The new client keeps the reference, so a later run finds it through
                         ' FindClientFromRef instead of creating another one.
                         Cli.CExternalRef.Value = CAttrib.StringValue.Value
                     End If
                 Else
-                    GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2)), MaxCode)
+                    GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(Contact.ContactID.Value.Substring(0, 2)), MaxCode)
                     MaxCode = MaxCode + 1
-                    Cli.Code.Value = CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
+                    Cli.Code.Value = Contact.ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
                     Find = False
                 End If
             End If
@@ -89,9 +89,9 @@ Public Class GPersonToClient
         ' The last names are compared ignoring case. A found client with a different last name is
         ' not overwritten: a new client is added under a fresh code instead.
         If (Find And (Cli.Name.Value.ToUpper <> Contact.LastName.Value.ToUpper)) Then
-            GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2)), MaxCode)
+            GGlobal.GGC.FindLastClientCodeInDB(New GBasic.GBString(Contact.ContactID.Value.Substring(0, 2)), MaxCode)
             MaxCode = MaxCode + 1
-            Newcode = CType(Contact, GDta.GContact).ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
+            Newcode = Contact.ContactID.Value.Substring(0, 2) & MaxCode.ToString("0000000")
             Find = False
             GGlobal.Error.Class = "Person2Client"
             GGlobal.Error.Method = System.Reflection.MethodBase.GetCurrentMethod().Name
@@ -109,45 +109,45 @@ Public Class GPersonToClient
             GGlobal.trace.Print(GBasicCS.TraceLevel.Warning, GGlobal.Error.message.Message)
         End If
         Cli.CardQuantity = GGlobal.GGC.CConfig.CardQuantity
-        Cli.CompanyCode.Value = CType(Contact, GDta.GContact).CompanyCode.Value
+        Cli.CompanyCode.Value = Contact.CompanyCode.Value
         Cli.SurName.Value = Contact.FirstName.Value
         Cli.Name.Value = Contact.LastName.Value
         If String.IsNullOrEmpty(Cli.Name.Value) Then
             ' An empty last name is stored as ".".
             Cli.Name.Value = "."
         End If
-        Cli.Sex.Value = CStr(IIf(Contact.Gender = GDta.GDeclaration.EGender.Female, "F", "M"))
-        If (Not String.IsNullOrEmpty(CType(Contact, GDta.GContact).MobilePhone.Value)) Then
+        Cli.Sex.Value = If(Contact.Gender = GDta.GDeclaration.EGender.Female, "F", "M")
+        If (Not String.IsNullOrEmpty(Contact.MobilePhone.Value)) Then
             ' Values of 20 characters or more are cut to 20. This shortens the contact's own
             ' phone, which is then saved by Contact.Update below.
-            If (CType(Contact, GDta.GContact).MobilePhone.Value.Length > 19) Then
-                CType(Contact, GDta.GContact).MobilePhone.Value = CType(Contact, GDta.GContact).MobilePhone.Value.Substring(0, 20)
+            If (Contact.MobilePhone.Value.Length > 19) Then
+                Contact.MobilePhone.Value = Contact.MobilePhone.Value.Substring(0, 20)
             End If
         End If
-        Cli.MobilNumber.Value = CType(Contact, GDta.GContact).MobilePhone.Value
-        Cli.Mail.Value = CType(Contact, GDta.GContact).EMail.Value
+        Cli.MobilNumber.Value = Contact.MobilePhone.Value
+        Cli.Mail.Value = Contact.EMail.Value
 
         Cli.Mailing.Value = Contact.AcceptsMailing.Value
         Cli.BirthDate.Value = Contact.BirthDate.Value
-        If (Not String.IsNullOrEmpty(CType(Contact, GDta.GContact).Phone.Value)) Then
-            If (CType(Contact, GDta.GContact).Phone.Value.Length > 19) Then
-                CType(Contact, GDta.GContact).Phone.Value = CType(Contact, GDta.GContact).Phone.Value.Substring(0, 20)
+        If (Not String.IsNullOrEmpty(Contact.Phone.Value)) Then
+            If (Contact.Phone.Value.Length > 19) Then
+                Contact.Phone.Value = Contact.Phone.Value.Substring(0, 20)
             End If
         End If
-        Cli.TelephonNumber.Value = CType(Contact, GDta.GContact).Phone.Value
+        Cli.TelephonNumber.Value = Contact.Phone.Value
         Cli.NPAI.Value = False
-        If (Not NoRegion2) Then
+        If (Not ExternalRefRead) Then
             CAttrib = New GDta.GContactAttribute
-            Status = CAttrib.Find(CType(Contact, GDta.GContact), New GBasic.GBString("EXTERNALREF"))
+            Status = CAttrib.Find(Contact, New GBasic.GBString("EXTERNALREF"))
             If Status Then
                 Cli.CExternalRef.Value = CAttrib.StringValue.Value
             End If
         End If
         If (String.IsNullOrEmpty(Cli.CExternalRef.Value)) Then
             ' in case the client has been created by Payment server with no Ext ref
-            Cli.CExternalRef.Value = CType(Contact, GDta.GContact).DTAContactID.Value
+            Cli.CExternalRef.Value = Contact.DTAContactID.Value
         End If
-        Status = CType(Contact, GDta.GContact).FindLastAddress(Address)
+        Status = Contact.FindLastAddress(Address)
         If Status Then
             ' things to write in client
             NoRegion = (String.IsNullOrEmpty(Address.Region.Value))
@@ -194,15 +194,15 @@ Public Class GPersonToClient
                 End If
             End If
         End If
-        Dim CAttrib2 As New GDta.GContactAttribute
-        Status = CAttrib2.Find(CType(Contact, GDta.GContact), New GBasic.GBString("G7CLIENTTYPE"))
+        Dim TypeAttrib As New GDta.GContactAttribute
+        Status = TypeAttrib.Find(Contact, New GBasic.GBString("G7CLIENTTYPE"))
         If Status Then
-            If (Not String.IsNullOrEmpty(CAttrib2.StringValue.Value)) Then
+            If (Not String.IsNullOrEmpty(TypeAttrib.StringValue.Value)) Then
                 Dim XInfo As New GData.GInfoListItem
                 ' The client type is only set when the value exists in the company's CTYPE info
                 ' list.
-                If (GGlobal.GD.FindInfoListItem(Cli.CompanyCode, New GBasic.GBString("CTYPE"), CAttrib2.StringValue, XInfo)) Then
-                    Cli.ClientType.Value = CAttrib2.StringValue.Value
+                If (GGlobal.GD.FindInfoListItem(Cli.CompanyCode, New GBasic.GBString("CTYPE"), TypeAttrib.StringValue, XInfo)) Then
+                    Cli.ClientType.Value = TypeAttrib.StringValue.Value
                 End If
             End If
         End If
@@ -228,13 +228,13 @@ Public Class GPersonToClient
         End If
         ' Only this branch writes the client code back to the contact. In both branches the
         ' contact is saved only if the client save succeeded.
-        If Not CType(Contact, GDta.GContact).UpdateNeeded.Value Then
+        If Not Contact.UpdateNeeded.Value Then
             Contact.ClientCode.Value = Cli.Code.Value
             If Status Then
                 Status = Contact.Update(True)
             End If
         Else
-            CType(Contact, GDta.GContact).UpdateNeeded.Value = False
+            Contact.UpdateNeeded.Value = False
             If Status Then
                 Status = Contact.Update(True)
             End If
