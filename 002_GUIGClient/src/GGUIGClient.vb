@@ -147,7 +147,7 @@ Friend Class GGUIGClient
         Config.WriteDate("Parameters", "EndDate", UI.EndDate.Value)
     End Sub
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         GGlobal.Config = New GBasic.GConfig
         GGlobal.MMessage = New GBasic.GMMessage
         MGUIGClient = New GMGUIGClient
@@ -157,9 +157,9 @@ Friend Class GGUIGClient
 
     Public Sub New()
         MyBase.New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         GGlobal.Config = Nothing
         GGlobal.MMessage = Nothing
         MGUIGClient = Nothing

@@ -14,7 +14,7 @@ Imports GGCLient
 ''' </summary>
 Friend Class GMGUIGClient
 
-    Private Enum Error_Renamed
+    Private Enum EError
         EFindReport
     End Enum
 
@@ -55,7 +55,7 @@ Friend Class GMGUIGClient
         AddNewReport = RetValue
     End Function
 
-    Friend Function AddLinkCriteria(ByVal Report As GUIReport, ByVal CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByVal CVALUE As GReportClient.GCriteria, ByVal CriteriaType As GUIGeski.GDeclaration.ECriteriaType, ByVal GCommit As Boolean) As Boolean
+    Friend Function AddLinkCriteria(ByVal Report As GUIReport, ByVal Criteria As GUIGeski.GDeclaration.EReportCriteria, ByVal CVALUE As GReportClient.GCriteria, ByVal CriteriaType As GUIGeski.GDeclaration.ECriteriaType, ByVal GCommit As Boolean) As Boolean
         Dim mySQL As String
         Dim RetValue As Boolean = True
         Dim i As Double
@@ -68,7 +68,7 @@ Friend Class GMGUIGClient
         mySQL = mySQL & "," & CType(Report.RType, String)
         mySQL = mySQL & "," & Report.Code.VBtoSQL
         mySQL = mySQL & "," & CType(i, String)
-        mySQL = mySQL & "," & CType(CType_Renamed, String)
+        mySQL = mySQL & "," & CType(Criteria, String)
         mySQL = mySQL & "," & CVALUE.Egality.VBtoSQL(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.BaseType)
         mySQL = mySQL & "," & CVALUE.Value.VBtoSQL
         mySQL = mySQL & "," & CType(CriteriaType, String)
@@ -219,7 +219,7 @@ Friend Class GMGUIGClient
     ''' Returns only ClientCriteria rows of the given criteria kind. They are appended to CValues,
     ''' and existing entries are kept. Row order is whatever the query returns.
     ''' </summary>
-    Public Function LoadCriteria(ByVal Report As GUIReport, ByVal CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByVal CValues As GReportClient.GCollectionGCriteria) As Boolean
+    Public Function LoadCriteria(ByVal Report As GUIReport, ByVal Criteria As GUIGeski.GDeclaration.EReportCriteria, ByVal CValues As GReportClient.GCollectionGCriteria) As Boolean
         Dim MMDBResultSet As GBasic.GMDBResultSet = Nothing
         Dim NbRow As Integer
         Dim myCriteria As GReportClient.GCriteria
@@ -231,7 +231,7 @@ Friend Class GMGUIGClient
         mySQL = mySQL & " WHERE  Report_CompanyCode" & Report.CompanyCode.VBtoSQLEgal
         mySQL = mySQL & " AND Report_Type=" & CType(Report.RType, String)
         mySQL = mySQL & " AND Report_Code" & Report.Code.VBtoSQLEgal
-        mySQL = mySQL & " AND Criteria=" & CType(CType_Renamed, String)
+        mySQL = mySQL & " AND Criteria=" & CType(Criteria, String)
         mySQL = mySQL & " AND CriteriaType=" & CType(GUIGeski.GDeclaration.ECriteriaType.ClientCriteria, String)
         RetValue = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.ExecuteQueryWithResult(mySQL, MMDBResultSet, NbRow)
         If RetValue Then
@@ -282,12 +282,12 @@ Friend Class GMGUIGClient
         LoadStatCode = RetValue
     End Function
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         IsControlAllowed = False
     End Sub
 
     Public Sub New()
         MyBase.New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 End Class

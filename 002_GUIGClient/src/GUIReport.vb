@@ -14,7 +14,7 @@ Friend Class GUIReport
 	' * Gestion des Rapports : Module UI                                            *
 	' *******************************************************************************
 	
-	Private Enum Error_Renamed
+	Private Enum EError
 		''' <summary>
 		''' These values go to Error.Init as message numbers, so reordering the members changes
 		''' which text is shown. Mandatory checks company, then code, then label, which differs from
@@ -71,7 +71,7 @@ Friend Class GUIReport
 	''' at most 64 characters, and each piece is stored with its own link call. CVALUE is changed in
 	''' place, so on return it holds the last piece sent, not the full list.
 	''' </summary>
-	Friend Function AddLinkCriteria(ByRef CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByRef CVALUE As GReportClient.GCriteria, Optional ByRef CriteriaType As GUIGeski.GDeclaration.ECriteriaType = GUIGeski.GDeclaration.ECriteriaType.ClientCriteria, Optional ByRef GCommit As Boolean = False) As Boolean
+	Friend Function AddLinkCriteria(ByRef Criteria As GUIGeski.GDeclaration.EReportCriteria, ByRef CVALUE As GReportClient.GCriteria, Optional ByRef CriteriaType As GUIGeski.GDeclaration.ECriteriaType = GUIGeski.GDeclaration.ECriteriaType.ClientCriteria, Optional ByRef GCommit As Boolean = False) As Boolean
 		
 		' ************************************************************
 		' * Method : AddLinkCriteria                                 *
@@ -121,7 +121,7 @@ Friend Class GUIReport
 					
 					' Cleared before the call so the next pass starts a new piece.
 					GSaveCriteria = ""
-					GResult = GGlobal.MGUIGClient.AddLinkCriteria(Me, CType_Renamed, CVALUE, CriteriaType, GCommit)
+					GResult = GGlobal.MGUIGClient.AddLinkCriteria(Me, Criteria, CVALUE, CriteriaType, GCommit)
 					
 					' Stops after the piece that ends the list, or on the first failed link.
 					' Pieces saved before a failure are not removed here.
@@ -139,7 +139,7 @@ Friend Class GUIReport
 		
 	End Function
 	
-	Friend Function LoadCriteria(ByVal CType_Renamed As GUIGeski.GDeclaration.EReportCriteria, ByVal CValues As GReportClient.GCollectionGCriteria) As Boolean
+	Friend Function LoadCriteria(ByVal Criteria As GUIGeski.GDeclaration.EReportCriteria, ByVal CValues As GReportClient.GCollectionGCriteria) As Boolean
 		
 		' ************************************************************
 		' * Method : LoadCriteria                                    *
@@ -153,7 +153,7 @@ Friend Class GUIReport
 		
 		If GResult Then
 			' No mandatory-field check is made before loading.
-			GResult = GGlobal.MGUIGClient.LoadCriteria(Me, CType_Renamed, CValues)
+			GResult = GGlobal.MGUIGClient.LoadCriteria(Me, Criteria, CValues)
 		End If
 		
 		LoadCriteria = GResult
@@ -335,17 +335,17 @@ Friend Class GUIReport
 		GResult = True
 		
 		If mvarCompanyCode.Value = "" Then
-			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
+			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, EError.EMandatoryCompanyCode, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
 			' Le code société est obligatoire
 			GResult = False
 		End If
 		If GResult And (mvarCode.Value = "") Then
-			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
+			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, EError.EMandatoryCode, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
 			' Le code rapport est obligatoire
 			GResult = False
 		End If
 		If GResult And (mvarLabel.Value = "") Then
-			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, Error_Renamed.EMandatoryLabel, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
+			UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(GGlobal.MMessage, 4, EError.EMandatoryLabel, GBasic.GDeclaration.EErrorLevel.EDisplayOnly, "GUIGClient", "Mandatory")
 			' Le nom du rapport est obligatoire
 			GResult = False
 		End If
@@ -405,7 +405,7 @@ Friend Class GUIReport
 	''' Starts every string field empty, so Mandatory rejects a new report until company, code and
 	''' label are filled in.
 	''' </summary>
-	Private Sub Class_Initialize_Renamed()
+	Private Sub Class_Initialize()
 		
 		' ************************************************************
 		' * Method : Class_Initialize                                *
@@ -423,10 +423,10 @@ Friend Class GUIReport
 	
 	Public Sub New()
 		MyBase.New()
-		Class_Initialize_Renamed()
+		Class_Initialize()
 	End Sub
 	
-	Private Sub Class_Terminate_Renamed()
+	Private Sub Class_Terminate()
 		
 		' ************************************************************
 		' * Method : Class_Terminate                                 *

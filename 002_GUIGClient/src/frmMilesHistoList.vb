@@ -162,13 +162,13 @@ Friend Class frmMilesHistoList
             If GGlobal.GetCurRows(23) = "" Then
                 TL.MoveFirst()
             Else
-                On Error GoTo Err_Renamed
+                On Error GoTo MoveRelative_Error
                 ' Positions on the row remembered under key 23; if the bookmark no longer exists,
                 ' for example after a delete removed the last row, the handler steps back one row.
                 ' Exit Sub keeps a successful move from falling into that handler.
                 TL.MoveRelative(0, CInt(GGlobal.GetCurRows(23)))
                 Exit Sub
-Err_Renamed:
+MoveRelative_Error:
                 TL.MovePrevious()
             End If
         End If

@@ -168,10 +168,10 @@ Friend Class frmOrderHistoList
 			If GetCurRows(GGDeclaration.ERList.ERLUserReport) = "" Then
 				TL.MoveFirst()
 			Else
-				On Error GoTo Err_
+				On Error GoTo MoveRelative_Error
 				TL.MoveRelative(0, CInt(GetCurRows(GGDeclaration.ERList.ERLUserReport)))
 				Exit Sub
-Err_: 
+MoveRelative_Error: 
 				TL.MovePrevious()
 			End If
 		End If

@@ -168,13 +168,13 @@ Friend Class frmPaymentHistoList
 			If GetCurRows(10) = "" Then 
 				TL.MoveFirst()
 			Else  
-				On Error GoTo Error1
+				On Error GoTo MoveRelative_Error
 				
 				' If the saved bookmark no longer exists, for example after deleting the last row,
-				' the move fails and control drops to Error1.
+				' the move fails and control drops to MoveRelative_Error.
 				TL.MoveRelative(0, CInt(GetCurRows(10)))
 				Exit Sub
-Error1: 
+MoveRelative_Error: 
 				TL.MovePrevious()
 			End If
 		End If

@@ -166,14 +166,14 @@ Friend Class frmPaymentOrderHistoList
             If GGlobal.GetCurRows(15) = "" Then
                 TL.MoveFirst()
             Else
-                ' If MoveRelative to the saved bookmark raises, control goes to L0 and the
+                ' If MoveRelative to the saved bookmark raises, control goes to MoveRelative_Error and the
                 ' previous row is selected.
-                On Error GoTo L0
+                On Error GoTo MoveRelative_Error
                 TL.MoveRelative(0, GGlobal.GetCurRows(15))
             End If
-            ' This keeps the success path from falling into the L0 handler.
+            ' This keeps the success path from falling into the MoveRelative_Error handler.
             Exit Sub
-L0:
+MoveRelative_Error:
             TL.MovePrevious()
         End If
     End Sub

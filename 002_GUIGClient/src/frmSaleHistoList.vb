@@ -157,12 +157,12 @@ Friend Class frmSaleHistoList
                 TL.MoveFirst()
             Else
                 ' If the saved bookmark no longer exists, for example the last row was just
-                ' deleted, control jumps to L0 and moves back one row. Exit Sub keeps the success
-                ' path from running L0.
-                On Error GoTo L0
+                ' deleted, control jumps to MoveRelative_Error and moves back one row. Exit Sub keeps the success
+                ' path from running MoveRelative_Error.
+                On Error GoTo MoveRelative_Error
                 TL.MoveRelative(0, CInt(GetCurRows(8)))
                 Exit Sub
-L0:
+MoveRelative_Error:
                 TL.MovePrevious()
             End If
         End If

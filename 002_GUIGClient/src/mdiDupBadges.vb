@@ -37,7 +37,7 @@ Friend Class mdiDupBadges
 		' The parent is set before registration. From here until Closed, the form sits in
 		' frmClient.MDIs even if it is never shown.
 		MdiParent = frmClient.DefInstance
-		Form_Initialize_Renamed()
+		Form_Initialize()
 	End Sub
 	
 	Private Sub cmdClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdClose.Click
@@ -87,7 +87,7 @@ Friend Class mdiDupBadges
 		
 	End Sub
 	
-	Private Sub Form_Initialize_Renamed()
+	Private Sub Form_Initialize()
 		
 		' ************************************************************
 		' * Method : Form_Initialize                                 *

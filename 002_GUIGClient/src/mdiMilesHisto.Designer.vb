@@ -5,7 +5,7 @@
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
 		Me.MdiParent = frmClient.DefInstance
-		Form_Initialize_Renamed()
+		Form_Initialize()
 	End Sub
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)

@@ -345,27 +345,26 @@ CmdDelete_Click_Error:
 		Call SaveChange()
 	End Sub
 	
-    'UPGRADE_NOTE: Ok was upgraded to Ok_Renamed. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="A9E4979A-37FA-4718-9994-97DD76ED70A7"'
     Private Sub SaveChange()
         ' Saves the grouping, flags, calendar and all criteria of Report in a single transaction.
-        Dim Ok_Renamed As Boolean
+        Dim Ok As Boolean
         Dim OC As GReportClient.GCriteria
 
-        Ok_Renamed = True
+        Ok = True
 
         frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
         Call InitCollections()
 
-        ' Every write between here and EndTransaction shares one transaction. The final Ok_Renamed
+        ' Every write between here and EndTransaction shares one transaction. The final Ok
         ' decides its outcome.
         GGCLientGGCGlobal_definst.GGC.BeginTransaction()
         ' An existing model has all its criteria deleted and rewritten, so a save replaces the
         ' stored criteria rather than merging with them.
         If Not Create Then
-            Ok_Renamed = Report.DeleteAllCriteria()
+            Ok = Report.DeleteAllCriteria()
         End If
-        If Ok_Renamed Then
+        If Ok Then
             Report.CumulType = CShort(lstGrp1.BoundText)
             Report.CumulType2 = CShort(lstGrp2.BoundText)
             Report.CumulType3 = CShort(lstGrp3.BoundText)
@@ -374,112 +373,112 @@ CmdDelete_Click_Error:
             Report.CalendarCode.Value = Me.GcmbCalendar.BoundText
 
             If Create Then
-                Ok_Renamed = Report.AddNew
+                Ok = Report.AddNew
             Else
-                Ok_Renamed = Report.Update()
+                Ok = Report.Update()
             End If
 
-            If Ok_Renamed Then
+            If Ok Then
                 ' The company criterion is stored only when a company is chosen in lstExp.
                 If Not (Companys.Value = "") Then
                     OC = New GReportClient.GCriteria
                     OC.Egality.Value = True
                     OC.Value.Value = Companys.Value
-                    Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCompanys, OC, GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCompanys, OC, GUIGeski.GDeclaration.ECriteriaType.eGroup)
                 End If
             End If
 
-            If Ok_Renamed Then
-                ' Each criteria block stops at its first failed insert. Once Ok_Renamed is False,
+            If Ok Then
+                ' Each criteria block stops at its first failed insert. Once Ok is False,
                 ' every later block is skipped.
                 If Not Codes Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = Codes.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCodes, Codes.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCodes, Codes.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not Names Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = Names.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERNames, Names.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERNames, Names.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not Surnames Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = Surnames.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERSurnames, Surnames.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERSurnames, Surnames.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not Types Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = Types.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCustomerTypes, Types.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCustomerTypes, Types.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not MilesCards Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = MilesCards.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERMilesCards, MilesCards.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERMilesCards, MilesCards.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not Tickets Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = Tickets.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERTickets, Tickets.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERTickets, Tickets.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not PGs Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = PGs.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERPGs, PGs.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERPGs, PGs.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not CCS Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
                     NumItems = CCS.Count
                     For J = 1 To NumItems
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCC, CCS.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCC, CCS.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
-            If Ok_Renamed Then
+            If Ok Then
                 If Not TypeOpe Is Nothing Then
                     Dim J As Short
                     Dim NumItems As Short
@@ -488,13 +487,13 @@ CmdDelete_Click_Error:
                         '---------------------------
                         'Ajout du type d'opération
                         '---------------------------
-                        Ok_Renamed = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERTypeOpe, TypeOpe.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
-                        If Not Ok_Renamed Then Exit For
+                        Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ERTypeOpe, TypeOpe.Item(J), GUIGeski.GDeclaration.ECriteriaType.eGroup)
+                        If Not Ok Then Exit For
                     Next J
                 End If
             End If
         End If
-        GGCLientGGCGlobal_definst.GGC.EndTransaction(Ok_Renamed)
+        GGCLientGGCGlobal_definst.GGC.EndTransaction(Ok)
         '----------------------------------------
         'Remise à jour des dates de l'application
         '----------------------------------------
@@ -503,7 +502,7 @@ CmdDelete_Click_Error:
 
         ' Create is cleared once the model is stored, so the next Save goes through Update on the
         ' same Report.
-        If Ok_Renamed Then Create = False
+        If Ok Then Create = False
         frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 	
@@ -523,7 +522,7 @@ CmdDelete_Click_Error:
 	''' Called from the constructor after MdiParent is set, so the form is registered in MDIs before
 	''' Load runs.
 	''' </summary>
-	Private Sub Form_Initialize_Renamed()
+	Private Sub Form_Initialize()
 		' The key is the parent's counter at construction time. The counter is then raised so each
 		' open form gets its own key, which Closed uses to remove the form from MDIs.
 		MDIKey = Trim(Str(frmClient.DefInstance.MDIKey))

@@ -109,7 +109,7 @@ Friend Class mdiOrderHisto
 		InitializeComponent()
 		' MdiParent is set before the form registers itself in frmClient.MDIs.
 		MdiParent = frmClient.DefInstance
-		Form_Initialize_Renamed()
+		Form_Initialize()
 	End Sub
 	
 	Private Sub chkDetailGroup_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles chkDetailGroup.CheckStateChanged
@@ -552,7 +552,7 @@ L0:
 		End If
 	End Sub
 	
-	Private Sub Form_Initialize_Renamed()
+	Private Sub Form_Initialize()
 		' Each MDI child is registered under the current counter, then the counter is bumped so
 		' the next form gets a new key. Closed removes the entry under this same key.
 		MDIKey = Trim(Str(frmClient.DefInstance.MDIKey))

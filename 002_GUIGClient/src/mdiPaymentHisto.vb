@@ -104,7 +104,7 @@ Friend Class mdiPaymentHisto
         MyBase.New()
         InitializeComponent()
         MdiParent = frmClient.DefInstance
-        Form_Initialize_Renamed()
+        Form_Initialize()
     End Sub
 
     Private Sub cmdClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdClose.Click
@@ -138,7 +138,7 @@ Friend Class mdiPaymentHisto
         End If
     End Sub
 
-    Private Sub Form_Initialize_Renamed()
+    Private Sub Form_Initialize()
         ' The form is registered in frmClient.MDIs under the current counter. The counter is then
         ' advanced so the next form gets a different key.
         Me.MDIKey = Trim(Str(frmClient.DefInstance.MDIKey))
@@ -197,7 +197,7 @@ Friend Class mdiPaymentHisto
         lstGrp3.GConnectClose()
         lstExp.GConnectClose()
         On Error GoTo 0
-        ' The key given in Form_Initialize_Renamed is removed here. Errors from this point on are
+        ' The key given in Form_Initialize is removed here. Errors from this point on are
         ' no longer ignored.
         frmClient.MDIs.Remove(MDIKey)
         GcmbCalendar.GConnectClose()

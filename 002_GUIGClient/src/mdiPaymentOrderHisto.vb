@@ -96,11 +96,11 @@ Friend Class mdiPaymentOrderHisto
         '
         'Initialisation du model de donnees
         '
-        Form_Initialize_Renamed()
+        Form_Initialize()
     End Sub
 
 #Region "Form"
-    Private Sub Form_Initialize_Renamed()
+    Private Sub Form_Initialize()
 
         'Initialisation du model de donnees
 

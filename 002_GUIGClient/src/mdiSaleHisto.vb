@@ -9,7 +9,7 @@ Friend Class mdiSaleHisto
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         MDIParent = frmClient.DefInstance
-		Form_Initialize_Renamed()
+		Form_Initialize()
 	End Sub
 #End Region 
     '# End of Windows Form Designer support
@@ -466,7 +466,7 @@ LINE0:
     ''' next window gets a distinct key. Closed removes the window by this key. Str puts a leading
     ''' space before positive numbers, hence the Trim.
     ''' </summary>
-    Private Sub Form_Initialize_Renamed()
+    Private Sub Form_Initialize()
         MDIKey = Trim(Str(frmClient.DefInstance.MDIKey))
         frmClient.MDIs.Add(Me, MDIKey, Nothing, Nothing)
         frmClient.DefInstance.MDIKey = frmClient.DefInstance.MDIKey + 1
