@@ -79,7 +79,7 @@ Friend Class GUIReport
 		' * Description : Créer l'association entre un rapport et un *
 		' *               critère.                                   *
 		' *----------------------------------------------------------*
-		' * Paramètres d'entrée : - CType,      Type de critère      *
+		' * Paramètres d'entrée : - Criteria,   Type de critère      *
 		' *                       - CVALUE,     Valeur du critère    *
 		' *                       - CriteriaType, Type de la valeur  *
 		' ************************************************************
