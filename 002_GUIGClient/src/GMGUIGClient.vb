@@ -195,7 +195,7 @@ Friend Class GMGUIGClient
         RetValue = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.ExecuteQueryWithResult(mySQL, MMDBResultSet, NbRow)
         If RetValue Then
             If NbRow <> 1 Then
-                UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(MMessage, 6, 0, GBasic.GDeclaration.EErrorLevel.FatalError, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
+                UpgradeSupport.GDataGDGlobal_definst.GD.Error.Init(MMessage, 6, EError.EFindReport, GBasic.GDeclaration.EErrorLevel.FatalError, "GMTicketReport", "FindReport", CompanyCode.Value & " " & Code.Value, "", 0, "")
                 RetValue = False
             Else
                 Report.CompanyCode.SQLToVB(MMDBResultSet.rdoColumns("CompanyCode").Value)
