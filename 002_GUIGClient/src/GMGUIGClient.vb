@@ -58,16 +58,16 @@ Friend Class GMGUIGClient
     Friend Function AddLinkCriteria(ByVal Report As GUIReport, ByVal Criteria As GUIGeski.GDeclaration.EReportCriteria, ByVal CVALUE As GReportClient.GCriteria, ByVal CriteriaType As GUIGeski.GDeclaration.ECriteriaType, ByVal GCommit As Boolean) As Boolean
         Dim mySQL As String
         Dim RetValue As Boolean = True
-        Dim i As Double
+        Dim InternalRef As Double
         ' Each criterion row gets its InternalRef from GB.InternalRef at the time of the call.
-        i = UpgradeSupport.GBasicGBGlobal_definst.GB.InternalRef
+        InternalRef = UpgradeSupport.GBasicGBGlobal_definst.GB.InternalRef
 
         mySQL = "INSERT INTO ReportCriteria (Report_CompanyCode,Report_Type,Report_Code,"
         mySQL = mySQL & "InternalRef,Criteria,Egality,CValue,CriteriaType,StatCode,Label)"
         mySQL = mySQL & " VALUES (" & Report.CompanyCode.VBtoSQL
         mySQL = mySQL & "," & CType(Report.RType, String)
         mySQL = mySQL & "," & Report.Code.VBtoSQL
-        mySQL = mySQL & "," & CType(i, String)
+        mySQL = mySQL & "," & CType(InternalRef, String)
         mySQL = mySQL & "," & CType(Criteria, String)
         mySQL = mySQL & "," & CVALUE.Egality.VBtoSQL(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.BaseType)
         mySQL = mySQL & "," & CVALUE.Value.VBtoSQL
