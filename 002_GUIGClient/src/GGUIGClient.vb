@@ -40,7 +40,7 @@ Friend Class GGUIGClient
     Public Function Init() As Boolean
         Dim RetValue As Boolean
         Dim HelpFile As String = ""
-        Dim vParam As Short
+        Dim vReturnList As Short
         Dim vReportName As Short
         RetValue = True
         RetValue = UpgradeSupport.GGPLApplication_definst.Init
@@ -65,9 +65,9 @@ Friend Class GGUIGClient
             RetValue = Config.ReadString("Database", "Message", "", MDataBaseName, False)
             MDataBaseName = UpgradeSupport.GBasicGBGlobal_definst.GB.G7Path & "\" & MDataBaseName
             If RetValue Then RetValue = GGlobal.MMessage.Init(MDataBaseName)
-            If RetValue Then RetValue = Config.ReadInteger("Parameters", "ReturnList", 1, vParam)
+            If RetValue Then RetValue = Config.ReadInteger("Parameters", "ReturnList", 1, vReturnList)
             If RetValue Then
-                ReturnList = (vParam = 1)
+                ReturnList = (vReturnList = 1)
             End If
         End If
 
