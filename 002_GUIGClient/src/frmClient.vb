@@ -208,7 +208,7 @@ Partial Friend Class frmClient
         ' This writes through DefInstance, not Me. The two are the same form only when
         ' this one was the first frmClient constructed; otherwise the text goes to the
         ' default instance's status bar.
-        DefInstance.MyStatusBar.State(1, UpgradeSupport.GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.eGClient))
+        DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, UpgradeSupport.GGPLApplication_definst.GetApplicationTitle(GPLApplication.ApplicationEnum.eGClient))
 
         ' Runs last, after the menus and the status bar have been set up.
         UpgradeSupport.GWGClientGWGCGlobal_definst.GWGC.CalculateTotalClient(GGlobal.UI.Company.Code)
@@ -729,7 +729,7 @@ End Sub
 ''' panel.
 ''' </summary>
 Private Sub DisplayStatus(ByVal msg As String)
-    MyStatusBar.State(1, msg)
+    MyStatusBar.State(GDeclaration.ES_MESSAGE, msg)
 End Sub
 
 ''' <summary>
