@@ -283,13 +283,13 @@ Partial Friend Class frmClient
     End Sub
     Public Sub mnuDupBadges_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles mnuDupBadges.Click
         ' An open window is restored and focused rather than a second one being opened.
-        Dim MyForm As mdiDupBadges = frmClient.IsOpenDupBadge
-        If Not MyForm Is Nothing Then
-            MyForm.WindowState = System.Windows.Forms.FormWindowState.Normal
-            MyForm.Focus()
+        Dim frm As mdiDupBadges = frmClient.IsOpenDupBadge
+        If Not frm Is Nothing Then
+            frm.WindowState = System.Windows.Forms.FormWindowState.Normal
+            frm.Focus()
         Else
-            MyForm = New mdiDupBadges
-            MyForm.Show()
+            frm = New mdiDupBadges
+            frm.Show()
         End If
     End Sub
     Public Sub mnuExit_Popup(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles mnuExit.Popup
@@ -816,13 +816,13 @@ End Sub
 ''' code is reused.
 ''' </summary>
 Private Sub mnuOpenMilesHisto_Click(sender As System.Object, e As System.EventArgs) Handles mnuOpenMilesHisto.Click
-    Dim MyForm As mdiMilesHisto = IsOpenMilesHisto("")
-    If Not MyForm Is Nothing Then
-        MyForm.WindowState = System.Windows.Forms.FormWindowState.Normal
-        MyForm.Focus()
+    Dim frm As mdiMilesHisto = IsOpenMilesHisto("")
+    If Not frm Is Nothing Then
+        frm.WindowState = System.Windows.Forms.FormWindowState.Normal
+        frm.Focus()
     Else
-        MyForm = New mdiMilesHisto With {.Create = True}
-        MyForm.Show()
+        frm = New mdiMilesHisto With {.Create = True}
+        frm.Show()
     End If
 
 End Sub
