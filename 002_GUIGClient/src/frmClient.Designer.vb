@@ -15,7 +15,7 @@ Partial Class frmClient
     Private components As System.ComponentModel.IContainer
     Public WithEvents tmrDongle As System.Windows.Forms.Timer
     Public WithEvents mnuParam As System.Windows.Forms.MenuItem
-    Public WithEvents mnusep2 As System.Windows.Forms.MenuItem
+    Public WithEvents mnuSepExit As System.Windows.Forms.MenuItem
     Public WithEvents mnuExit As System.Windows.Forms.MenuItem
     Public WithEvents mnuConfig As System.Windows.Forms.MenuItem
     Public WithEvents mnuClient As System.Windows.Forms.MenuItem
@@ -37,9 +37,9 @@ Partial Class frmClient
     Public WithEvents mnuOpenPayOrderHisto As System.Windows.Forms.MenuItem
     Public WithEvents mnuModelPayOrderHisto As System.Windows.Forms.MenuItem
     Public WithEvents mnuPayOrderHisto As System.Windows.Forms.MenuItem
-    Public WithEvents mnusep3 As System.Windows.Forms.MenuItem
+    Public WithEvents mnuSepClientFollow As System.Windows.Forms.MenuItem
     Public WithEvents mnuClientFollow As System.Windows.Forms.MenuItem
-    Public WithEvents mnuSep4 As System.Windows.Forms.MenuItem
+    Public WithEvents mnuSepDupBadges As System.Windows.Forms.MenuItem
     Public WithEvents mnuDupBadges As System.Windows.Forms.MenuItem
     Public WithEvents mnuReport As System.Windows.Forms.MenuItem
     Public WithEvents mnuLimitPopulation As System.Windows.Forms.MenuItem
@@ -47,7 +47,7 @@ Partial Class frmClient
     Public WithEvents mnuLimitPaymentOrder As System.Windows.Forms.MenuItem
     Public WithEvents mnuLimit As System.Windows.Forms.MenuItem
     Public WithEvents mnuMainHelp As System.Windows.Forms.MenuItem
-    Public WithEvents mnuS2 As System.Windows.Forms.MenuItem
+    Public WithEvents mnuSepAbout As System.Windows.Forms.MenuItem
     Public WithEvents mnuAbout As System.Windows.Forms.MenuItem
     Public WithEvents mnuHelp As System.Windows.Forms.MenuItem
     Public MainMenu1 As System.Windows.Forms.MainMenu
@@ -82,7 +82,7 @@ Partial Class frmClient
         Me.mnuParam = New System.Windows.Forms.MenuItem()
         Me.mnuDTATranslation = New System.Windows.Forms.MenuItem()
         Me.mnuWebLogin = New System.Windows.Forms.MenuItem()
-        Me.mnusep2 = New System.Windows.Forms.MenuItem()
+        Me.mnuSepExit = New System.Windows.Forms.MenuItem()
         Me.mnuExit = New System.Windows.Forms.MenuItem()
         Me.mnuClient = New System.Windows.Forms.MenuItem()
         Me.mnuFamily = New System.Windows.Forms.MenuItem()
@@ -111,9 +111,9 @@ Partial Class frmClient
         Me.mnuMilesHisto = New System.Windows.Forms.MenuItem()
         Me.mnuOpenMilesHisto = New System.Windows.Forms.MenuItem()
         Me.mnuModelMilesHisto = New System.Windows.Forms.MenuItem()
-        Me.mnusep3 = New System.Windows.Forms.MenuItem()
+        Me.mnuSepClientFollow = New System.Windows.Forms.MenuItem()
         Me.mnuClientFollow = New System.Windows.Forms.MenuItem()
-        Me.mnuSep4 = New System.Windows.Forms.MenuItem()
+        Me.mnuSepDupBadges = New System.Windows.Forms.MenuItem()
         Me.mnuDupBadges = New System.Windows.Forms.MenuItem()
         Me.mnuLimit = New System.Windows.Forms.MenuItem()
         Me.mnuLimitPopulation = New System.Windows.Forms.MenuItem()
@@ -121,7 +121,7 @@ Partial Class frmClient
         Me.mnuLimitPaymentOrder = New System.Windows.Forms.MenuItem()
         Me.mnuHelp = New System.Windows.Forms.MenuItem()
         Me.mnuMainHelp = New System.Windows.Forms.MenuItem()
-        Me.mnuS2 = New System.Windows.Forms.MenuItem()
+        Me.mnuSepAbout = New System.Windows.Forms.MenuItem()
         Me.mnuAbout = New System.Windows.Forms.MenuItem()
         Me.StatusBar1 = New System.Windows.Forms.StatusBar()
         Me.MyToolStrip = New System.Windows.Forms.ToolStrip()
@@ -149,7 +149,7 @@ Partial Class frmClient
         'mnuConfig
         '
         Me.mnuConfig.Index = 0
-        Me.mnuConfig.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuParam, Me.mnuDTATranslation, Me.mnuWebLogin, Me.mnusep2, Me.mnuExit})
+        Me.mnuConfig.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuParam, Me.mnuDTATranslation, Me.mnuWebLogin, Me.mnuSepExit, Me.mnuExit})
         Me.mnuConfig.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuConfig.Text = "Gestion commerciale"
         '
@@ -169,11 +169,11 @@ Partial Class frmClient
         Me.mnuWebLogin.Index = 2
         Me.mnuWebLogin.Text = "Login Web Service"
         '
-        'mnusep2
+        'mnuSepExit
         '
-        Me.mnusep2.Index = 3
-        Me.mnusep2.MergeType = System.Windows.Forms.MenuMerge.Remove
-        Me.mnusep2.Text = "-"
+        Me.mnuSepExit.Index = 3
+        Me.mnuSepExit.MergeType = System.Windows.Forms.MenuMerge.Remove
+        Me.mnuSepExit.Text = "-"
         '
         'mnuExit
         '
@@ -252,7 +252,7 @@ Partial Class frmClient
         'mnuReport
         '
         Me.mnuReport.Index = 6
-        Me.mnuReport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSaleHisto, Me.mnuPaymentHisto, Me.mnuOrderHisto, Me.mnuPayOrderHisto, Me.mnuMilesHisto, Me.mnusep3, Me.mnuClientFollow, Me.mnuSep4, Me.mnuDupBadges})
+        Me.mnuReport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuSaleHisto, Me.mnuPaymentHisto, Me.mnuOrderHisto, Me.mnuPayOrderHisto, Me.mnuMilesHisto, Me.mnuSepClientFollow, Me.mnuClientFollow, Me.mnuSepDupBadges, Me.mnuDupBadges})
         Me.mnuReport.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuReport.Text = "Etats"
         '
@@ -351,11 +351,11 @@ Partial Class frmClient
         Me.mnuModelMilesHisto.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuModelMilesHisto.Text = "A partir d'un modèle"
         '
-        'mnusep3
+        'mnuSepClientFollow
         '
-        Me.mnusep3.Index = 5
-        Me.mnusep3.MergeType = System.Windows.Forms.MenuMerge.Remove
-        Me.mnusep3.Text = "-"
+        Me.mnuSepClientFollow.Index = 5
+        Me.mnuSepClientFollow.MergeType = System.Windows.Forms.MenuMerge.Remove
+        Me.mnuSepClientFollow.Text = "-"
         '
         'mnuClientFollow
         '
@@ -363,12 +363,12 @@ Partial Class frmClient
         Me.mnuClientFollow.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuClientFollow.Text = "Suivi du client"
         '
-        'mnuSep4
+        'mnuSepDupBadges
         '
-        Me.mnuSep4.Index = 7
-        Me.mnuSep4.MergeType = System.Windows.Forms.MenuMerge.Remove
-        Me.mnuSep4.Text = "-"
-        Me.mnuSep4.Visible = False
+        Me.mnuSepDupBadges.Index = 7
+        Me.mnuSepDupBadges.MergeType = System.Windows.Forms.MenuMerge.Remove
+        Me.mnuSepDupBadges.Text = "-"
+        Me.mnuSepDupBadges.Visible = False
         '
         'mnuDupBadges
         '
@@ -405,7 +405,7 @@ Partial Class frmClient
         'mnuHelp
         '
         Me.mnuHelp.Index = 8
-        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuMainHelp, Me.mnuS2, Me.mnuAbout})
+        Me.mnuHelp.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuMainHelp, Me.mnuSepAbout, Me.mnuAbout})
         Me.mnuHelp.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuHelp.Text = "?"
         '
@@ -415,11 +415,11 @@ Partial Class frmClient
         Me.mnuMainHelp.MergeType = System.Windows.Forms.MenuMerge.Remove
         Me.mnuMainHelp.Text = "Aide"
         '
-        'mnuS2
+        'mnuSepAbout
         '
-        Me.mnuS2.Index = 1
-        Me.mnuS2.MergeType = System.Windows.Forms.MenuMerge.Remove
-        Me.mnuS2.Text = "-"
+        Me.mnuSepAbout.Index = 1
+        Me.mnuSepAbout.MergeType = System.Windows.Forms.MenuMerge.Remove
+        Me.mnuSepAbout.Text = "-"
         '
         'mnuAbout
         '
