@@ -58,9 +58,9 @@ Partial Class frmClient
     Friend WithEvents ToolStripButtonOrder As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButtonPaymentOrder As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripButtonFilter As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparatorClient As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparatorOrder As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparatorFilter As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuDTATranslation As System.Windows.Forms.MenuItem
     Public WithEvents mnuMiles As System.Windows.Forms.MenuItem
     Public WithEvents mnuMilesCredit As System.Windows.Forms.MenuItem
@@ -126,13 +126,13 @@ Partial Class frmClient
         Me.StatusBar1 = New System.Windows.Forms.StatusBar()
         Me.MyToolStrip = New System.Windows.Forms.ToolStrip()
         Me.ToolStripButtonPreferences = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparatorClient = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripButtonB2CCustomer = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripButtonFamily = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparatorOrder = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripButtonOrder = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripButtonPaymentOrder = New System.Windows.Forms.ToolStripButton()
-        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.ToolStripSeparatorFilter = New System.Windows.Forms.ToolStripSeparator()
         Me.ToolStripButtonFilter = New System.Windows.Forms.ToolStripButton()
         Me.MyToolStrip.SuspendLayout()
         Me.SuspendLayout()
@@ -439,7 +439,7 @@ Partial Class frmClient
         '
         Me.MyToolStrip.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
         Me.MyToolStrip.ImageScalingSize = New System.Drawing.Size(24, 24)
-        Me.MyToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonPreferences, Me.ToolStripSeparator1, Me.ToolStripButtonB2CCustomer, Me.ToolStripButtonFamily, Me.ToolStripSeparator2, Me.ToolStripButtonOrder, Me.ToolStripButtonPaymentOrder, Me.ToolStripSeparator3, Me.ToolStripButtonFilter})
+        Me.MyToolStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonPreferences, Me.ToolStripSeparatorClient, Me.ToolStripButtonB2CCustomer, Me.ToolStripButtonFamily, Me.ToolStripSeparatorOrder, Me.ToolStripButtonOrder, Me.ToolStripButtonPaymentOrder, Me.ToolStripSeparatorFilter, Me.ToolStripButtonFilter})
         Me.MyToolStrip.Location = New System.Drawing.Point(0, 0)
         Me.MyToolStrip.Name = "MyToolStrip"
         Me.MyToolStrip.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
@@ -454,10 +454,10 @@ Partial Class frmClient
         Me.ToolStripButtonPreferences.Name = "ToolStripButtonPreferences"
         Me.ToolStripButtonPreferences.Size = New System.Drawing.Size(28, 28)
         '
-        'ToolStripSeparator1
+        'ToolStripSeparatorClient
         '
-        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
-        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 31)
+        Me.ToolStripSeparatorClient.Name = "ToolStripSeparatorClient"
+        Me.ToolStripSeparatorClient.Size = New System.Drawing.Size(6, 31)
         '
         'ToolStripButtonB2CCustomer
         '
@@ -475,10 +475,10 @@ Partial Class frmClient
         Me.ToolStripButtonFamily.Name = "ToolStripButtonFamily"
         Me.ToolStripButtonFamily.Size = New System.Drawing.Size(28, 28)
         '
-        'ToolStripSeparator2
+        'ToolStripSeparatorOrder
         '
-        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
-        Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 31)
+        Me.ToolStripSeparatorOrder.Name = "ToolStripSeparatorOrder"
+        Me.ToolStripSeparatorOrder.Size = New System.Drawing.Size(6, 31)
         '
         'ToolStripButtonOrder
         '
@@ -496,10 +496,10 @@ Partial Class frmClient
         Me.ToolStripButtonPaymentOrder.Name = "ToolStripButtonPaymentOrder"
         Me.ToolStripButtonPaymentOrder.Size = New System.Drawing.Size(28, 28)
         '
-        'ToolStripSeparator3
+        'ToolStripSeparatorFilter
         '
-        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
-        Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 31)
+        Me.ToolStripSeparatorFilter.Name = "ToolStripSeparatorFilter"
+        Me.ToolStripSeparatorFilter.Size = New System.Drawing.Size(6, 31)
         '
         'ToolStripButtonFilter
         '
