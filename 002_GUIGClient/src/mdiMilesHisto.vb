@@ -513,7 +513,7 @@ CmdDelete_Click_Error:
         If Display Then
             ' Display is cleared right after, so the automatic report launch happens only on the
             ' first activation.
-            Static l As New GLaunch(AddressOf Me.cmdReport.PerformClick)
+            Static ReportLaunch As New GLaunch(AddressOf Me.cmdReport.PerformClick)
             Display = False
         End If
     End Sub

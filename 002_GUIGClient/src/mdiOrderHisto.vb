@@ -547,7 +547,7 @@ L0:
 		If Display Then
 			' Display is cleared so the report is launched only on the first activation. Being
 			' Static, the launcher is created at most once per form instance.
-			Static oLauch As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
+			Static ReportLaunch As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
 			Display = False
 		End If
 	End Sub

@@ -456,7 +456,7 @@ LINE0:
         If Display = True Then
             ' A Static local is initialised only once per form instance, so the report is launched
             ' at most once and Display is then cleared.
-            Static score As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
+            Static ReportLaunch As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
             Display = False
         End If
     End Sub
