@@ -240,7 +240,7 @@ CmdDelete_Click_Error:
         Dim SGrp1 As GUIGeski.GDeclaration.EReportCriteria
         Dim SGrp2 As GUIGeski.GDeclaration.EReportCriteria
         Dim SGrp3 As GUIGeski.GDeclaration.EReportCriteria
-        Dim CodType As Short
+        Dim nbGrp As Short
 
         Dim BDetailGroup As Boolean
         Dim BDetail As Boolean
@@ -281,7 +281,7 @@ CmdDelete_Click_Error:
             SGrp2 = CShort(Me.lstGrp2.BoundText)
             SGrp3 = CShort(Me.lstGrp3.BoundText)
 
-            UI.GiveGrp(SGrp1, SGrp2, SGrp3, CodType)
+            UI.GiveGrp(SGrp1, SGrp2, SGrp3, nbGrp)
 
             BDetailGroup = (Me.chkDetailGroup.CheckState = Checked)
             BDetail = (Me.chkDetail.CheckState = Checked)
@@ -298,7 +298,7 @@ CmdDelete_Click_Error:
 
             If gm.Make(UI.Company.Code, Codes, Names, Surnames, Types, MilesCards, Tickets, PGs, CCS, _
                         TypeOpe, D1, D2, CBC, SGrp1, SGrp2, SGrp3, _
-                        CodType, BDetail, BDetailGroup, frmClient.DefInstance.MyStatusBar) Then
+                        nbGrp, BDetail, BDetailGroup, frmClient.DefInstance.MyStatusBar) Then
                 ' Restores the typed end date so the header and UI.EndDate show the calendar day,
                 ' not the 23:59:59 bound passed to Make.
                 D2.Value = CDate(mskDateEnd.Text)
@@ -311,7 +311,7 @@ CmdDelete_Click_Error:
                     ReportName.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
 
-                gm.Edit(EDest.EDViewer, CType(SGrp1, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp2, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp3, GReportClient.GDeclaration.EJounalGrpCriteria), CodType, BDetail, BDetailGroup, ReportName, CBC)
+                gm.Edit(EDest.EDViewer, CType(SGrp1, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp2, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp3, GReportClient.GDeclaration.EJounalGrpCriteria), nbGrp, BDetail, BDetailGroup, ReportName, CBC)
                 ' The period just run becomes the application-wide default that Load reads into
                 ' new forms.
                 UI.StartDate.Value = D1.Value

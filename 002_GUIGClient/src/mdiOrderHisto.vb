@@ -241,7 +241,7 @@ L0:
         Dim Grp1, Grp2 As GUIGeski.GDeclaration.EReportCriteria
         Dim Grp3 As GUIGeski.GDeclaration.EReportCriteria
         Dim DateDeb, DateFin As New GBasic.GBDate
-        Dim Grp4 As Short
+        Dim nbGrp As Short
         Dim PartialReportTitle As New GBasic.GBString
         Dim CalendarCode As GBasic.GBString = Nothing
         Dim bDetail, bDetailGroup As Boolean
@@ -271,12 +271,12 @@ L0:
 		InitCollections()
 		
 		If GReportClientGRCGlobal_definst.GRC.Init() Then
-			' Grp4 starts at 0 and is only given a value by UI.GiveGrp.
+			' nbGrp starts at 0 and is only given a value by UI.GiveGrp.
 			Grp1 = CShort(lstGrp1.BoundText)
 			Grp2 = CShort(lstGrp2.BoundText)
             Grp3 = CShort(lstGrp3.BoundText)
 
-			UI.GiveGrp(Grp1, Grp2, Grp3, Grp4)
+			UI.GiveGrp(Grp1, Grp2, Grp3, nbGrp)
             bDetailGroup = chkDetailGroup.CheckState = System.Windows.Forms.CheckState.Checked
             bDetail = chkDetail.CheckState = System.Windows.Forms.CheckState.Checked
             ' With no calendar chosen, CalendarCode stays Nothing, which is what Make and Header
@@ -285,7 +285,7 @@ L0:
                 CalendarCode = New GBasic.GBString
                 CalendarCode.Value = GcmbCalendar.BoundText
             End If
-            bOk = R.Make(UI.Company.Code, Orders, Codes, Names, Surnames, Types, Status, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, PartiallyProduced, OrderType, DateDeb, DateFin, CalendarCode, Grp1, Grp2, Grp3, Grp4, bDetail, bDetailGroup, frmClient.DefInstance.MyStatusBar)
+            bOk = R.Make(UI.Company.Code, Orders, Codes, Names, Surnames, Types, Status, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, PartiallyProduced, OrderType, DateDeb, DateFin, CalendarCode, Grp1, Grp2, Grp3, nbGrp, bDetail, bDetailGroup, frmClient.DefInstance.MyStatusBar)
             If bOk Then
                 'Edition de l'entete
                 DateFin.Value = CDate(mskDateEnd.Text)
@@ -300,7 +300,7 @@ L0:
                     PartialReportTitle.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
 
-                R.Edit(0, Grp1, Grp2, Grp3, Grp4, bDetail, bDetailGroup, PartialReportTitle, CalendarCode)
+                R.Edit(0, Grp1, Grp2, Grp3, nbGrp, bDetail, bDetailGroup, PartialReportTitle, CalendarCode)
                 UI.StartDate.Value = DateDeb.Value
                 UI.EndDate.Value = DateFin.Value
             End If

@@ -233,7 +233,7 @@ LINE0:
 		Dim Criteria3 As GUIGeski.GDeclaration.EReportCriteria
 		Dim D1 As New GBasic.GBDate
 		Dim D2 As New GBasic.GBDate
-		Dim CumulType As Short
+		Dim nbGrp As Short
 		Dim Detail As Boolean
 		Dim Check As Boolean
 		Dim RepName As New GBasic.GBString
@@ -270,7 +270,7 @@ LINE0:
             Criteria1 = CShort(lstGrp1.BoundText)
             Criteria2 = CShort(lstGrp2.BoundText)
             Criteria3 = CShort(lstGrp3.BoundText)
-            GUIGClient.GGlobal.UI.GiveGrp(Criteria1, Criteria2, Criteria3, CumulType)
+            GUIGClient.GGlobal.UI.GiveGrp(Criteria1, Criteria2, Criteria3, nbGrp)
             Detail = (chkDetailGroup.CheckState = System.Windows.Forms.CheckState.Checked)
             Check = (chkDetail.CheckState = System.Windows.Forms.CheckState.Checked)
             ' An empty BoundText means no calendar, so Make, Header and Edit receive Nothing.
@@ -278,7 +278,7 @@ LINE0:
                 CalendarValue = New GBasic.GBString
                 CalendarValue.Value = GcmbCalendar.BoundText
             End If
-            If R.Make(GUIGClient.GGlobal.UI.Company.Code, Codes, Names, Surnames, Types, Badges, Cards, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, Families, D1, D2, CalendarValue, Criteria1, Criteria2, Criteria3, CumulType, Check, Detail, frmClient.DefInstance.MyStatusBar) = True Then
+            If R.Make(GUIGClient.GGlobal.UI.Company.Code, Codes, Names, Surnames, Types, Badges, Cards, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, Families, D1, D2, CalendarValue, Criteria1, Criteria2, Criteria3, nbGrp, Check, Detail, frmClient.DefInstance.MyStatusBar) = True Then
                 'UPGRADE_WARNING: Couldn't resolve default property of object D2.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 D2.Value = mskDateEnd.Text
                 ' D2 has just been reset from mskDateEnd, so the header and the stored UI.EndDate
@@ -290,7 +290,7 @@ LINE0:
                     'UPGRADE_WARNING: Couldn't resolve default property of object RepName.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     RepName.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
-                R.Edit(GUI.GReportViewer.DestinationEnum.Screen, Criteria1, Criteria2, Criteria3, CumulType, Check, Detail, RepName, CalendarValue)
+                R.Edit(GUI.GReportViewer.DestinationEnum.Screen, Criteria1, Criteria2, Criteria3, nbGrp, Check, Detail, RepName, CalendarValue)
                 ' These dates are what the next sales window shows in Load.
                 GUIGClient.GGlobal.UI.StartDate.Value = D1.Value
                 GUIGClient.GGlobal.UI.EndDate.Value = D2.Value
