@@ -154,10 +154,10 @@ Friend Class mdiOrderHisto
 	Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
         Dim i As Short
 
-        On Error GoTo L0
+        On Error GoTo CmdDelete_Click_Error
 
-        ' The row to delete is the grid's current bookmark. Any runtime error jumps to L0, which
-        ' also skips UpdateContext.
+        ' The row to delete is the grid's current bookmark. Any runtime error jumps to
+        ' CmdDelete_Click_Error, which also skips UpdateContext.
         i = CShort(List.Bookmark)
 		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.ETMBDelete) = VB.MsgBoxResult.Yes Then
 			' The count is lowered before the row is removed. Grid edits are flushed only while at
@@ -183,7 +183,7 @@ Friend Class mdiOrderHisto
 		End If
 		
 		UpdateContext()
-L0: 
+CmdDelete_Click_Error: 
 	End Sub
 	
 	Private Sub cmdNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNew.Click

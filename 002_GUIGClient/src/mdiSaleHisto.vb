@@ -155,7 +155,7 @@ Friend Class mdiSaleHisto
 	
 	Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
 		' Any error jumps to the end and skips the refresh and UpdateContext.
-		On Error GoTo LINE0
+		On Error GoTo CmdDelete_Click_Error
 		Dim ix As Short = List.Bookmark
 		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDelete) = MsgBoxResult.Yes Then
 			' nbList is decremented before the grid is touched. UpdateData runs only while rows
@@ -178,7 +178,7 @@ Friend Class mdiSaleHisto
 			If nbList = 0 Then cmdDelete.Enabled = False
 		End If
 		UpdateContext()
-LINE0: 
+CmdDelete_Click_Error: 
 	End Sub
 	
 	Private Sub cmdNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNew.Click
