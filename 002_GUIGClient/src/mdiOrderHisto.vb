@@ -189,14 +189,14 @@ CmdDelete_Click_Error:
 	Private Sub cmdNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNew.Click
 		'Nouvelle restriction
 		
-		Dim F As GUIGeski.GCriteria
+		Dim Crit As GUIGeski.GCriteria
 		
-		F = New GUIGeski.GCriteria
-		F.Criteria.Value = CStr(GUIGeski.GDeclaration.EReportCriteria.ERCOrderStatus)
-		F.Egality.Value = True
-		F.Value.Value = ""
-		F.Name.Value = ""
-        If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EGeski), UI.Company, F, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
+		Crit = New GUIGeski.GCriteria
+		Crit.Criteria.Value = CStr(GUIGeski.GDeclaration.EReportCriteria.ERCOrderStatus)
+		Crit.Egality.Value = True
+		Crit.Value.Value = ""
+		Crit.Name.Value = ""
+        If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EGeski), UI.Company, Crit, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
             nbList = nbList + 1
             ' The first criterion sizes X to one row of four columns. Later ones flush grid edits,
             ' then add a row, and the new criterion is written to the last index, nbList - 1.
@@ -206,12 +206,12 @@ CmdDelete_Click_Error:
             Else
                 X.Redim(0, nbList - 1, 0, 3)
             End If
-            X.Value(nbList - 1, CCRIT) = CLng(F.Criteria.Value)
+            X.Value(nbList - 1, CCRIT) = CLng(Crit.Criteria.Value)
             ' Include/exclude is stored as ECEgal or ECDiff. List_FetchRowStyle shows ECEgal rows
             ' in blue and all others in red.
-            X.Value(nbList - 1, CEGAL) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.ECEgal, GUIGeski.GDeclaration.EEgalCriteria.ECDiff))
-            X.Value(nbList - 1, CVALUE) = F.Value.Value
-            X.Value(nbList - 1, CNAME) = F.Name.Value
+            X.Value(nbList - 1, CEGAL) = CLng(IIf(Crit.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.ECEgal, GUIGeski.GDeclaration.EEgalCriteria.ECDiff))
+            X.Value(nbList - 1, CVALUE) = Crit.Value.Value
+            X.Value(nbList - 1, CNAME) = Crit.Name.Value
             List.Bookmark = nbList - 1
             List.Refresh()
             cmdDelete.Enabled = True
@@ -1014,24 +1014,24 @@ CmdDelete_Click_Error:
 	End Sub
 	
 	Private Sub cmdEdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEdit.Click
-		Dim F As GUIGeski.GCriteria
+		Dim Crit As GUIGeski.GCriteria
 		Dim i As Short
 		
 		i = CShort(List.Bookmark)
 
 
-            F = New GUIGeski.GCriteria
-            F.Criteria.Value = CStr(X.Value(i, CCRIT))
-            F.Value.Value = CStr(X.Value(i, CVALUE))
-            F.Egality.Value = X.Value(i, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.ECEgal
-            F.Name.Value = CStr(X.Value(i, CNAME))
-            If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EGeski), UI.Company, F, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
-                ' Rows are changed only when the dialog returns OK and F.Label.Value is True.
-                If F.Label.Value Then
-                    X.Value(i, CCRIT) = CLng(F.Criteria.Value)
-                    X.Value(i, CEGAL) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.ECEgal, GUIGeski.GDeclaration.EEgalCriteria.ECDiff))
-                    X.Value(i, CVALUE) = F.Value.Value
-                    X.Value(i, CNAME) = F.Name.Value
+            Crit = New GUIGeski.GCriteria
+            Crit.Criteria.Value = CStr(X.Value(i, CCRIT))
+            Crit.Value.Value = CStr(X.Value(i, CVALUE))
+            Crit.Egality.Value = X.Value(i, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.ECEgal
+            Crit.Name.Value = CStr(X.Value(i, CNAME))
+            If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EGeski), UI.Company, Crit, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
+                ' Rows are changed only when the dialog returns OK and Crit.Label.Value is True.
+                If Crit.Label.Value Then
+                    X.Value(i, CCRIT) = CLng(Crit.Criteria.Value)
+                    X.Value(i, CEGAL) = CLng(IIf(Crit.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.ECEgal, GUIGeski.GDeclaration.EEgalCriteria.ECDiff))
+                    X.Value(i, CVALUE) = Crit.Value.Value
+                    X.Value(i, CNAME) = Crit.Name.Value
                     List.Refresh()
                 End If
             End If
