@@ -214,10 +214,10 @@ CmdDelete_Click_Error:
     Private Sub cmdPeriod_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPeriod.Click
         Dim D1 As New GBasic.GBDate
         Dim D2 As New GBasic.GBDate
-        Dim Selected As New GBasic.GBBoolean
-        GUIGeskiGUIGlobal_definst.GUG.ShowPeriod(D1, D2, Selected)
-        ' The date fields are filled only when Selected.Value comes back False.
-        If Not Selected.Value Then
+        Dim Cancel As New GBasic.GBBoolean
+        GUIGeskiGUIGlobal_definst.GUG.ShowPeriod(D1, D2, Cancel)
+        ' The date fields are filled only when Cancel.Value comes back False.
+        If Not Cancel.Value Then
             mskDateDeb.Text = D1.DateFormatString
             mskDateEnd.Text = D2.DateFormatString
         End If
@@ -234,8 +234,8 @@ CmdDelete_Click_Error:
 		Dim D1 As New GBasic.GBDate
 		Dim D2 As New GBasic.GBDate
 		Dim nbGrp As Short
+		Dim DetailGroup As Boolean
 		Dim Detail As Boolean
-		Dim Check As Boolean
 		Dim RepName As New GBasic.GBString
 
         Dim CalendarValue As GBasic.GBString = Nothing
@@ -271,14 +271,14 @@ CmdDelete_Click_Error:
             Criteria2 = CShort(lstGrp2.BoundText)
             Criteria3 = CShort(lstGrp3.BoundText)
             GUIGClient.GGlobal.UI.GiveGrp(Criteria1, Criteria2, Criteria3, nbGrp)
-            Detail = (chkDetailGroup.CheckState = System.Windows.Forms.CheckState.Checked)
-            Check = (chkDetail.CheckState = System.Windows.Forms.CheckState.Checked)
+            DetailGroup = (chkDetailGroup.CheckState = System.Windows.Forms.CheckState.Checked)
+            Detail = (chkDetail.CheckState = System.Windows.Forms.CheckState.Checked)
             ' An empty BoundText means no calendar, so Make, Header and Edit receive Nothing.
             If GcmbCalendar.BoundText <> "" Then
                 CalendarValue = New GBasic.GBString
                 CalendarValue.Value = GcmbCalendar.BoundText
             End If
-            If R.Make(GUIGClient.GGlobal.UI.Company.Code, Codes, Names, Surnames, Types, Badges, Cards, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, Families, D1, D2, CalendarValue, Criteria1, Criteria2, Criteria3, nbGrp, Check, Detail, frmClient.DefInstance.MyStatusBar) = True Then
+            If R.Make(GUIGClient.GGlobal.UI.Company.Code, Codes, Names, Surnames, Types, Badges, Cards, Tickets, Units, ProductTypes, CustomerTypes, Validities, PGs, CCS, Families, D1, D2, CalendarValue, Criteria1, Criteria2, Criteria3, nbGrp, Detail, DetailGroup, frmClient.DefInstance.MyStatusBar) = True Then
                 'UPGRADE_WARNING: Couldn't resolve default property of object D2.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 D2.Value = mskDateEnd.Text
                 ' D2 has just been reset from mskDateEnd, so the header and the stored UI.EndDate
@@ -290,7 +290,7 @@ CmdDelete_Click_Error:
                     'UPGRADE_WARNING: Couldn't resolve default property of object RepName.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     RepName.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
-                R.Edit(GUI.GReportViewer.DestinationEnum.Screen, Criteria1, Criteria2, Criteria3, nbGrp, Check, Detail, RepName, CalendarValue)
+                R.Edit(GUI.GReportViewer.DestinationEnum.Screen, Criteria1, Criteria2, Criteria3, nbGrp, Detail, DetailGroup, RepName, CalendarValue)
                 ' These dates are what the next sales window shows in Load.
                 GUIGClient.GGlobal.UI.StartDate.Value = D1.Value
                 GUIGClient.GGlobal.UI.EndDate.Value = D2.Value
@@ -328,10 +328,8 @@ CmdDelete_Click_Error:
         ' stored set mirrors the grid exactly. A new model has nothing to delete.
         If Create = False Then Value = Report.DeleteAllCriteria(False)
         If Value = True Then
-            ' Report.detail stores chkDetail and Report.Check stores chkDetailGroup. DisplayReport
-            ' passes them the other way round, as Check = chkDetail and Detail = chkDetailGroup.
-            ' Load reads them back with this same pairing, so changing only one side crosses the
-            ' two boxes.
+            ' Report.detail stores chkDetail and Report.Check stores chkDetailGroup. Load reads
+            ' them back with this same pairing, so changing only one side crosses the two boxes.
             Report.CumulType = CShort(lstGrp1.BoundText)
             Report.CumulType2 = CShort(lstGrp2.BoundText)
             Report.CumulType3 = CShort(lstGrp3.BoundText)
