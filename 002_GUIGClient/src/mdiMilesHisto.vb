@@ -246,7 +246,7 @@ CmdDelete_Click_Error:
         Dim BDetail As Boolean
 
         Dim gm As GReportClient.GReportMileHisto
-        Dim CBC As GBasic.GBString
+        Dim CalendarCode As GBasic.GBString
 
 
         Me.Refresh()
@@ -288,21 +288,21 @@ CmdDelete_Click_Error:
 
             gm = New GReportClient.GReportMileHisto
 
-            CBC = Nothing
-            ' CBC stays Nothing when no calendar is chosen, and is passed that way to Make, Header
-            ' and Edit.
+            CalendarCode = Nothing
+            ' CalendarCode stays Nothing when no calendar is chosen, and is passed that way to Make,
+            ' Header and Edit.
             If Me.GcmbCalendar.BoundText <> "" Then
-                CBC = New GBasic.GBString
-                CBC.Value = Me.GcmbCalendar.BoundText
+                CalendarCode = New GBasic.GBString
+                CalendarCode.Value = Me.GcmbCalendar.BoundText
             End If
 
             If gm.Make(UI.Company.Code, Codes, Names, Surnames, Types, MilesCards, Tickets, PGs, CCS, _
-                        TypeOpe, D1, D2, CBC, SGrp1, SGrp2, SGrp3, _
+                        TypeOpe, D1, D2, CalendarCode, SGrp1, SGrp2, SGrp3, _
                         nbGrp, BDetail, BDetailGroup, frmClient.DefInstance.MyStatusBar) Then
                 ' Restores the typed end date so the header and UI.EndDate show the calendar day,
                 ' not the 23:59:59 bound passed to Make.
                 D2.Value = CDate(mskDateEnd.Text)
-                gm.Header(UI.Company, SCompanys, Codes, Names, Surnames, Types, MilesCards, Tickets, PGs, CCS, TypeOpe, D1, D2, CBC)
+                gm.Header(UI.Company, SCompanys, Codes, Names, Surnames, Types, MilesCards, Tickets, PGs, CCS, TypeOpe, D1, D2, CalendarCode)
 
                 Dim ReportName As GBasic.GBString = New GBasic.GBString()
                 ' A model name is shown in the viewer only for a labelled model and when
@@ -311,7 +311,7 @@ CmdDelete_Click_Error:
                     ReportName.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
 
-                gm.Edit(EDest.EDViewer, CType(SGrp1, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp2, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp3, GReportClient.GDeclaration.EJounalGrpCriteria), nbGrp, BDetail, BDetailGroup, ReportName, CBC)
+                gm.Edit(EDest.EDViewer, CType(SGrp1, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp2, GReportClient.GDeclaration.EJounalGrpCriteria), CType(SGrp3, GReportClient.GDeclaration.EJounalGrpCriteria), nbGrp, BDetail, BDetailGroup, ReportName, CalendarCode)
                 ' The period just run becomes the application-wide default that Load reads into
                 ' new forms.
                 UI.StartDate.Value = D1.Value
@@ -826,7 +826,7 @@ CmdDelete_Click_Error:
 		'-----------------------------
 		Dim SQLQuery As String
 		Dim ResSet As GBasic.GMDBResultSet
-		Dim Ok As Integer
+		Dim nbrcomp As Integer
 
 
         'Instanciation de la collection de résultat
@@ -858,9 +858,9 @@ CmdDelete_Click_Error:
         Me.lstExp.BoundColumn = "CCode"
         Me.lstExp.ListField = "Name"
         '
-        Call GDataGDGlobal_definst.GD.ExecuteQueryWithResult(SQLQuery, ResSet, Ok)
+        Call GDataGDGlobal_definst.GD.ExecuteQueryWithResult(SQLQuery, ResSet, nbrcomp)
         ' Disables the company list when ExecuteQueryWithResult reports 1.
-        If Ok = 1 Then lstExp.GEnabled = False
+        If nbrcomp = 1 Then lstExp.GEnabled = False
         ' A new model starts on the current company. An existing one shows the company stored in
         ' its criteria.
         If Create Then
