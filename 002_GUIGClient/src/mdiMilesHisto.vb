@@ -189,7 +189,7 @@ CmdDelete_Click_Error:
 
         ' Column 0's value items, filled by InitLimitationsList, supply the criterion types the
         ' dialog offers.
-        rep = GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.e_Report), GGlobal.UI.Company, Criteria, List.Columns(0).ValueItems)
+        rep = GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.e_Report), GGlobal.UI.Company, Criteria, List.Columns(CCRIT).ValueItems)
 		If rep = vbOK Then
 			nbList = nbList + 1
 			' The first row needs X redimensioned to one row. Later rows are inserted at the new
@@ -548,7 +548,7 @@ CmdDelete_Click_Error:
 		Call LoadGRPList()
 		' Limits must be filled before InitLimitationsList reads it just below.
 		Call LoadLimitations()
-		Call GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, CShort(0), CShort(1), Limits)
+		Call GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, CCRIT, CEGAL, Limits)
 		
 		If Not Create Then
 			Call GGlobal.MGUIGClient.FindReport(UI.Company.Code, GDeclaration.EReportType.ERTMilesHisto, Me.RCode, Report)
@@ -670,19 +670,19 @@ CmdDelete_Click_Error:
 		'------------------------------------
 		'Chargement des informations
 		'------------------------------------
-        Me.Text = GGlobal.MMessage.FindMessage(22, 0)
-        Me.fraDate.Text = GGlobal.MMessage.FindMessage(22, 7)
-		Me.lblCalendar.Text = GGlobal.MMessage.FindMessage(22, 10)
-		Me.SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(22, 5)
-		Me.SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(22, 6)
-		Me.chkDetailGroup.Text = GGlobal.MMessage.FindMessage(22, 11)
-		Me.chkDetail.Text = GGlobal.MMessage.FindMessage(22, 9)
-        Me.lblexp.Text = GGlobal.MMessage.FindMessage(22, 3)
-		Me.List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(22, 1)
-		Me.List.Columns(CVALUE).Caption = GGlobal.MMessage.FindMessage(22, 2)
-		Me.List.Columns(CNAME).Caption = GGlobal.MMessage.FindMessage(22, 4)
-		sErrorMessage = GGlobal.MMessage.FindMessage(22, 8)
-		Me.cmdCopy.Text = GGlobal.MMessage.FindMessage(22, 12)
+        Me.Text = GGlobal.MMessage.FindMessage(22, ELabel.ETitle)
+        Me.fraDate.Text = GGlobal.MMessage.FindMessage(22, ELabel.EFraDates)
+		Me.lblCalendar.Text = GGlobal.MMessage.FindMessage(22, ELabel.ElblCalendar)
+		Me.SSTab1.TabPages(0).Text = GGlobal.MMessage.FindMessage(22, ELabel.ETab1)
+		Me.SSTab1.TabPages(1).Text = GGlobal.MMessage.FindMessage(22, ELabel.ETab2)
+		Me.chkDetailGroup.Text = GGlobal.MMessage.FindMessage(22, ELabel.EchkDetailGroup)
+		Me.chkDetail.Text = GGlobal.MMessage.FindMessage(22, ELabel.EchkDetail)
+        Me.lblexp.Text = GGlobal.MMessage.FindMessage(22, ELabel.Elblexp)
+		Me.List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(22, ELabel.EColCrit)
+		Me.List.Columns(CVALUE).Caption = GGlobal.MMessage.FindMessage(22, ELabel.EColvalue)
+		Me.List.Columns(CNAME).Caption = GGlobal.MMessage.FindMessage(22, ELabel.EColName)
+		sErrorMessage = GGlobal.MMessage.FindMessage(22, ELabel.ErrorMessage)
+		Me.cmdCopy.Text = GGlobal.MMessage.FindMessage(22, ELabel.EcmdCopy)
 		
 		lblDeb.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGmDeb)
 		lblEnd.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EGmEnd)
@@ -775,7 +775,7 @@ CmdDelete_Click_Error:
         ' X may have no rows while the grid still asks for styles.
         If X.NumberOfRows <> 0 Then
             'UPGRADE_WARNING: Couldn't resolve default property of object X.Value(e.Row, CEGAL). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-            If X.Value(e.Row, CEGAL) = 0 Then
+            If X.Value(e.Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.ECEgal Then
                 e.CellStyle.ForeColor = Color.Blue
             Else
                 e.CellStyle.ForeColor = Color.Red
@@ -948,10 +948,10 @@ CmdDelete_Click_Error:
 		'UPGRADE_WARNING: Couldn't resolve default property of object X.Value(row, CVALUE). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Cr.Value.Value = CStr(X.Value(row, CVALUE))
 		'UPGRADE_WARNING: Couldn't resolve default property of object X.Value(row, CEGAL). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		Cr.Egality.Value = (X.Value(row, CEGAL) = 0)
+		Cr.Egality.Value = (X.Value(row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.ECEgal)
 		'UPGRADE_WARNING: Couldn't resolve default property of object X.Value(row, CNAME). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 		Cr.Name.Value = CStr(X.Value(row, CNAME))
-        rep = GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.e_Report), GGlobal.UI.Company, Cr, List.Columns(0).ValueItems)
+        rep = GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.e_Report), GGlobal.UI.Company, Cr, List.Columns(CCRIT).ValueItems)
 		
 		'--------------------------
 		'Modification de la ligne

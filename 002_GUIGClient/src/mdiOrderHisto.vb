@@ -300,14 +300,14 @@ CmdDelete_Click_Error:
                     PartialReportTitle.Value = Report.Label.Value & " (" & Report.Code.Value & ")"
                 End If
 
-                R.Edit(0, Grp1, Grp2, Grp3, nbGrp, bDetail, bDetailGroup, PartialReportTitle, CalendarCode)
+                R.Edit(GUI.GReportViewer.DestinationEnum.Screen, Grp1, Grp2, Grp3, nbGrp, bDetail, bDetailGroup, PartialReportTitle, CalendarCode)
                 UI.StartDate.Value = DateDeb.Value
                 UI.EndDate.Value = DateFin.Value
             End If
 
             ' The status bar is reset whether or not Make succeeded, and the cursor on every
             ' path. The error is shown only on failure.
-            frmClient.DefInstance.MyStatusBar.State(1, "")
+            frmClient.DefInstance.MyStatusBar.State(GUI.GStatusBar.PaneEnum.EPState, "")
             If Not bOk Then
                 GUI.GErrorMessage.Display(GBasicGBGlobal_definst.GB.Error, True, "", "", Nothing)
             End If
@@ -579,7 +579,7 @@ CmdDelete_Click_Error:
 		
 		LoadLimitations()
         ' Limits must be filled first, since the grid's criterion choices are built from it.
-        GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, 0, 1, Limits)
+        GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, CCRIT, CEGAL, Limits)
 		If Not Create Then
             ' The model must be loaded here, before its calendar, detail flags and grouping are
             ' read. LoadList later reads its criteria too.

@@ -53,8 +53,7 @@ Friend Class mdiSaleHisto
     End Enum
 
     ''' <summary>
-    ''' Column indexes into X and into the grid bound to it. InitCollections reads the value column
-    ''' with the literal 2.
+    ''' Column indexes into X and into the grid bound to it.
     ''' </summary>
     Private Const CCRIT As Short = 0
     Private Const CEGAL As Short = 1
@@ -183,11 +182,11 @@ CmdDelete_Click_Error:
 	
 	Private Sub cmdNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNew.Click
 		Dim Crit As New GUIGeski.GCriteria
-		Crit.Criteria.Value = 38
-		Crit.Egality.Value = 1
+		Crit.Criteria.Value = GUIGeski.GDeclaration.EReportCriteria.EReportCodeName
+		Crit.Egality.Value = True
 		Crit.Value.Value = ""
 		Crit.Name.Value = ""
-		If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GeskiBase), GGlobal.UI.Company, Crit, List.Columns(0).ValueItems) = System.Windows.Forms.DialogResult.OK Then
+		If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GeskiBase), GGlobal.UI.Company, Crit, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
                 nbList = nbList + 1
                 ' The first row sizes X afresh with Redim, since after loading with no criteria X
                 ' may have no rows. Later rows go through Insert after pending grid edits are
@@ -486,7 +485,7 @@ CmdDelete_Click_Error:
         LoadGRPList()
         LoadLimitations()
         ' Limits lists the criterion types offered in the grid's first column.
-        GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, 0, 1, Limits)
+        GUIGeskiGUIGlobal_definst.GUG.InitLimitationsList(List, CCRIT, CEGAL, Limits)
 
         If Create = False Then
             GGlobal.MGUIGClient.FindReport(GGlobal.UI.Company.Code, GDeclaration.EReportType.ERTSaleHisto, RCode, Report)
@@ -565,7 +564,7 @@ CmdDelete_Click_Error:
 		List.UpdateData()
 		For i = 0 To nbList - 1
 			' Rows whose value is blank or "*" add no criterion to any collection.
-			If (Trim(CStr(X.Value(i, 2))) = "") Or (Trim(CStr(X.Value(i, 2))) = "*") Then
+			If (Trim(CStr(X.Value(i, CVALUE))) = "") Or (Trim(CStr(X.Value(i, CVALUE))) = "*") Then
 			Else
 				Call GGlobal.FillColCrit(CInt(X.Value(i, CCRIT)), CInt(X.Value(i, CEGAL)), CStr(X.Value(i, CVALUE)), CStr(X.Value(i, CNAME)), GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, Codes, SCodes)
 				Call GGlobal.FillColCrit(CInt(X.Value(i, CCRIT)), CInt(X.Value(i, CEGAL)), CStr(X.Value(i, CVALUE)), CStr(X.Value(i, CNAME)), GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, Names, SNames)
@@ -621,9 +620,9 @@ CmdDelete_Click_Error:
         se1 = GGlobal.MMessage.FindMessage(7, ELabel.E1)
         se2 = GGlobal.MMessage.FindMessage(7, ELabel.E2)
         ' Column 1 (CEGAL) keeps its designer caption.
-        List.Columns(0).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColCrit)
-        List.Columns(2).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColvalue)
-		List.Columns(3).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColName)
+        List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColCrit)
+        List.Columns(CVALUE).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColvalue)
+		List.Columns(CNAME).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColName)
 		chkDetail.Text = GGlobal.MMessage.FindMessage(7, ELabel.EchkDetail)
 		cmdNew.Text = GGlobal.MMessage.FindMessage(7, ELabel.EcmdNew)
 		cmdDelete.Text = GGlobal.MMessage.FindMessage(7, ELabel.EcmdSup)
@@ -843,7 +842,7 @@ CmdDelete_Click_Error:
         Crit.Value.Value = X.Value(ix, CVALUE)
         Crit.Egality.Value = (X.Value(ix, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.EEgal)
         Crit.Name.Value = X.Value(ix, CNAME)
-        If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GeskiBase), GGlobal.UI.Company, Crit, List.Columns(0).ValueItems) = System.Windows.Forms.DialogResult.OK Then
+        If GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.GeskiBase), GGlobal.UI.Company, Crit, List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
             ' The edits are written back only when Crit.Label.Value is true.
             If Crit.Label.Value Then
                 X.Value(ix, CCRIT) = CLng(Crit.Criteria.Value)
