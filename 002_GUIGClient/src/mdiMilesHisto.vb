@@ -118,8 +118,8 @@ Friend Class mdiMilesHisto
             With MyCopy
                 .Report = Report
                 .RType = GDeclaration.EReportType.ERTMilesHisto
-                .RDefaultCode = RTrim(LTrim(Me.RCode.Value))
-                .RDefaultLabel = RTrim(LTrim(Me.RLabel))
+                .RDefaultCode = Trim(Me.RCode.Value)
+                .RDefaultLabel = Trim(Me.RLabel)
                 .ShowDialog()
                 ' When .cal is set, nothing is saved and Create keeps its value.
                 If .cal Then
@@ -157,7 +157,7 @@ Friend Class mdiMilesHisto
             ' The cursor moves to the previous row, or stays on row 0 when the first row was
             ' deleted.
             If nbList > 0 Then
-                If i > CShort(0) Then
+                If i > 0 Then
                     List.Bookmark = i - 1
                 Else
                     List.Bookmark = 0
@@ -181,7 +181,7 @@ CmdDelete_Click_Error:
 		Dim Criteria As New GUIGeski.GCriteria
 		
 		With Criteria
-			.Criteria.Value = CStr(GUIGeski.GDeclaration.EReportCriteria.ERCodes)
+			.Criteria.Value = GUIGeski.GDeclaration.EReportCriteria.ERCodes
 			.Egality.Value = True 
 			.Value.Value = ""
 			.Name.Value = ""
@@ -958,7 +958,7 @@ CmdDelete_Click_Error:
 		'--------------------------
 		If rep = vbOK Then
 			'UPGRADE_WARNING: Couldn't resolve default property of object Cr.Label.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-			If CBool(Cr.Label.Value) Then
+			If Cr.Label.Value Then
 				X.Value(row, CCRIT) = CLng(Cr.Criteria.Value)
 				X.Value(row, CEGAL) = CLng(IIf(Cr.Egality.Value = True, GUIGeski.GDeclaration.EEgalCriteria.ECEgal, GUIGeski.GDeclaration.EEgalCriteria.ECDiff))
 				X.Value(row, CVALUE) = Cr.Value.Value

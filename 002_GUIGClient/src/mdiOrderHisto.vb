@@ -192,7 +192,7 @@ CmdDelete_Click_Error:
 		Dim Crit As GUIGeski.GCriteria
 		
 		Crit = New GUIGeski.GCriteria
-		Crit.Criteria.Value = CStr(GUIGeski.GDeclaration.EReportCriteria.ERCOrderStatus)
+		Crit.Criteria.Value = GUIGeski.GDeclaration.EReportCriteria.ERCOrderStatus
 		Crit.Egality.Value = True
 		Crit.Value.Value = ""
 		Crit.Name.Value = ""
@@ -586,10 +586,10 @@ CmdDelete_Click_Error:
             MGUIGClient.FindReport(UI.Company.Code, GDeclaration.EReportType.ERTOrderHisto, RCode, Report)
 
 			GcmbCalendar.BoundText = Report.CalendarCode.Value
-            chkDetail.CheckState = CType(IIf(Report.detail.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked), System.Windows.Forms.CheckState)
+            chkDetail.CheckState = If(Report.detail.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
             ' With bComponentsLoaded already True, this assignment raises the check handler and so
             ' updates the grouping lists.
-            chkDetailGroup.CheckState = CType(IIf(Report.Check.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked), System.Windows.Forms.CheckState)
+            chkDetailGroup.CheckState = If(Report.Check.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
 
 			lstGrp1.BoundText = CStr(Report.CumulType)
             lstGrp2.BoundText = CStr(Report.CumulType2)
@@ -809,7 +809,7 @@ CmdDelete_Click_Error:
 		
 		On Error GoTo 0
 		
-		frmClient.MDIs.Remove((MDIKey))
+		frmClient.MDIs.Remove(MDIKey)
 		
 		GcmbCalendar.GConnectClose()
 	End Sub
@@ -962,7 +962,7 @@ CmdDelete_Click_Error:
 			Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.ERCCompanyCode, Crit)
 			If Ok And Crit.Count > 0 Then
 				' Only the first stored company criterion is used to preselect lstExp.
-				Companys.Value = Crit.Item(CShort(1)).Value.Value
+				Companys.Value = Crit.Item(1).Value.Value
 			End If
 		End If
 		

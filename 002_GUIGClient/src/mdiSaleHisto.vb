@@ -493,8 +493,8 @@ CmdDelete_Click_Error:
 			GcmbCalendar.BoundText = Report.CalendarCode.Value
 			' Setting these states raises the change handlers, which are already active because
 			' bComponentsLoaded is True.
-			chkDetail.CheckState = CInt(IIf(Report.detail.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked))
-			chkDetailGroup.CheckState = CInt(IIf(Report.Check.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked))
+			chkDetail.CheckState = If(Report.detail.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
+			chkDetailGroup.CheckState = If(Report.Check.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
 			lstGrp1.BoundText = CStr(Report.CumulType)
 			lstGrp2.BoundText = CStr(Report.CumulType2)
 			lstGrp3.BoundText = CStr(Report.CumulType3)
@@ -722,15 +722,15 @@ CmdDelete_Click_Error:
         lstGrp1.DatabaseName = GGCLientGGCGlobal_definst.GGC.MDataBaseName
         lstGrp1.Language = GBasicGBGlobal_definst.GB.Language
         lstGrp1.Domain = GData.EDomain.EDGeskiReportGroup
-        lstGrp1.BoundText = CStr(0)
+        lstGrp1.BoundText = "0"
         lstGrp2.DatabaseName = GGCLientGGCGlobal_definst.GGC.MDataBaseName
         lstGrp2.Language = GBasicGBGlobal_definst.GB.Language
         lstGrp2.Domain = GData.EDomain.EDGeskiReportGroup
-        lstGrp2.BoundText = CStr(0)
+        lstGrp2.BoundText = "0"
         lstGrp3.DatabaseName = GGCLientGGCGlobal_definst.GGC.MDataBaseName
         lstGrp3.Language = GBasicGBGlobal_definst.GB.Language
         lstGrp3.Domain = GData.EDomain.EDGeskiReportGroup
-        lstGrp3.BoundText = CStr(0)
+        lstGrp3.BoundText = "0"
 
     End Sub
     Private Sub LoadList()
@@ -813,24 +813,24 @@ CmdDelete_Click_Error:
 
         If Ok Then
             Dim Crit As New GReportClient.GCollectionGCriteria
-            Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCompany, GUIGeski.GDeclaration.EReportCriteria), Crit)
+            Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCompany, Crit)
             ' Only the first company criterion is used, and the collection is indexed from 1.
             If Ok And Crit.Count > 0 Then Companys.Value = Crit.Item(1).Value.Value
         End If
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, GUIGeski.GDeclaration.EReportCriteria), Codes)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, GUIGeski.GDeclaration.EReportCriteria), Names)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportSurname, GUIGeski.GDeclaration.EReportCriteria), Surnames)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportType, GUIGeski.GDeclaration.EReportCriteria), Types)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportTicket, GUIGeski.GDeclaration.EReportCriteria), Tickets)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportGeskiUnit, GUIGeski.GDeclaration.EReportCriteria), Units)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportProduct, GUIGeski.GDeclaration.EReportCriteria), ProductTypes)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCustomerType, GUIGeski.GDeclaration.EReportCriteria), CustomerTypes)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCardValidity, GUIGeski.GDeclaration.EReportCriteria), Validities)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportPG, GUIGeski.GDeclaration.EReportCriteria), PGs)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCCS, GUIGeski.GDeclaration.EReportCriteria), CCS)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportBadge, GUIGeski.GDeclaration.EReportCriteria), Badges)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportCard, GUIGeski.GDeclaration.EReportCriteria), Cards)
-        If Ok Then Ok = Report.LoadCriteria(CType(GUIGeski.GDeclaration.EReportCriteria.EReportFamilyCard, GUIGeski.GDeclaration.EReportCriteria), Families)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, Codes)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, Names)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportSurname, Surnames)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportType, Types)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportTicket, Tickets)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportGeskiUnit, Units)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportProduct, ProductTypes)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCustomerType, CustomerTypes)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCardValidity, Validities)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportPG, PGs)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCCS, CCS)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportBadge, Badges)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCard, Cards)
+        If Ok Then Ok = Report.LoadCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFamilyCard, Families)
 
     End Sub
 	Private Sub cmdEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEdit.Click
