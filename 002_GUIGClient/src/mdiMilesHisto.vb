@@ -580,15 +580,15 @@ CmdDelete_Click_Error:
     ''' The nine criterion types that can be added on this screen.
     ''' </summary>
     Private Sub LoadLimitations()
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERCodes))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERNames))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERSurnames))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERCustomerTypes))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERMilesCards))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERTickets))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERPGs))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERCC))
-        Limits.Add(CInt(GUIGeski.GDeclaration.EReportCriteria.ERTypeOpe))
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERCodes)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERNames)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERSurnames)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERCustomerTypes)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERMilesCards)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERTickets)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERPGs)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERCC)
+        Limits.Add(GUIGeski.GDeclaration.EReportCriteria.ERTypeOpe)
     End Sub
 	
 	''' <summary>
