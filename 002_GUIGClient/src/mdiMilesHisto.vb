@@ -198,7 +198,7 @@ CmdDelete_Click_Error:
 				List.UpdateData()
 				X.Insert(1, nbList - 1)
 			Else
-				X.Redim(CCRIT, nbList - 1, CCRIT, CNAME)
+				X.Redim(0, nbList - 1, CCRIT, CNAME)
 			End If
 			X.Value(nbList - 1, CCRIT) = CLng(Criteria.Criteria.Value)
 			' The edit dialog and the row colouring both treat a stored 0 as equality. This
@@ -879,7 +879,7 @@ CmdDelete_Click_Error:
         '-------------------------------------------
         'Dimmensionmenet du tableau
         '-------------------------------------------
-        X.Redim(CCRIT, nbList - 1, CCRIT, CNAME)
+        X.Redim(0, nbList - 1, CCRIT, CNAME)
         '-------------------------------------
         'Chargement du tableau
         nbList = 0
