@@ -168,13 +168,13 @@ Friend Class mdiPaymentHisto
         ' the title.
         If Not Create Then
             GGlobal.MGUIGClient.FindReport(GGlobal.UI.Company.Code, GDeclaration.EReportType.ERTPaymentHisto, RCode, Report)
-            Me.GcmbCalendar.BoundText = CType(Report, GUIReport).CalendarCode.Value
-            Me.chkDetailGroup.CheckState = IIf(CType(Report, GUIReport).Check.Value, _
+            Me.GcmbCalendar.BoundText = Report.CalendarCode.Value
+            Me.chkDetailGroup.CheckState = IIf(Report.Check.Value, _
                 Windows.Forms.CheckState.Checked, Windows.Forms.CheckState.Unchecked)
-            Me.lstGrp1.BoundText = CType(Report, GUIReport).CumulType
-            Me.lstGrp2.BoundText = CType(Report, GUIReport).CumulType2
-            Me.lstGrp3.BoundText = CType(Report, GUIReport).CumulType3
-            Me.chkDetail.CheckState = IIf(CType(Report, GUIReport).detail.Value, _
+            Me.lstGrp1.BoundText = Report.CumulType
+            Me.lstGrp2.BoundText = Report.CumulType2
+            Me.lstGrp3.BoundText = Report.CumulType3
+            Me.chkDetail.CheckState = IIf(Report.detail.Value, _
                 Windows.Forms.CheckState.Checked, Windows.Forms.CheckState.Unchecked)
             Me.Text = Me.Text & " - " & Report.Code.Value
         End If
@@ -680,20 +680,20 @@ EndFor:
 
         ' An existing report loses all its criteria before the current ones are added. Saving
         ' therefore replaces the whole criteria set instead of merging with it.
-        If Not Create Then retour = CType(Report, GUIReport).DeleteAllCriteria()
+        If Not Create Then retour = Report.DeleteAllCriteria()
         If retour Then
             ' The grouping levels are stored as Byte values of their bound codes.
-            CType(Report, GUIReport).CumulType = CType(lstGrp1.BoundText, Byte)
-            CType(Report, GUIReport).CumulType2 = CType(lstGrp2.BoundText, Byte)
-            CType(Report, GUIReport).CumulType3 = CType(lstGrp3.BoundText, Byte)
-            CType(Report, GUIReport).detail.Value = (chkDetail.CheckState = Windows.Forms.CheckState.Checked)
-            CType(Report, GUIReport).Check.Value = (chkDetailGroup.CheckState = Windows.Forms.CheckState.Checked)
-            CType(Report, GUIReport).CalendarCode.Value = GcmbCalendar.BoundText
+            Report.CumulType = CType(lstGrp1.BoundText, Byte)
+            Report.CumulType2 = CType(lstGrp2.BoundText, Byte)
+            Report.CumulType3 = CType(lstGrp3.BoundText, Byte)
+            Report.detail.Value = (chkDetail.CheckState = Windows.Forms.CheckState.Checked)
+            Report.Check.Value = (chkDetailGroup.CheckState = Windows.Forms.CheckState.Checked)
+            Report.CalendarCode.Value = GcmbCalendar.BoundText
 
             If Create Then
-                retour = CType(Report, GUIReport).AddNew()
+                retour = Report.AddNew()
             Else
-                retour = CType(Report, GUIReport).Update()
+                retour = Report.Update()
             End If
 
             'Save Companies requested
@@ -704,7 +704,7 @@ EndFor:
 
                     Crit.Egality.Value = True
                     Crit.Value.Value = Companys.Value
-                    retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCompany, Crit)
+                    retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCompany, Crit)
                 End If
             End If
 
@@ -712,7 +712,7 @@ EndFor:
                 If Not Codes Is Nothing Then
                     length = Codes.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCode, Codes.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCode, Codes.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
@@ -722,7 +722,7 @@ EndFor:
                 If Not Names Is Nothing Then
                     length = Names.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRName, Names.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRName, Names.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
@@ -733,7 +733,7 @@ EndFor:
                 If Not Surnames Is Nothing Then
                     length = Surnames.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRSurname, Surnames.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRSurname, Surnames.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
@@ -743,7 +743,7 @@ EndFor:
                 If Not Types Is Nothing Then
                     length = Types.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ECardType, Types.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ECardType, Types.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
@@ -753,7 +753,7 @@ EndFor:
                 If Not Pays Is Nothing Then
                     length = Pays.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCountry, Pays.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCountry, Pays.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
@@ -763,7 +763,7 @@ EndFor:
                 If Not CCS Is Nothing Then
                     length = CCS.Count
                     For i = 1 To length
-                        retour = CType(Report, GUIReport).AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCCs, CCS.Item(i))
+                        retour = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EGCRCCs, CCS.Item(i))
                         If Not retour Then Exit For
                     Next i
                 End If
