@@ -404,7 +404,7 @@ EndProcedure:
         ' With no rows, X has nothing to read, so the default style is kept.
         If X.NumberOfRows = 0 Then Exit Sub
         ' Column 1 is CEGAL. Equality rows are shown in blue and exclusion rows in red.
-        If X.Value(e.Row, 1) = GUIGeski.GDeclaration.EEgalCriteria.Egal Then
+        If X.Value(e.Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.Egal Then
             e.CellStyle.ForeColor = System.Drawing.Color.Blue
         Else
             e.CellStyle.ForeColor = System.Drawing.Color.Red

@@ -246,27 +246,27 @@ Friend Class mdiPaymentOrderHisto
 
 #Region "Message"
     Private Sub LoadMessage()
-        cmdNew.Text = GGlobal.MMessage.FindMessage(16, 4)               'cmd New
-        cmdDelete.Text = GGlobal.MMessage.FindMessage(16, 5)            'cmd Delete
+        cmdNew.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdNew)  'cmd New
+        cmdDelete.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdDelete) 'cmd Delete
         cmdEdit.Text = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EMeditButton)            'cmd Edit
-        Text = GGlobal.MMessage.FindMessage(16, 0)                      ' Titre
-        cmdClose.Text = GGlobal.MMessage.FindMessage(16, 3)             'cmd Close
-        SSTab1.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(16, 10)
-        SSTab1.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(16, 11)
-        cmdReport.Text = GGlobal.MMessage.FindMessage(16, 6)            'cmd Report
-        fraDate.Text = GGlobal.MMessage.FindMessage(16, 12)             'fra date
-        lblDeb.Text = GGlobal.MMessage.FindMessage(16, 13)              'lbl deb
-        lblEnd.Text = GGlobal.MMessage.FindMessage(16, 14)              'lbl end
-        se1 = GGlobal.MMessage.FindMessage(16, 15)                      'msgbox 1
-        se2 = GGlobal.MMessage.FindMessage(16, 16)                      'msgbox 2
-        cmdSave.Text = GGlobal.MMessage.FindMessage(16, 8)              'cmd save
-        chkDetail.Text = GGlobal.MMessage.FindMessage(16, 17)           'chk detail
-        List.Columns.Item(0).Caption = GGlobal.MMessage.FindMessage(16, 1)     ' Colonne Critere
-        List.Columns.Item(2).Caption = GGlobal.MMessage.FindMessage(16, 2)     ' Colonne Valeur
-        List.Columns.Item(3).Caption = GGlobal.MMessage.FindMessage(16, 20)     ' Colonne Nom
-        lblCalendar.Text = GGlobal.MMessage.FindMessage(16, 18)         'lblcalendrier
-        chkDetailGroup.Text = GGlobal.MMessage.FindMessage(16, 19)      'chk detail group
-        cmdSaveTo.Text = GGlobal.MMessage.FindMessage(16, 9)
+        Text = GGlobal.MMessage.FindMessage(16, ELabel.ETitle)          ' Titre
+        cmdClose.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdClose) 'cmd Close
+        SSTab1.TabPages.Item(0).Text = GGlobal.MMessage.FindMessage(16, ELabel.ETab1)
+        SSTab1.TabPages.Item(1).Text = GGlobal.MMessage.FindMessage(16, ELabel.ETab2)
+        cmdReport.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdReport) 'cmd Report
+        fraDate.Text = GGlobal.MMessage.FindMessage(16, ELabel.EFraDates) 'fra date
+        lblDeb.Text = GGlobal.MMessage.FindMessage(16, ELabel.EDateDeb) 'lbl deb
+        lblEnd.Text = GGlobal.MMessage.FindMessage(16, ELabel.EDateFin) 'lbl end
+        se1 = GGlobal.MMessage.FindMessage(16, ELabel.E1)               'msgbox 1
+        se2 = GGlobal.MMessage.FindMessage(16, ELabel.E2)               'msgbox 2
+        cmdSave.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdSave) 'cmd save
+        chkDetail.Text = GGlobal.MMessage.FindMessage(16, ELabel.EchkDetail) 'chk detail
+        List.Columns.Item(CCRIT).Caption = GGlobal.MMessage.FindMessage(16, ELabel.EColCrit) ' Colonne Critere
+        List.Columns.Item(CVALUE).Caption = GGlobal.MMessage.FindMessage(16, ELabel.EColValu) ' Colonne Valeur
+        List.Columns.Item(CNAME).Caption = GGlobal.MMessage.FindMessage(16, ELabel.EColName) ' Colonne Nom
+        lblCalendar.Text = GGlobal.MMessage.FindMessage(16, ELabel.ElblCalendar) 'lblcalendrier
+        chkDetailGroup.Text = GGlobal.MMessage.FindMessage(16, ELabel.EchkDetailGroup) 'chk detail group
+        cmdSaveTo.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdSaveTo)
     End Sub
 #End Region
 
@@ -428,10 +428,10 @@ Friend Class mdiPaymentOrderHisto
             End If
 
             'transfert dans la grille
-            X.Value(nbList - 1, 0) = CLng(F.Criteria.Value)
-            X.Value(nbList - 1, 1) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
-            X.Value(nbList - 1, 2) = F.Value.Value
-            X.Value(nbList - 1, 3) = F.Name.Value
+            X.Value(nbList - 1, CCRIT) = CLng(F.Criteria.Value)
+            X.Value(nbList - 1, CEGAL) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
+            X.Value(nbList - 1, CVALUE) = F.Value.Value
+            X.Value(nbList - 1, CNAME) = F.Name.Value
 
             ' The new row becomes the selected row.
             List.Bookmark = nbList - 1
@@ -618,7 +618,7 @@ err_del:
         If X.NumberOfRows <> 0 Then
             ' Column CEGAL holds 0 for rows that the edit dialog treats as equality. Those rows
             ' are drawn in blue and all others in red.
-            If X.Value(e.Row, 1) = 0 Then
+            If X.Value(e.Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal Then
                 e.CellStyle.ForeColor = System.Drawing.Color.Blue
             Else
                 e.CellStyle.ForeColor = System.Drawing.Color.Red
@@ -965,7 +965,7 @@ err_del:
         If IsDate(mskDateEnd.Text) Then GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
         ' The title is rebuilt from the base message before the code is appended, so repeated
         ' saves do not stack the suffix.
-        Text = GGlobal.MMessage.FindMessage(16, 0)
+        Text = GGlobal.MMessage.FindMessage(16, ELabel.ETitle)
         Text = Text & " - " & Report.Code.Value
 
         frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.Default
@@ -986,7 +986,7 @@ err_del:
         F.Value.Value = X.Value(Row, CVALUE)
         ' This reverses the mapping used when a row is written: a CEGAL value of 0 is read back as
         ' equality.
-        F.Egality.Value = IIf(X.Value(Row, CEGAL) = 0, True, False)
+        F.Egality.Value = X.Value(Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal
         F.Name.Value = X.Value(Row, CNAME)
 
         If UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EPayment), GGlobal.UI.Company, F, _
