@@ -647,7 +647,7 @@ EndFor:
             ' day the user entered, not the extended time.
             dateEnd.Value = CDate(mskDateEnd.Text)
             ReportToPrint.Header(GGlobal.UI.Company, SCompanys, Codes, Names, Surnames, Types, Pays, CCS, dateDeb, dateEnd, strCalendarCode)
-            ReportToPrint.Edit(0, grp1, grp2, grp3, order, detail, detailgrp, strError, strCalendarCode)
+            ReportToPrint.Edit(GUI.GReportViewer.DestinationEnum.EScreen, grp1, grp2, grp3, order, detail, detailgrp, strError, strCalendarCode)
             ' The period is kept globally so the next screen opens with it.
             GGlobal.UI.StartDate.Value = dateDeb.Value
             GGlobal.UI.EndDate.Value = dateEnd.Value

@@ -198,7 +198,7 @@ Friend Class mdiPaymentOrderHisto
             GcmbCalendar.BoundText = Report.CalendarCode.Value
 
             'Mise a jour de la case regroupement
-            chkDetailGroup.CheckState = IIf(Report.Check.Value, 1, 0)
+            chkDetailGroup.CheckState = IIf(Report.Check.Value, CheckState.Checked, CheckState.Unchecked)
 
             'mise a jour des cumul type
             lstGrp1.BoundText = CStr(Report.CumulType)
@@ -206,7 +206,7 @@ Friend Class mdiPaymentOrderHisto
             lstGrp3.BoundText = CStr(Report.CumulType3)
 
             'mise a jour du detail
-            chkDetail.CheckState = IIf(Report.detail.Value, 1, 0)
+            chkDetail.CheckState = IIf(Report.detail.Value, CheckState.Checked, CheckState.Unchecked)
 
             'Chargement des Criteres
             Text = Text & " - " & Report.Code.Value
@@ -348,18 +348,18 @@ Friend Class mdiPaymentOrderHisto
     Private Sub LoadGRPList()
         lstGrp1.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
         lstGrp1.DatabaseName = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MDataBaseName
-        lstGrp1.Domain = 18
-        lstGrp1.BoundText = 12
+        lstGrp1.Domain = GReportClient.GDeclaration.EDomGPaymentHistoGroup
+        lstGrp1.BoundText = GReportClient.GDeclaration.EPaymentHistoGrpCriteria.NoGPaymentHistoGroup
 
         lstGrp2.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
         lstGrp2.DatabaseName = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MDataBaseName
-        lstGrp2.Domain = 18
-        lstGrp2.BoundText = 12
+        lstGrp2.Domain = GReportClient.GDeclaration.EDomGPaymentHistoGroup
+        lstGrp2.BoundText = GReportClient.GDeclaration.EPaymentHistoGrpCriteria.NoGPaymentHistoGroup
 
         lstGrp3.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
         lstGrp3.DatabaseName = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MDataBaseName
-        lstGrp3.Domain = 18
-        lstGrp3.BoundText = 12
+        lstGrp3.Domain = GReportClient.GDeclaration.EDomGPaymentHistoGroup
+        lstGrp3.BoundText = GReportClient.GDeclaration.EPaymentHistoGrpCriteria.NoGPaymentHistoGroup
     End Sub
 
 #End Region
@@ -660,7 +660,7 @@ err_del:
         SQLQuery = SQLQuery & " FROM Calendar"
         ' The calendars are limited to the current company and to Type 3.
         SQLQuery = SQLQuery & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
-        SQLQuery = SQLQuery & " AND Type=" & 3
+        SQLQuery = SQLQuery & " AND Type=" & GCalendarBase.EType.EPaymentDate
 
         GcmbCalendar.DSN = UpgradeSupport.GDataGDGlobal_definst.GD.DSN
         GcmbCalendar.SQL = SQLQuery
@@ -687,7 +687,7 @@ err_del:
             ' The grouping box can be changed only while a calendar is selected.
             chkDetailGroup.Enabled = GcmbCalendar.BoundText <> ""
             If GcmbCalendar.BoundText = "" Then
-                chkDetailGroup.CheckState = 1
+                chkDetailGroup.CheckState = CheckState.Checked
             End If
             cmdEdit.Enabled = nbList > 0
             ' The report can be shown only while both dates form a valid period.
@@ -703,12 +703,12 @@ err_del:
         If bComponentsLoaded Then
             ' Unchecking the grouping box disables the three grouping lists and the detail box,
             ' and also clears the detail box.
-            lstGrp1.GEnabled = chkDetailGroup.CheckState = 1
-            lstGrp2.GEnabled = chkDetailGroup.CheckState = 1
-            lstGrp3.GEnabled = chkDetailGroup.CheckState = 1
-            chkDetail.Enabled = chkDetailGroup.CheckState = 1
-            If chkDetailGroup.CheckState = 0 Then
-                chkDetail.CheckState = 0
+            lstGrp1.GEnabled = chkDetailGroup.CheckState = CheckState.Checked
+            lstGrp2.GEnabled = chkDetailGroup.CheckState = CheckState.Checked
+            lstGrp3.GEnabled = chkDetailGroup.CheckState = CheckState.Checked
+            chkDetail.Enabled = chkDetailGroup.CheckState = CheckState.Checked
+            If chkDetailGroup.CheckState = CheckState.Unchecked Then
+                chkDetail.CheckState = CheckState.Unchecked
             End If
             UpdateContext()
         End If
@@ -757,8 +757,8 @@ err_del:
         UpgradeSupport.GReportClientGRCGlobal_definst.GRC.Init()
 
         'Detail
-        CDetail = chkDetail.CheckState = 1
-        CDetailGroup = chkDetailGroup.CheckState = 1
+        CDetail = chkDetail.CheckState = CheckState.Checked
+        CDetailGroup = chkDetailGroup.CheckState = CheckState.Checked
 
         CGrp1 = lstGrp1.BoundText
         CGrp2 = lstGrp2.BoundText
@@ -850,8 +850,8 @@ err_del:
             Report.CumulType = CShort(lstGrp1.BoundText)
             Report.CumulType2 = CShort(lstGrp2.BoundText)
             Report.CumulType3 = CShort(lstGrp3.BoundText)
-            Report.detail.Value = chkDetail.CheckState = 1
-            Report.Check.Value = chkDetailGroup.CheckState = 1
+            Report.detail.Value = chkDetail.CheckState = CheckState.Checked
+            Report.Check.Value = chkDetailGroup.CheckState = CheckState.Checked
 
             Report.CalendarCode.Value = GcmbCalendar.BoundText
 
