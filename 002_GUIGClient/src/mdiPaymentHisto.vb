@@ -239,7 +239,6 @@ Friend Class mdiPaymentHisto
     Private Sub LoadList()
         Dim SSql As String
         Dim RsTmp As GBasic.GMDBResultSet = Nothing
-        Dim nbr As Integer
 
         Companys = New GBasic.GBString
         Companys.Value = "" 'Default Company Creating
@@ -262,8 +261,7 @@ Friend Class mdiPaymentHisto
         lstExp.SQL = SSql
         lstExp.BoundColumn = "CCode"
         lstExp.ListField = "Name"
-        Call UpgradeSupport.GDataGDGlobal_definst.GD.ExecuteQueryWithResult(SSql, RsTmp, nbr)
-        nbrcomp = CType(nbr, Short)
+        Call UpgradeSupport.GDataGDGlobal_definst.GD.ExecuteQueryWithResult(SSql, RsTmp, nbrcomp)
         ' With only one company there is nothing to choose, so the company list is disabled.
         If nbrcomp = 1 Then lstExp.GEnabled = False
         ' A new report defaults to the current company. A saved report shows its stored company,

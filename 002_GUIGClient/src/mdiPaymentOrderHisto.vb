@@ -201,9 +201,9 @@ Friend Class mdiPaymentOrderHisto
             chkDetailGroup.CheckState = IIf(Report.Check.Value, CheckState.Checked, CheckState.Unchecked)
 
             'mise a jour des cumul type
-            lstGrp1.BoundText = CStr(Report.CumulType)
-            lstGrp2.BoundText = CStr(Report.CumulType2)
-            lstGrp3.BoundText = CStr(Report.CumulType3)
+            lstGrp1.BoundText = Report.CumulType
+            lstGrp2.BoundText = Report.CumulType2
+            lstGrp3.BoundText = Report.CumulType3
 
             'mise a jour du detail
             chkDetail.CheckState = IIf(Report.detail.Value, CheckState.Checked, CheckState.Unchecked)
@@ -237,7 +237,7 @@ Friend Class mdiPaymentOrderHisto
         lstExp.GConnectClose()
 
         On Error GoTo 0
-        frmClient.MDIs.Remove((MDIKey))
+        frmClient.MDIs.Remove(MDIKey)
         GcmbCalendar.GConnectClose()
 
     End Sub
@@ -274,7 +274,6 @@ Friend Class mdiPaymentOrderHisto
     Private Sub LoadList()
         Dim SelectQuery As String
         Dim RO As GBasic.GMDBResultSet = Nothing
-        Dim nbe As New GBasic.GBString
         'Init
         Companys = New GBasic.GBString
         Companys.Value = ""
@@ -455,8 +454,7 @@ Friend Class mdiPaymentOrderHisto
         ' The row is taken before the confirmation box, so the row deleted is the one selected
         ' when the button was clicked.
         Row = List.Bookmark
-        Dim argTypeMessageBox1 As GUI.GDeclaration.ETypeMessageBox = GUI.GDeclaration.ETypeMessageBox.EWar
-        Rep = GUI.GMessageBox.Display(argTypeMessageBox1)
+        Rep = GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EWar)
         If Rep = MsgBoxResult.Yes Then
 
             ' The count drops before the delete. When the last row is removed, UpdateData is
@@ -881,8 +879,8 @@ err_del:
         If bresult Then
             If Not Codes Is Nothing Then
                 ' The collections are 1-based, so the loops run from 1 to Count.
-                For i = 1 To CType(Codes.Count, Short)
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserCode, Codes.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To Codes.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserCode, Codes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -891,9 +889,8 @@ err_del:
 
         If bresult Then
             If Not Names Is Nothing Then
-                Dim CountName As Short = CType(Names.Count, Short)
-                For i = 1 To CountName
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserName, Names.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To Names.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserName, Names.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -902,9 +899,8 @@ err_del:
 
         If bresult Then
             If Not Surnames Is Nothing Then
-                Dim CountSur As Short = CType(Surnames.Count, Short)
-                For i = 1 To CountSur
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserSurname, Surnames.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To Surnames.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EUserSurname, Surnames.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -913,9 +909,8 @@ err_del:
 
         If bresult Then
             If Not Types Is Nothing Then
-                Dim CountType As Short = CType(Types.Count, Short)
-                For i = 1 To CountType
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EOrderTypeCode, Types.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To Types.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EOrderTypeCode, Types.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -923,9 +918,8 @@ err_del:
 
         If bresult Then
             If Not Status Is Nothing Then
-                Dim CountType As Short = CType(Status.Count, Short)
-                For i = 1 To CountType
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EOrderStatus, Status.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To Status.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EOrderStatus, Status.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -934,9 +928,8 @@ err_del:
         'PaymentTypes
         If bresult Then
             If Not PaymentTypes Is Nothing Then
-                Dim CountType As Short = CType(PaymentTypes.Count, Short)
-                For i = 1 To CountType
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EPaymentTypeCode, PaymentTypes.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To PaymentTypes.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EPaymentTypeCode, PaymentTypes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -945,9 +938,8 @@ err_del:
         'Groupe Manag
         If bresult Then
             If Not CCS Is Nothing Then
-                Dim CountGroup As Short = CType(CCS.Count, Short)
-                For i = 1 To CountGroup
-                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ECCCode, CCS.Item(CInt(i)), GUIGeski.GDeclaration.ECriteriaType.ECString)
+                For i = 1 To CCS.Count
+                    bresult = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.ECCCode, CCS.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECString)
                     If Not bresult Then Exit For
                 Next i
             End If
@@ -958,7 +950,7 @@ err_del:
 
         ' The combined outcome of all the steps is passed to EndTransaction. Once bresult turns
         ' False, every later write step is skipped.
-        UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction((bresult))
+        UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction(bresult)
 
         'maj de la periode en cours
         If IsDate(mskDateDeb.Text) Then GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
