@@ -133,7 +133,7 @@ Friend Class mdiPaymentHisto
         If Display Then
             ' When the form is opened from the desktop, the report is launched once after the form
             ' is shown. Display is cleared so later activations do not run it again.
-            Static q As GUI.GLaunch = New GUI.GLaunch(AddressOf Me.cmdReport.PerformClick)
+            Static ReportLaunch As GUI.GLaunch = New GUI.GLaunch(AddressOf Me.cmdReport.PerformClick)
             Display = False
         End If
     End Sub
@@ -589,7 +589,7 @@ EndFor:
         Dim grp1 As GReportClient.GDeclaration.EPaymentHistoGrpCriteria
         Dim grp2 As GReportClient.GDeclaration.EPaymentHistoGrpCriteria
         Dim grp3 As GReportClient.GDeclaration.EPaymentHistoGrpCriteria
-        Dim order As Short
+        Dim nbGrp As Short
         Dim detail As Boolean
         Dim detailgrp As Boolean
         Dim strError As New GBasic.GBString
@@ -628,8 +628,8 @@ EndFor:
         grp1 = CType(lstGrp1.BoundText, GReportClient.GDeclaration.EPaymentHistoGrpCriteria)
         grp2 = CType(lstGrp2.BoundText, GReportClient.GDeclaration.EPaymentHistoGrpCriteria)
         grp3 = CType(lstGrp3.BoundText, GReportClient.GDeclaration.EPaymentHistoGrpCriteria)
-        ' GiveGrp fills order from the three grouping levels.
-        GGlobal.UI.GiveGrp(grp1, grp2, grp3, order)
+        ' GiveGrp fills nbGrp from the three grouping levels.
+        GGlobal.UI.GiveGrp(grp1, grp2, grp3, nbGrp)
 
 
         ' strCalendarCode stays Nothing when no calendar is chosen, and the report then uses the
@@ -639,13 +639,13 @@ EndFor:
             strCalendarCode.Value = GcmbCalendar.BoundText
         End If
 
-        Made = ReportToPrint.Make(GGlobal.UI.Company.Code, Pays, Codes, Names, Surnames, Types, CCS, dateDeb, dateEnd, strCalendarCode, grp1, grp2, grp3, order, detail, detailgrp, frmClient.DefInstance.MyStatusBar)
+        Made = ReportToPrint.Make(GGlobal.UI.Company.Code, Pays, Codes, Names, Surnames, Types, CCS, dateDeb, dateEnd, strCalendarCode, grp1, grp2, grp3, nbGrp, detail, detailgrp, frmClient.DefInstance.MyStatusBar)
         If Made Then
             ' The typed end date is restored here, so the header and the stored period show the
             ' day the user entered, not the extended time.
             dateEnd.Value = CDate(mskDateEnd.Text)
             ReportToPrint.Header(GGlobal.UI.Company, SCompanys, Codes, Names, Surnames, Types, Pays, CCS, dateDeb, dateEnd, strCalendarCode)
-            ReportToPrint.Edit(GUI.GReportViewer.DestinationEnum.EScreen, grp1, grp2, grp3, order, detail, detailgrp, strError, strCalendarCode)
+            ReportToPrint.Edit(GUI.GReportViewer.DestinationEnum.EScreen, grp1, grp2, grp3, nbGrp, detail, detailgrp, strError, strCalendarCode)
             ' The period is kept globally so the next screen opens with it.
             GGlobal.UI.StartDate.Value = dateDeb.Value
             GGlobal.UI.EndDate.Value = dateEnd.Value

@@ -153,7 +153,7 @@ Friend Class mdiPaymentOrderHisto
             ' Because the launcher is Static, it is built only on the first activation that
             ' reaches this point. Display is then cleared so that later activations do not ask for
             ' the report again.
-            Static LGUILaunch As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
+            Static ReportLaunch As New GUI.GLaunch(AddressOf cmdReport.PerformClick)
             Display = False
         End If
 
@@ -403,16 +403,16 @@ Friend Class mdiPaymentOrderHisto
 
 #Region "Nouveau critere"
     Private Sub cmdNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNew.Click
-        Dim F As New GUIGeski.GCriteria
+        Dim Crit As New GUIGeski.GCriteria
 
         'Init standard
-        F.Criteria.Value = GUIGeski.GDeclaration.EReportCriteria.EPaymentTypeCode
-        F.Egality.Value = True
-        F.Value.Value = ""
-        F.Name.Value = ""
+        Crit.Criteria.Value = GUIGeski.GDeclaration.EReportCriteria.EPaymentTypeCode
+        Crit.Egality.Value = True
+        Crit.Value.Value = ""
+        Crit.Name.Value = ""
 
         ''customisation
-        If UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EPayment), GGlobal.UI.Company, F, _
+        If UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EPayment), GGlobal.UI.Company, Crit, _
         List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
             'on change de cellule
             nbList = nbList + 1
@@ -427,10 +427,10 @@ Friend Class mdiPaymentOrderHisto
             End If
 
             'transfert dans la grille
-            X.Value(nbList - 1, CCRIT) = CLng(F.Criteria.Value)
-            X.Value(nbList - 1, CEGAL) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
-            X.Value(nbList - 1, CVALUE) = F.Value.Value
-            X.Value(nbList - 1, CNAME) = F.Name.Value
+            X.Value(nbList - 1, CCRIT) = CLng(Crit.Criteria.Value)
+            X.Value(nbList - 1, CEGAL) = CLng(IIf(Crit.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
+            X.Value(nbList - 1, CVALUE) = Crit.Value.Value
+            X.Value(nbList - 1, CNAME) = Crit.Name.Value
 
             ' The new row becomes the selected row.
             List.Bookmark = nbList - 1
@@ -719,7 +719,7 @@ err_del:
         Dim MyReport As New GReportClient.GReportPaymentOrderHisto
         Dim StartDate As New GBasic.GBDate
         Dim EndDate As New GBasic.GBDate
-        Dim MyOut As Short
+        Dim nbGrp As Short
         Dim CGrp1, CGrp2, CGrp3 As GReportClient.GDeclaration.EPaymentHistoGrpCriteria
         Dim CDetail As Boolean
         Dim CDetailGroup As Boolean
@@ -762,9 +762,9 @@ err_del:
         CGrp2 = lstGrp2.BoundText
         CGrp3 = lstGrp3.BoundText
 
-        ' MyOut is filled by GiveGrp from the three grouping choices and passed on to Make and
+        ' nbGrp is filled by GiveGrp from the three grouping choices and passed on to Make and
         ' Edit.
-        GGlobal.UI.GiveGrp(CGrp1, CGrp2, CGrp3, MyOut)
+        GGlobal.UI.GiveGrp(CGrp1, CGrp2, CGrp3, nbGrp)
 
         ' With no calendar selected, Calendar stays Nothing, and Make, Header and Edit receive
         ' Nothing.
@@ -792,7 +792,7 @@ err_del:
         CGrp1, _
         CGrp2, _
         CGrp3, _
-        MyOut, _
+        nbGrp, _
         CDetail, _
         CDetailGroup, _
         frmClient.DefInstance.MyStatusBar)
@@ -806,7 +806,7 @@ err_del:
             MyReport.Header(GGlobal.UI.Company, SCompanys, Codes, Names, Surnames, Types, Status, PaymentTypes, CCS, StartDate, EndDate, Calendar)
             'Recuperation du report et de la config.
             'on edit le report
-            MyReport.Edit(GUI.GReportViewer.DestinationEnum.EScreen, CGrp1, CGrp2, CGrp3, MyOut, CDetail, CDetailGroup, Comments, Calendar)
+            MyReport.Edit(GUI.GReportViewer.DestinationEnum.EScreen, CGrp1, CGrp2, CGrp3, nbGrp, CDetail, CDetailGroup, Comments, Calendar)
 
             'sauvegarde de la periode 
             GGlobal.UI.StartDate.Value = StartDate.Value
@@ -968,27 +968,27 @@ err_del:
 #Region "Edition"
     Private Sub cmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEdit.Click
 
-        Dim F As New GUIGeski.GCriteria
+        Dim Crit As New GUIGeski.GCriteria
         Dim Row As Short
 
         Row = List.Bookmark
 
         'Init standard
-        F.Criteria.Value = X.Value(Row, CCRIT)
-        F.Value.Value = X.Value(Row, CVALUE)
+        Crit.Criteria.Value = X.Value(Row, CCRIT)
+        Crit.Value.Value = X.Value(Row, CVALUE)
         ' This reverses the mapping used when a row is written: a CEGAL value of 0 is read back as
         ' equality.
-        F.Egality.Value = X.Value(Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal
-        F.Name.Value = X.Value(Row, CNAME)
+        Crit.Egality.Value = X.Value(Row, CEGAL) = GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal
+        Crit.Name.Value = X.Value(Row, CNAME)
 
-        If UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EPayment), GGlobal.UI.Company, F, _
+        If UpgradeSupport.GUIGeskiGUIGlobal_definst.GUG.ShowCriteria(UpgradeSupport.GGPLApplication_definst.GetApplicationIcon(GPLApplication.ApplicationEnum.EPayment), GGlobal.UI.Company, Crit, _
         List.Columns(CCRIT).ValueItems) = System.Windows.Forms.DialogResult.OK Then
-            ' Even after OK, the row changes only when F.Label.Value is True.
-            If F.Label.Value = True Then
-                X.Value(Row, CCRIT) = CLng(F.Criteria.Value)
-                X.Value(Row, CEGAL) = CLng(IIf(F.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
-                X.Value(Row, CVALUE) = F.Value.Value
-                X.Value(Row, CNAME) = F.Name.Value
+            ' Even after OK, the row changes only when Crit.Label.Value is True.
+            If Crit.Label.Value = True Then
+                X.Value(Row, CCRIT) = CLng(Crit.Criteria.Value)
+                X.Value(Row, CEGAL) = CLng(IIf(Crit.Egality.Value, GUIGeski.GDeclaration.EEgalCriteria.CriteriaEgal, GUIGeski.GDeclaration.EEgalCriteria.CriteriaNotEgal))
+                X.Value(Row, CVALUE) = Crit.Value.Value
+                X.Value(Row, CNAME) = Crit.Name.Value
                 List.Refresh()
             End If
         End If
