@@ -645,13 +645,13 @@ EndFor:
             ' day the user entered, not the extended time.
             dateEnd.Value = CDate(mskDateEnd.Text)
             ReportToPrint.Header(GGlobal.UI.Company, SCompanys, Codes, Names, Surnames, Types, Pays, CCS, dateDeb, dateEnd, strCalendarCode)
-            ReportToPrint.Edit(GUI.GReportViewer.DestinationEnum.EScreen, grp1, grp2, grp3, nbGrp, detail, detailgrp, strError, strCalendarCode)
+            ReportToPrint.Edit(GUI.GReportViewer.DestinationEnum.Screen, grp1, grp2, grp3, nbGrp, detail, detailgrp, strError, strCalendarCode)
             ' The period is kept globally so the next screen opens with it.
             GGlobal.UI.StartDate.Value = dateDeb.Value
             GGlobal.UI.EndDate.Value = dateEnd.Value
         End If
         ' The status bar is reset whether or not the report was made.
-        frmClient.DefInstance.MyStatusBar.State(1)
+        frmClient.DefInstance.MyStatusBar.State(GStatusBar.PaneEnum.EPState)
         'Printing is finished
         frmClient.DefInstance.Cursor = Windows.Forms.Cursors.Default
         If Not Made Then

@@ -814,7 +814,7 @@ err_del:
         End If
 
         'Efface la barre de status
-        frmClient.DefInstance.MyStatusBar.State(1, "")
+        frmClient.DefInstance.MyStatusBar.State(GStatusBar.PaneEnum.EPState, "")
 
         frmClient.DefInstance.Cursor = System.Windows.Forms.Cursors.Default
         'Tracage messages erreurs si besoin
