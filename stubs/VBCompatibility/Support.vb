@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 ' Stand-in for the VB6 compatibility library, which is not on this machine: only the two calls
-' that frmConfig.4.vb makes.
+' that frmConfig.Lists.vb makes.
 Namespace Microsoft.VisualBasic.Compatibility.VB6
 
     Public Module Support
