@@ -38,7 +38,7 @@ Partial Friend Class frmConfig
 		GComboCause.SelectItemByCodeAndSuffix(GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCause.Value, GGCLientGGCGlobal_definst.GGC.CConfig.ILCause_CompanyCode.Value)
 		GComboHeading.SelectItemByCodeAndSuffix(GGCLientGGCGlobal_definst.GGC.CConfig.InfoListHeading.Value, GGCLientGGCGlobal_definst.GGC.CConfig.ILHeading_CompanyCode.Value)
 		
-		chkSaleHisto.CheckState = IIf(GGCLientGGCGlobal_definst.GGC.CConfig.SaleHisto.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
+		chkSaleHisto.CheckState = If(GGCLientGGCGlobal_definst.GGC.CConfig.SaleHisto.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
 		
 		' Any value other than Badge is shown as the cash desk option.
 		If GGCLientGGCGlobal_definst.GGC.CConfig.IdClient = GGCLient.GDeclaration.EIDClient.Badge Then
@@ -57,8 +57,8 @@ Partial Friend Class frmConfig
 			optOneCard.Checked = False
 		End If
 		
-		chkNVCClientSelection.CheckState = IIf(GGCLientGGCGlobal_definst.GGC.CConfig.NVCClientSelection.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
-		chkWarnIfNotValid.CheckState = IIf(GGCLientGGCGlobal_definst.GGC.CConfig.WarnIfNotValid.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
+		chkNVCClientSelection.CheckState = If(GGCLientGGCGlobal_definst.GGC.CConfig.NVCClientSelection.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
+		chkWarnIfNotValid.CheckState = If(GGCLientGGCGlobal_definst.GGC.CConfig.WarnIfNotValid.Value, System.Windows.Forms.CheckState.Checked, System.Windows.Forms.CheckState.Unchecked)
 		
 		' Captions are set before any tab is removed below, because they address tab pages by
 		' position 0 to 7. Removing a page first would shift those positions or push them out of
@@ -171,12 +171,12 @@ Partial Friend Class frmConfig
 		' check boxes. Otherwise the big layout's flags are read. The order invoice title applies
 		' only to the big format.
 		If GGCLientGGCGlobal_definst.GGC.CConfig.SmallOrderInvoice <> 0 Then
-			GEComboFormat.BoundText = CStr(1)
+			GEComboFormat.BoundText = "1"
 			OI = GGCLientGGCGlobal_definst.GGC.CConfig.SmallOrderInvoice
 			lblOrderInvoiceTitle.Enabled = False
 			txtOrderInvoiceTitle.Enabled = False
 		Else
-			GEComboFormat.BoundText = CStr(0)
+			GEComboFormat.BoundText = "0"
 			OI = GGCLientGGCGlobal_definst.GGC.CConfig.BigOrderInvoice
 			lblOrderInvoiceTitle.Enabled = True
 			txtOrderInvoiceTitle.Enabled = True
@@ -506,7 +506,7 @@ Partial Friend Class frmConfig
 		
 		ServerDate = New GBInteger
 		
-		ServerDate.Value = CType(2, Int16)
+		ServerDate.Value = 2
 		' Results are added only when the call reports success and returns at least one entry.
 		' Otherwise only the blank entry is listed.
 		If GGCardSystemGCSGlobal_definst.GGCS.MakeCardSystemFilteredList(UI.Cashier.CompanyCode, Nothing, ServerDate, Nothing, collCardSystems) Then
@@ -537,11 +537,11 @@ Partial Friend Class frmConfig
 		
 		GEcboOrderInvoice.DatabaseName = UI.MDataBaseName
 		GEcboOrderInvoice.Language = GBasicGBGlobal_definst.GB.Language
-		GEcboOrderInvoice.Domain = CStr(12)
+		GEcboOrderInvoice.Domain = "12"
 		
 		GEComboFormat.Language = GBasicGBGlobal_definst.GB.Language
 		GEComboFormat.DatabaseName = MMessage.Source
-		GEComboFormat.Domain = CStr(20)
+		GEComboFormat.Domain = "20"
 	End Sub
 	
 	Private Sub LoadInfoListCombos()
@@ -571,7 +571,7 @@ Partial Friend Class frmConfig
 		
 		GEComboDuration.Language = GBasicGBGlobal_definst.GB.Language
 		GEComboDuration.DatabaseName = GDataGDGlobal_definst.GD.MMessage.Source
-		GEComboDuration.Domain = CStr(66)
+		GEComboDuration.Domain = "66"
 		
 	End Sub
 End Class

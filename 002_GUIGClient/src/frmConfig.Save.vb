@@ -162,9 +162,9 @@ L0:
 			Ok = Config.WriteString("Parameters", "Picture", mskLogo.Text)
 			
 			If chkReturnList.CheckState = System.Windows.Forms.CheckState.Checked Then 
-				If Ok Then Ok = Config.WriteString("Parameters", "ReturnList", CStr(1))
+				If Ok Then Ok = Config.WriteString("Parameters", "ReturnList", "1")
 			Else
-				If Ok Then Ok = Config.WriteString("Parameters", "ReturnList", CStr(0))
+				If Ok Then Ok = Config.WriteString("Parameters", "ReturnList", "0")
 			End If
 			
 			' The config object is filled from the controls first, so the server update below
@@ -243,7 +243,7 @@ L0:
 	Private Sub InitClientConfig()
 		' No selected card system is stored as an empty code.
 		If cboCardSystem.SelectedIndex >= 0 Then
-			GGCLientGGCGlobal_definst.GGC.CConfig.CardSystemCode.Value = CStr(CInt(DirectCast(cboCardSystem.SelectedItem, GGCardSystem.GCardSystem).Code))
+			GGCLientGGCGlobal_definst.GGC.CConfig.CardSystemCode.Value = CStr(DirectCast(cboCardSystem.SelectedItem, GGCardSystem.GCardSystem).Code)
 		Else
 			GGCLientGGCGlobal_definst.GGC.CConfig.CardSystemCode.Value = ""
 		End If
@@ -265,7 +265,7 @@ L0:
 		
 		' Only Unchecked maps to False, so an indeterminate box is saved as True. The same rule
 		' applies to the two flags below.
-		GGCLientGGCGlobal_definst.GGC.CConfig.SaleHisto.Value = CBool(IIf(chkSaleHisto.CheckState = System.Windows.Forms.CheckState.Unchecked, False, True))
+		GGCLientGGCGlobal_definst.GGC.CConfig.SaleHisto.Value = chkSaleHisto.CheckState <> System.Windows.Forms.CheckState.Unchecked
 		
 		' If neither option is checked, IdClient keeps its previous value. The same holds for
 		' CardQuantity below.
@@ -283,8 +283,8 @@ L0:
 			GGCLientGGCGlobal_definst.GGC.CConfig.CardQuantity = ECardQuantity.MoreCard
 		End If
 		
-		GGCLientGGCGlobal_definst.GGC.CConfig.NVCClientSelection.Value = CBool(IIf(chkNVCClientSelection.CheckState = System.Windows.Forms.CheckState.Unchecked, False, True))
-		GGCLientGGCGlobal_definst.GGC.CConfig.WarnIfNotValid.Value = CBool(IIf(chkWarnIfNotValid.CheckState = System.Windows.Forms.CheckState.Unchecked, False, True))
+		GGCLientGGCGlobal_definst.GGC.CConfig.NVCClientSelection.Value = chkNVCClientSelection.CheckState <> System.Windows.Forms.CheckState.Unchecked
+		GGCLientGGCGlobal_definst.GGC.CConfig.WarnIfNotValid.Value = chkWarnIfNotValid.CheckState <> System.Windows.Forms.CheckState.Unchecked
 		
 		GGCLientGGCGlobal_definst.GGC.CConfig.OrderEndPaymentType.Value = GcboEndPaymentType.GetSelectedCode
 		GGCLientGGCGlobal_definst.GGC.CConfig.OEndPayment_CompanyCode.Value = GcboEndPaymentType.GetSelectedSuffix
