@@ -46,16 +46,16 @@ Private Sub loadGridMoreInfo()
     ' message. With no rows the upper bound is -1 and the loop does not run.
     Z.Redim(0, NbrMI - 1, 0, 3)
 	For n = Z.LowerBound(1) To Z.UpperBound(1)
-        Z.Value(n, 0) = CStr(rsMI.rdoColumns("CodeLabel").Value)
-		Z.Value(n, 1) = MMessage.FindMessage(2, ELabel.ELCorrespondTo)
-        Z.Value(n, 2) = CShort(rsMI.rdoColumns("InfoClient").Value)
-        Z.Value(n, 3) = MMessage.FindMessage(18, CShort(rsMI.rdoColumns("InfoClient").Value))
+        Z.Value(n, CMOREINFO) = CStr(rsMI.rdoColumns("CodeLabel").Value)
+		Z.Value(n, CCORRESP) = MMessage.FindMessage(2, ELabel.ELCorrespondTo)
+        Z.Value(n, CCODE) = CShort(rsMI.rdoColumns("InfoClient").Value)
+        Z.Value(n, CINFOCLIENT) = MMessage.FindMessage(18, CShort(rsMI.rdoColumns("InfoClient").Value))
 		
         More = New GBString
 		' The code is the text before the first space, which the query puts right after the
 		' trimmed Code.
-		z0 = InStr(Z.Value(n, 0), " ")
-		More.Value = VB.Left(Z.Value(n, 0), z0 - 1)
+		z0 = InStr(Z.Value(n, CMOREINFO), " ")
+		More.Value = VB.Left(Z.Value(n, CMOREINFO), z0 - 1)
 		' Each entry is keyed by its row index as text, so row 2 is stored under "2".
 		MoreInfos.Add(More, CStr(n))
 		rsMI.MoveNext()

@@ -240,7 +240,7 @@ Partial Friend Class frmConfig
 		cmdCancel.Text = MMessage.FindMessage(2,1)
 		cmdOK.Text = MMessage.FindMessage(2,2)
 		cmdHelp.Text = MMessage.FindMessage(2,3)
-		SSTab1.TabPages.Item(0).Text = MMessage.FindMessage(2,4)
+		SSTab1.TabPages.Item(TABGLOBAL).Text = MMessage.FindMessage(2,4)
 		fraLoyalty.Text = MMessage.FindMessage(2,40)
 		lblCardSystem.Text = MMessage.FindMessage(2,15)
 		optOneCard.Text = MMessage.FindMessage(2,41)
@@ -260,11 +260,11 @@ Partial Friend Class frmConfig
 		chkSaleHisto.Text = MMessage.FindMessage(2,17)
 		
 		'Family Management
-		SSTab1.TabPages.Item(1).Text = MMessage.FindMessage(2,36)
+		SSTab1.TabPages.Item(TABFAMILY).Text = MMessage.FindMessage(2,36)
 		lblFamilyType.Text = MMessage.FindMessage(2,37)
 		lblFamilyLink.Text = MMessage.FindMessage(2,38)
 		
-		SSTab1.TabPages.Item(2).Text = MMessage.FindMessage(2,21)
+		SSTab1.TabPages.Item(TABORDER).Text = MMessage.FindMessage(2,21)
 		lblEndPaymentType.Text = MMessage.FindMessage(2,22)
 		lblCreditPaymentType.Text = MMessage.FindMessage(2,23)
 		lblCancelReason.Text = MMessage.FindMessage(2,24)
@@ -275,7 +275,7 @@ Partial Friend Class frmConfig
 		lblSupport.Text = MMessage.FindMessage(2,29)
         lblSourceForQueue.Text = MMessage.FindMessage(2, 68)
 		
-		SSTab1.TabPages.Item(3).Text = MMessage.FindMessage(2,67)
+		SSTab1.TabPages.Item(TABINVOICE).Text = MMessage.FindMessage(2,67)
 		lblOrderInvoice.Text = MMessage.FindMessage(2,30)
 		'New Cashdesk
 		lblFormat.Text = MMessage.FindMessage(2,48)
@@ -298,22 +298,22 @@ Partial Friend Class frmConfig
 		lblOrderInvoiceTitle.Text = MMessage.FindMessage(2,69)
 		lblQuoteInvoiceTitle.Text = MMessage.FindMessage(2, 90)
 		'More info
-		SSTab1.TabPages.Item(4).Text = MMessage.FindMessage(2,31)
+		SSTab1.TabPages.Item(TABMOREINFO).Text = MMessage.FindMessage(2,31)
 		lblOut.Text = MMessage.FindMessage(2,32)
 		lblIn.Text = MMessage.FindMessage(2,33)
 		
-		ListMoreInfo.Columns(0).Caption = MMessage.FindMessage(2,44)
-		ListMoreInfo.Columns(3).Caption = MMessage.FindMessage(2,45)
+		ListMoreInfo.Columns(CMOREINFO).Caption = MMessage.FindMessage(2,44)
+		ListMoreInfo.Columns(CINFOCLIENT).Caption = MMessage.FindMessage(2,45)
 		cmdAdd.Text = MMessage.FindMessage(2,34)
 		cmdDelete.Text = MMessage.FindMessage(2,35)
 		
-		SSTab1.TabPages.Item(5).Text = MMessage.FindMessage(2,5)
+		SSTab1.TabPages.Item(TABUI).Text = MMessage.FindMessage(2,5)
 		chkReturnList.Text = MMessage.FindMessage(2,9)
 		lblLogo.Text = MMessage.FindMessage(2,10)
 		' An ellipsis is appended to show that the button opens a further dialog.
 		cmdSearch.Text = MMessage.FindMessage(2,11) & " ..."
 		
-		SSTab1.TabPages.Item(6).Text = MMessage.FindMessage(2, 89)
+		SSTab1.TabPages.Item(TABMF).Text = MMessage.FindMessage(2, 89)
 		chkMF_Address1.Text = MMessage.FindMessage(2, 70)
 		chkMF_Address2.Text = MMessage.FindMessage(2, 71)
 		chkMF_Address3.Text = MMessage.FindMessage(2, 72)
@@ -335,7 +335,7 @@ Partial Friend Class frmConfig
 		chkMF_ZipCode.Text = MMessage.FindMessage(2, 88)
 		
 		'Quote Configuration
-		SSTab1.TabPages.Item(7).Text = MMessage.FindMessage(2, 91)
+		SSTab1.TabPages.Item(TABQUOTE).Text = MMessage.FindMessage(2, 91)
 		lblQuoteValidity.Text = MMessage.FindMessage(2, 92)
 		lblMailBody.Text = MMessage.FindMessage(2, 93)
 		

@@ -61,10 +61,10 @@ Partial Friend Class frmConfig
 			End If
 			' Z columns: 0 is the code and label text, 1 is a fixed message, 2 is the info type
 			' and 3 is that type's message.
-			Z.Value(NbrMI - 1, 0) = GBasicGBGlobal_definst.GB.Tabul(Info, 5) & Code
-			Z.Value(NbrMI - 1, 1) = MMessage.FindMessage(2, 43)
-			Z.Value(NbrMI - 1, 2) = Frm.Code
-			Z.Value(NbrMI - 1, 3) = MMessage.FindMessage(18, Frm.Code)
+			Z.Value(NbrMI - 1, CMOREINFO) = GBasicGBGlobal_definst.GB.Tabul(Info, 5) & Code
+			Z.Value(NbrMI - 1, CCORRESP) = MMessage.FindMessage(2, ELabel.ELCorrespondTo)
+			Z.Value(NbrMI - 1, CCODE) = Frm.Code
+			Z.Value(NbrMI - 1, CINFOCLIENT) = MMessage.FindMessage(18, Frm.Code)
 			ListMoreInfo.Refresh()
 			ListMoreInfo.Bookmark = NbrMI - 1
 			' The added entry leaves the list of available entries, so it cannot be added twice;
@@ -93,7 +93,7 @@ Partial Friend Class frmConfig
 		If GUI.GMessageBox.Display(Ret) = MsgBoxResult.Yes Then
 			Modify = True
 			nLigne = CShort(ListMoreInfo.Bookmark)
-			Code = ListMoreInfo.Columns.Item(0).Text
+			Code = ListMoreInfo.Columns.Item(CMOREINFO).Text
 			NbrMI = NbrMI - 1
 			If NbrMI <> 0 Then
 				ListMoreInfo.Update()
@@ -133,8 +133,8 @@ L0:
 		
 		FoundId = False
 		For i = 0 To NbrMI - 1
-			p1 = InStr(Z.Value(i, 0), " ")
-			If Microsoft.VisualBasic.Left(Z.Value(i, 0), p1 - 1) = Code Then
+			p1 = InStr(Z.Value(i, CMOREINFO), " ")
+			If Microsoft.VisualBasic.Left(Z.Value(i, CMOREINFO), p1 - 1) = Code Then
 				FoundId = True
 				Exit For
 			End If
@@ -195,15 +195,15 @@ L0:
 					' the trimmed rest the label, e.g. "C1 Loyalty" gives code "C1" and label
 					' "Loyalty". With no space InStr returns 0 and Left is given -1, which raises
 					' an error.
-					VirtualCardPosition = InStr(Z.Value(j, 0), " ")
-					BeginText = Microsoft.VisualBasic.Left(Z.Value(j, 0), VirtualCardPosition - 1)
-					EndText = Trim(Mid(Z.Value(j, 0), VirtualCardPosition))
+					VirtualCardPosition = InStr(Z.Value(j, CMOREINFO), " ")
+					BeginText = Microsoft.VisualBasic.Left(Z.Value(j, CMOREINFO), VirtualCardPosition - 1)
+					EndText = Trim(Mid(Z.Value(j, CMOREINFO), VirtualCardPosition))
 					KC = New GGCLient.GMoreInfoAutorised
 					KC.CompanyCode.Value = UI.Company.Code.Value
 					KC.Code.Value = BeginText
 					KC.Label.Value = EndText
 					' Column 2 holds the info type chosen in frmInfoClient.
-					KC.InfoClient = CInt(Z.Value(j, 2))
+					KC.InfoClient = CInt(Z.Value(j, CCODE))
 					Ok = KC.AddNew(True)
 				Next 
 			End If
@@ -396,28 +396,28 @@ L0:
 		flags = CType(1024, GData.GDeclaration.EDeliveryNoteProperties)
 
 		If chkCorporateName.Checked Then
-			flags = flags + 2
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.Corporate
 		End If
 		If chkLogo.Checked Then
-			flags = flags + 1
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.Logo
 		End If
 		If chkAddress.Checked Then
-			flags = flags + 4
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.Address
 		End If
 		If chkSiret.Checked Then
-			flags = flags + 8
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.CorpID
 		End If
 		If chkTaxId.Checked Then
-			flags = flags + 16
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.TVA
 		End If
 		If chkAddressee.Checked Then
-			flags = flags + 32
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.Addressee
 		End If
 		If chkKeycardNumber.Checked Then
-			flags = flags + 64
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.KeycardNumber
 		End If
 		If chkOnCredit.Checked Then
-			flags = flags + 128
+			flags = flags + GData.GDeclaration.EDeliveryNoteProperties.OnCredit
 		End If
 
 		Return flags
