@@ -85,12 +85,10 @@ Partial Friend Class frmConfig
 		
 		Dim nLigne As Short
 		Dim Code As String
-		Dim Ret As GUI.GDeclaration.ETypeMessageBox
 		
 		nLigne = ListMoreInfo.Bookmark
 		
-		Ret = 0
-		If GUI.GMessageBox.Display(Ret) = MsgBoxResult.Yes Then
+		If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.EDelete) = MsgBoxResult.Yes Then
 			Modify = True
 			nLigne = CShort(ListMoreInfo.Bookmark)
 			Code = ListMoreInfo.Columns.Item(CMOREINFO).Text
@@ -152,10 +150,8 @@ L0:
 	''' closes. Each save step runs only while every earlier step has succeeded.
 	''' </summary>
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
-		Dim CurrBusiness As GBasic.GBString
 		Dim Ok As Boolean
 		
-		CurrBusiness = New GBasic.GBString
 		Ok = True
 		If Modify Then
 			Me.Cursor = Cursors.WaitCursor
