@@ -160,7 +160,7 @@ Private Sub optOneCard_CheckedChanged(ByVal eventSender As System.Object, ByVal 
 	End If
 End Sub
 
-Private Sub CheckedBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSiret.CheckedChanged, chkOnCredit.CheckedChanged, chkLogo.CheckedChanged, chkKeycardNumber.CheckedChanged, chkCorporateName.CheckedChanged, chkAddressee.CheckedChanged, chkAddress.CheckedChanged, chkTaxId.CheckedChanged
+Private Sub DeliveryNoteFlags_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSiret.CheckedChanged, chkOnCredit.CheckedChanged, chkLogo.CheckedChanged, chkKeycardNumber.CheckedChanged, chkCorporateName.CheckedChanged, chkAddressee.CheckedChanged, chkAddress.CheckedChanged, chkTaxId.CheckedChanged
 	
 	Modify = True
 	
@@ -303,16 +303,16 @@ Private Enum ELabel
     ElblQuoteBody = 93
 End Enum
 
-Private Sub TextBox1_GotFocus(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.GotFocus
+Private Sub txtQuoteBody_GotFocus(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.GotFocus
     ' Enter is not routed to OK while the quote body has focus, and focus loss puts OK back as the
     ' accept button.
     Me.AcceptButton = Nothing
 End Sub
 
-Private Sub TextBox1_LostFocus(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.LostFocus
+Private Sub txtQuoteBody_LostFocus(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.LostFocus
     Me.AcceptButton = Me.cmdOK
 End Sub
-Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.TextChanged
+Private Sub txtQuoteBody_TextChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles txtQuoteBody.TextChanged
     Modify = True
 End Sub
 Private Sub mskQuoteValidity_TextChanged(ByVal sender As System.Object, ByVal e As EventArgs) Handles mskQuoteValidity.TextChanged

@@ -41,17 +41,17 @@ Partial Friend Class frmConfig
 	''' to 3); later rows are inserted at index NbrMI - 1, which is the end.
 	''' </summary>
 	Private Sub cmdAdd_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAdd.Click
-		Dim Info As String
 		Dim Code As String
+		Dim Label As String
 		
 		Dim Frm As frmInfoClient
 		
-		Info = ""
 		Code = ""
+		Label = ""
 		Frm = New frmInfoClient
 		Frm.ShowDialog()
 		If Frm.Code <> EInfoClient.NoInfo Then
-			Call TextlstMoreInfo(Info, Code)
+			Call TextlstMoreInfo(Code, Label)
 			NbrMI = NbrMI + 1
 			If NbrMI <> 1 Then
 				ListMoreInfo.Update()
@@ -61,7 +61,7 @@ Partial Friend Class frmConfig
 			End If
 			' Z columns: 0 is the code and label text, 1 is a fixed message, 2 is the info type
 			' and 3 is that type's message.
-			Z.Value(NbrMI - 1, CMOREINFO) = GBasicGBGlobal_definst.GB.Tabul(Info, 5) & Code
+			Z.Value(NbrMI - 1, CMOREINFO) = GBasicGBGlobal_definst.GB.Tabul(Code, 5) & Label
 			Z.Value(NbrMI - 1, CCORRESP) = MMessage.FindMessage(2, ELabel.ELCorrespondTo)
 			Z.Value(NbrMI - 1, CCODE) = Frm.Code
 			Z.Value(NbrMI - 1, CINFOCLIENT) = MMessage.FindMessage(18, Frm.Code)
@@ -81,7 +81,7 @@ Partial Friend Class frmConfig
 	
 	Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
 		' Any error ends the handler silently, leaving the steps already done in place.
-		On Error GoTo L0
+		On Error GoTo CmdDelete_Click_Error
 		
 		Dim nLigne As Short
 		Dim Code As String
@@ -117,7 +117,7 @@ Partial Friend Class frmConfig
 			If NbrMI = 0 Then cmdDelete.Enabled = False
 		End If
 		
-L0: 
+CmdDelete_Click_Error: 
 	End Sub
 	
 	''' <summary>
@@ -178,11 +178,11 @@ L0:
 			' is deleted, then each grid row is added back, so rows removed in the dialog
 			' disappear there too.
 			If Ok Then
-				Dim VirtualCardPosition As Integer
+				Dim SpacePosition As Integer
 				Dim BeginText As String
 				Dim EndText As String
 				Dim j As Short
-				Dim KC As GGCLient.GMoreInfoAutorised
+				Dim AuthorisedInfo As GGCLient.GMoreInfoAutorised
 				Ok = GGCLientGGCGlobal_definst.GGC.DeleteAllMoreInfoAutorised(UI.Company.Code, True)
 				For j = 0 To NbrMI - 1
 					' The first failure, the delete's included, ends the loop and is reported.
@@ -191,16 +191,16 @@ L0:
 					' the trimmed rest the label, e.g. "C1 Loyalty" gives code "C1" and label
 					' "Loyalty". With no space InStr returns 0 and Left is given -1, which raises
 					' an error.
-					VirtualCardPosition = InStr(Z.Value(j, CMOREINFO), " ")
-					BeginText = Microsoft.VisualBasic.Left(Z.Value(j, CMOREINFO), VirtualCardPosition - 1)
-					EndText = Trim(Mid(Z.Value(j, CMOREINFO), VirtualCardPosition))
-					KC = New GGCLient.GMoreInfoAutorised
-					KC.CompanyCode.Value = UI.Company.Code.Value
-					KC.Code.Value = BeginText
-					KC.Label.Value = EndText
+					SpacePosition = InStr(Z.Value(j, CMOREINFO), " ")
+					BeginText = Microsoft.VisualBasic.Left(Z.Value(j, CMOREINFO), SpacePosition - 1)
+					EndText = Trim(Mid(Z.Value(j, CMOREINFO), SpacePosition))
+					AuthorisedInfo = New GGCLient.GMoreInfoAutorised
+					AuthorisedInfo.CompanyCode.Value = UI.Company.Code.Value
+					AuthorisedInfo.Code.Value = BeginText
+					AuthorisedInfo.Label.Value = EndText
 					' Column 2 holds the info type chosen in frmInfoClient.
-					KC.InfoClient = CInt(Z.Value(j, CCODE))
-					Ok = KC.AddNew(True)
+					AuthorisedInfo.InfoClient = CInt(Z.Value(j, CCODE))
+					Ok = AuthorisedInfo.AddNew(True)
 				Next 
 			End If
 			
