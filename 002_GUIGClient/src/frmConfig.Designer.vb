@@ -143,7 +143,7 @@ Partial Class frmConfig
         Me.lblLogo = New System.Windows.Forms.Label()
         Me.mskLogo = New System.Windows.Forms.TextBox()
         Me.cmdSearch = New System.Windows.Forms.Button()
-        Me._SStab1_TabPage7 = New System.Windows.Forms.TabPage()
+        Me._SSTab1_TabPage6 = New System.Windows.Forms.TabPage()
         Me.chkMF_Name = New System.Windows.Forms.CheckBox()
         Me.chkMF_SurName = New System.Windows.Forms.CheckBox()
         Me.chkMF_Gender = New System.Windows.Forms.CheckBox()
@@ -163,7 +163,7 @@ Partial Class frmConfig
         Me.chkMF_Country = New System.Windows.Forms.CheckBox()
         Me.chkMF_Mail = New System.Windows.Forms.CheckBox()
         Me.chkMF_Picture = New System.Windows.Forms.CheckBox()
-        Me.SSTab1_TabPage8 = New System.Windows.Forms.TabPage()
+        Me._SSTab1_TabPage7 = New System.Windows.Forms.TabPage()
         Me.lblQuoteValidity = New System.Windows.Forms.Label()
         Me.mskQuoteValidity = New System.Windows.Forms.MaskedTextBox()
         Me.GEComboDuration = New GXECombo.GECombo()
@@ -186,8 +186,8 @@ Partial Class frmConfig
         Me.grpProduction.SuspendLayout()
         Me._SSTab1_TabPage4.SuspendLayout()
         Me._SSTab1_TabPage5.SuspendLayout()
-        Me._SStab1_TabPage7.SuspendLayout()
-        Me.SSTab1_TabPage8.SuspendLayout()
+        Me._SSTab1_TabPage6.SuspendLayout()
+        Me._SSTab1_TabPage7.SuspendLayout()
         CType(Me.updDeliveryCopies, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.mskBeforeSale, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.mskBeforeSend, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -204,8 +204,8 @@ Partial Class frmConfig
         Me.SSTab1.Controls.Add(Me._SSTab1_TabPage3)
         Me.SSTab1.Controls.Add(Me._SSTab1_TabPage4)
         Me.SSTab1.Controls.Add(Me._SSTab1_TabPage5)
-        Me.SSTab1.Controls.Add(Me._SStab1_TabPage7)
-        Me.SSTab1.Controls.Add(Me.SSTab1_TabPage8)
+        Me.SSTab1.Controls.Add(Me._SSTab1_TabPage6)
+        Me.SSTab1.Controls.Add(Me._SSTab1_TabPage7)
         Me.SSTab1.Location = New System.Drawing.Point(8, 8)
         Me.SSTab1.Multiline = True
         Me.SSTab1.Name = "SSTab1"
@@ -317,43 +317,43 @@ Partial Class frmConfig
         Me._SSTab1_TabPage5.Size = New System.Drawing.Size(576, 407)
         Me._SSTab1_TabPage5.TabIndex = 5
         '
-        '_SStab1_TabPage7
+        '_SSTab1_TabPage6
         '
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Name)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_SurName)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Gender)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Birthdate)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Nationality)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Type)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Heading)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Phone)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMf_Mobile)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Fax)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Address1)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Address2)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Address3)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Address4)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_ZipCode)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Town)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Country)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Mail)
-        Me._SStab1_TabPage7.Controls.Add(Me.chkMF_Picture)
-        Me._SStab1_TabPage7.Location = New System.Drawing.Point(4, 25)
-        Me._SStab1_TabPage7.Name = "_SStab1_TabPage7"
-        Me._SStab1_TabPage7.Size = New System.Drawing.Size(576, 407)
-        Me._SStab1_TabPage7.TabIndex = 6
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Name)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_SurName)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Gender)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Birthdate)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Nationality)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Type)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Heading)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Phone)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMf_Mobile)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Fax)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Address1)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Address2)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Address3)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Address4)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_ZipCode)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Town)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Country)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Mail)
+        Me._SSTab1_TabPage6.Controls.Add(Me.chkMF_Picture)
+        Me._SSTab1_TabPage6.Location = New System.Drawing.Point(4, 25)
+        Me._SSTab1_TabPage6.Name = "_SSTab1_TabPage6"
+        Me._SSTab1_TabPage6.Size = New System.Drawing.Size(576, 407)
+        Me._SSTab1_TabPage6.TabIndex = 6
         '
-        'SSTab1_TabPage8
+        '_SSTab1_TabPage7
         '
-        Me.SSTab1_TabPage8.Controls.Add(Me.lblQuoteValidity)
-        Me.SSTab1_TabPage8.Controls.Add(Me.mskQuoteValidity)
-        Me.SSTab1_TabPage8.Controls.Add(Me.GEComboDuration)
-        Me.SSTab1_TabPage8.Controls.Add(Me.lblMailBody)
-        Me.SSTab1_TabPage8.Controls.Add(Me.txtQuoteBody)
-        Me.SSTab1_TabPage8.Location = New System.Drawing.Point(4, 25)
-        Me.SSTab1_TabPage8.Name = "SSTab1_TabPage8"
-        Me.SSTab1_TabPage8.Size = New System.Drawing.Size(576, 407)
-        Me.SSTab1_TabPage8.TabIndex = 7
+        Me._SSTab1_TabPage7.Controls.Add(Me.lblQuoteValidity)
+        Me._SSTab1_TabPage7.Controls.Add(Me.mskQuoteValidity)
+        Me._SSTab1_TabPage7.Controls.Add(Me.GEComboDuration)
+        Me._SSTab1_TabPage7.Controls.Add(Me.lblMailBody)
+        Me._SSTab1_TabPage7.Controls.Add(Me.txtQuoteBody)
+        Me._SSTab1_TabPage7.Location = New System.Drawing.Point(4, 25)
+        Me._SSTab1_TabPage7.Name = "_SSTab1_TabPage7"
+        Me._SSTab1_TabPage7.Size = New System.Drawing.Size(576, 407)
+        Me._SSTab1_TabPage7.TabIndex = 7
         '
         'fraLoyalty
         '
@@ -1166,10 +1166,10 @@ Partial Class frmConfig
         CType(Me.GEComboFormat, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.GEComboDuration, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.updDeliveryCopies, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.SSTab1_TabPage8.ResumeLayout(False)
-        Me.SSTab1_TabPage8.PerformLayout()
-        Me._SStab1_TabPage7.ResumeLayout(False)
-        Me._SStab1_TabPage7.PerformLayout()
+        Me._SSTab1_TabPage7.ResumeLayout(False)
+        Me._SSTab1_TabPage7.PerformLayout()
+        Me._SSTab1_TabPage6.ResumeLayout(False)
+        Me._SSTab1_TabPage6.PerformLayout()
         Me._SSTab1_TabPage5.ResumeLayout(False)
         Me._SSTab1_TabPage5.PerformLayout()
         Me._SSTab1_TabPage4.ResumeLayout(False)

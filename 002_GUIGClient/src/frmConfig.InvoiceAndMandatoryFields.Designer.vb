@@ -34,7 +34,7 @@ Partial Friend Class frmConfig
     Public WithEvents lblSourceForQueue As System.Windows.Forms.Label
     Friend WithEvents txtOrderInvoiceTitle As System.Windows.Forms.TextBox
     Friend WithEvents lblOrderInvoiceTitle As System.Windows.Forms.Label
-    Friend WithEvents _SStab1_TabPage7 As System.Windows.Forms.TabPage
+    Friend WithEvents _SSTab1_TabPage6 As System.Windows.Forms.TabPage
     Friend WithEvents chkMF_Birthdate As System.Windows.Forms.CheckBox
     Friend WithEvents chkMF_SurName As System.Windows.Forms.CheckBox
     Friend WithEvents chkMF_Name As System.Windows.Forms.CheckBox

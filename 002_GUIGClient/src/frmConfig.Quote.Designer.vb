@@ -5,7 +5,7 @@ Partial Class frmConfig
     Friend WithEvents chkMF_Type As System.Windows.Forms.CheckBox
     Friend WithEvents txtQuoteInvoiceTitle As System.Windows.Forms.TextBox
     Friend WithEvents lblQuoteInvoiceTitle As System.Windows.Forms.Label
-    Friend WithEvents SSTab1_TabPage8 As System.Windows.Forms.TabPage
+    Friend WithEvents _SSTab1_TabPage7 As System.Windows.Forms.TabPage
     Friend WithEvents txtQuoteBody As System.Windows.Forms.TextBox
     Friend WithEvents lblMailBody As System.Windows.Forms.Label
     Friend WithEvents mskQuoteValidity As System.Windows.Forms.MaskedTextBox
