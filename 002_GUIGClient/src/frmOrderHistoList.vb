@@ -246,7 +246,7 @@ MoveRelative_Error:
 		Req = Req & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
 		' This filter must stay identical to the one in CountReq, or the status bar count will not
 		' match the rows listed.
-		Req = Req & " AND RType=" & 2
+		Req = Req & " AND RType=" & GDeclaration.EReportType.ERTOrderHisto
 		Req = Req & " ORDER BY Code "
 		
 		MakeReq = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(Req)
@@ -263,7 +263,7 @@ MoveRelative_Error:
 		Req = " SELECT  COUNT(*) AS Nbr"
 		Req = Req & " FROM Report"
 		Req = Req & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
-		Req = Req & " AND RType= " & 2
+		Req = Req & " AND RType= " & GDeclaration.EReportType.ERTOrderHisto
 		
 		If MDB.ExecuteQueryWithResult(Req, RS, Nbr) Then
 			CountReq = RS.rdoColumns("Nbr").Value

@@ -161,7 +161,7 @@ Friend Class frmPaymentHistoList
 		MyList.Refresh()
 		' A RowCount of -1 means the grid has no count yet, so a separate COUNT query supplies it.
 		If MyList.RowCount = -1 Then MyList.RowCount = CountReq()
-		Call frmClient.DefInstance.MyStatusBar.State(1, CStr(MyList.RowCount) & Space(1) & StatusMessage)
+		Call frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, CStr(MyList.RowCount) & Space(1) & StatusMessage)
 		If MyList.RowCount > 0 Then
 			' An empty saved entry under key 10 means no earlier visit recorded a row, so the
 			' first row is selected.
@@ -225,8 +225,8 @@ MoveRelative_Error:
 	Private Sub LoadMessage()
 		
 		' Message indices 0 to 8 follow the ELabel order.
-		TL.Columns(0).Caption = MMessage.FindMessage(10, 0)
-		TL.Columns(1).Caption = MMessage.FindMessage(10, 1)
+		TL.Columns(CCODE).Caption = MMessage.FindMessage(10, 0)
+		TL.Columns(CLABEL).Caption = MMessage.FindMessage(10, 1)
 		Me.Text = MMessage.FindMessage(10, 2)
 		StatusMessage = MMessage.FindMessage(10, 3)
 		cmdOpen.Text = MMessage.FindMessage(10, 4)
@@ -242,7 +242,7 @@ MoveRelative_Error:
 		Req = " SELECT Code, Label"
 		Req = Req & " FROM Report"
 		Req = Req & " WHERE CompanyCode" & CStr(UI.Company.Code.VBtoSQLEgal)
-		Req = Req & " AND RType=" & CStr(1)
+		Req = Req & " AND RType=" & GDeclaration.EReportType.ERTPaymentHisto
 		Req = Req & " ORDER BY Code "
 		MakeReq = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(Req)
 		
@@ -255,7 +255,7 @@ MoveRelative_Error:
 		Req = " SELECT  COUNT(*) AS Nbr"
 		Req = Req & " FROM Report"
 		Req = Req & " WHERE CompanyCode" & CStr(UI.Company.Code.VBtoSQLEgal)
-		Req = Req & " AND RType= " & CStr(1)
+		Req = Req & " AND RType= " & GDeclaration.EReportType.ERTPaymentHisto
 		If MDB.ExecuteQueryWithResult(Req, Rs) Then
 			CountReq = CInt(Rs.rdoColumns("Nbr").Value)
 		Else 
@@ -276,7 +276,7 @@ MoveRelative_Error:
 	End Sub
 	
 	Private Sub frmPaymentHistoList_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
-		Call frmClient.DefInstance.MyStatusBar.State(1, "")
+		Call frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, "")
 	End Sub
 	
 	Private Sub TDBGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TDBGrid1.DoubleClick

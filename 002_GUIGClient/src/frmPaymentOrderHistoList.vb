@@ -49,7 +49,7 @@ Friend Class frmPaymentOrderHistoList
             cmdOpen.Enabled = True
             cmdDisplay.Enabled = True
             ' Delete stays off while this report is open in its own window.
-            If frmClient.IsOpenPaymentOrderHisto((TL.Columns(0).Text)) Is Nothing Then
+            If frmClient.IsOpenPaymentOrderHisto((TL.Columns(CCODE).Text)) Is Nothing Then
                 cmdDelete.Enabled = True
             Else
                 cmdDelete.Enabled = False
@@ -65,7 +65,7 @@ Friend Class frmPaymentOrderHistoList
     Private Sub cmdDisplay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDisplay.Click
         Dim MI As mdiPaymentOrderHisto
         ' An already open window for this code is reused instead of opening a second one.
-        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(0).Text))
+        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(CCODE).Text))
         If MI Is Nothing Then
             Dim Ctl As New mdiPaymentOrderHisto()
             Ctl.RCode.Value = TL.Columns.Item(CCODE).Text
@@ -120,7 +120,7 @@ Friend Class frmPaymentOrderHistoList
 
     Private Sub cmdOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOpen.Click
         Dim MI As mdiPaymentOrderHisto
-        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(0).Text))
+        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(CCODE).Text))
         If MI Is Nothing Then
             Dim Ctl As New mdiPaymentOrderHisto
             Ctl.create = False
@@ -159,7 +159,7 @@ Friend Class frmPaymentOrderHistoList
         If MyList.RowCount = -1 Then
             MyList.RowCount = CountReq()
         End If
-        frmClient.DefInstance.MyStatusBar.State(1, CStr(MyList.RowCount & " " & StatusMessage))
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, CStr(MyList.RowCount & " " & StatusMessage))
         If MyList.RowCount > 0 Then
             ' Key 15 must match SaveCurRows, ChangeCurRows and FindMessage. An empty value means
             ' no saved row.
@@ -229,7 +229,7 @@ MoveRelative_Error:
         Req = Req & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
         ' The company and RType filters must stay identical in CountReq, or the status count will
         ' differ from the list.
-        Req = Req & " AND RType=" & 3
+        Req = Req & " AND RType=" & GDeclaration.EReportType.ERTPayOrderHisto
         Req = Req & " ORDER BY Code "
         MakeReq = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(Req)
     End Function
@@ -240,7 +240,7 @@ MoveRelative_Error:
         Req = " SELECT  COUNT(*) AS Nbr"
         Req = Req & " FROM Report"
         Req = Req & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
-        Req = Req & " AND RType= " & 3
+        Req = Req & " AND RType= " & GDeclaration.EReportType.ERTPayOrderHisto
         If GGlobal.MDB.ExecuteQueryWithResult(Req, Rs) Then
             CountReq = CInt(Rs("Nbr").Value)
         Else
@@ -257,7 +257,7 @@ MoveRelative_Error:
     End Sub
 
     Private Sub frmPaymentOrderHistoList_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
-        frmClient.DefInstance.MyStatusBar.State(1, "")
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, "")
     End Sub
 
     Private Sub TDBGrid1_DblClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TDBGrid1.DoubleClick

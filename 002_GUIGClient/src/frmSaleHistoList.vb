@@ -57,7 +57,7 @@ Friend Class frmSaleHistoList
         Dim MySheet As mdiSaleHisto
         MySheet = IsOpen()
         If Not (MySheet Is Nothing) Then
-            MySheet.WindowState = 0
+            MySheet.WindowState = System.Windows.Forms.FormWindowState.Normal
             MySheet.Display = True
             MySheet.Focus()
             Me.Close()
@@ -112,9 +112,9 @@ Friend Class frmSaleHistoList
         Dim MDIForm As mdiSaleHisto
         MDIForm = IsOpen()
         ' An existing window for this code is brought forward instead of opening a second one.
-        ' Setting WindowState to 0 restores it from the minimized state.
+        ' Setting WindowState to Normal restores it from the minimized state.
         If Not (MDIForm Is Nothing) Then
-            MDIForm.WindowState = 0
+            MDIForm.WindowState = System.Windows.Forms.FormWindowState.Normal
             MDIForm.Focus()
             Me.Close()
         Else
@@ -150,7 +150,7 @@ Friend Class frmSaleHistoList
             MyList.RowCount = CountReq()
         End If
 
-        frmClient.DefInstance.MyStatusBar.State(1, CStr(MyList.RowCount) & " " & StatusMessage)
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, CStr(MyList.RowCount) & " " & StatusMessage)
         If (MyList.RowCount > 0) Then
             ' With no saved position the first row is selected.
             If (GetCurRows(8) = "") Then
@@ -254,7 +254,7 @@ MoveRelative_Error:
     End Sub
 
     Private Sub frmSaleHistoList_Closed(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Closed
-        frmClient.DefInstance.MyStatusBar.State(1, "")
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, "")
     End Sub
 
 

@@ -197,7 +197,7 @@ Friend Class mdiDupBadges
 			GGlobal.UI.StartDate.Value = GStartDate.Value
 			GGlobal.UI.EndDate.Value = GEndDate.Value
 			
-			frmClient.DefInstance.MyStatusBar.State(1, "")
+			frmClient.DefInstance.MyStatusBar.State(GUI.GStatusBar.PaneEnum.EPState, "")
 		End If
 		
 		' Enlever le sablier
