@@ -10,8 +10,7 @@ Friend Class frmMilesHistoList
     Private Const CLABEL As Short = 1
 
     ''' <summary>
-    ''' These values serve both as grid column indexes (0 = Code, 1 = Label) and as the status bar
-    ''' pane index.
+    ''' These values are message numbers within message group 23, which LoadMessage reads.
     ''' </summary>
     Private Enum ELabel
         ETitle
@@ -52,7 +51,7 @@ Friend Class frmMilesHistoList
             Me.Close()
         Else
             f = New mdiMilesHisto
-            f.RCode.Value = TL.Columns(ELabel.ETitle).Text
+            f.RCode.Value = TL.Columns(CCODE).Text
             f.Create = False
             f.Display = True
             f.Show()
@@ -74,7 +73,7 @@ Friend Class frmMilesHistoList
 
             ReportR = New GUIReport
             ' The report is located by company, report type and the Code of the current row.
-            TmpCode = New GBasic.GBString(TL.Columns(ELabel.ETitle).Text)
+            TmpCode = New GBasic.GBString(TL.Columns(CCODE).Text)
             ok = MGUIGClient.FindReport(UI.Company.Code, GDeclaration.EReportType.ERTMilesHisto, TmpCode, ReportR)
             If ok Then
                 '--DO-DELETE
@@ -115,8 +114,8 @@ Friend Class frmMilesHistoList
             Me.Close()
         Else
             f = New mdiMilesHisto
-            f.RCode.Value = TL.Columns(ELabel.ETitle).Text
-            f.RLabel = TL.Columns(ELabel.EStatus).Text
+            f.RCode.Value = TL.Columns(CCODE).Text
+            f.RLabel = TL.Columns(CLABEL).Text
             f.Create = False
             f.Show()
             Me.Close()
@@ -156,7 +155,7 @@ Friend Class frmMilesHistoList
         End If
 
         ' pour la barre d'etat
-        frmClient.DefInstance.MyStatusBar.State(ELabel.EStatus, MyList.RowCount & " " & StatusMessage)
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, MyList.RowCount & " " & StatusMessage)
 
         If MyList.RowCount > 0 Then
             If GGlobal.GetCurRows(23) = "" Then
@@ -205,8 +204,8 @@ MoveRelative_Error:
         ' Req must be set before Init so the grid loads the right query.
         MyList.Init(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DSN, 2, 0.3)
 
-        TL.Columns(ELabel.ETitle).DataField = "Code"
-        TL.Columns(ELabel.EStatus).DataField = "Label"
+        TL.Columns(CCODE).DataField = "Code"
+        TL.Columns(CLABEL).DataField = "Label"
         LoadMessage()
         Cursor = Cursors.Default
     End Sub
@@ -216,12 +215,12 @@ MoveRelative_Error:
     '************************************************************************************
 
     Private Sub LoadMessage()
-        Text = GGlobal.MMessage.FindMessage(23, 0)
-        StatusMessage = GGlobal.MMessage.FindMessage(23, 1)
+        Text = GGlobal.MMessage.FindMessage(23, ELabel.ETitle)
+        StatusMessage = GGlobal.MMessage.FindMessage(23, ELabel.EStatus)
 
         'Libelles de la grille
-        TL.Columns(ELabel.ETitle).Caption = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDMLabel)
-        TL.Columns(ELabel.EStatus).Caption = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDMListStatus)
+        TL.Columns(CCODE).Caption = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDMLabel)
+        TL.Columns(CLABEL).Caption = UpgradeSupport.GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(GUI.GDeclaration.EGGUIDglobalMessages.EDMListStatus)
 
         'Boutons
 
@@ -276,7 +275,7 @@ MoveRelative_Error:
 
     Private Sub frmMilesHistoList_Closed(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles MyBase.Closed
         ' Clears the row count this form wrote to the status bar.
-        frmClient.DefInstance.MyStatusBar.State(ELabel.EStatus, "")
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, "")
     End Sub
 
     Private Sub TDBGrid1_DblClick(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles TDBGrid1.DoubleClick
@@ -292,7 +291,7 @@ MoveRelative_Error:
     Private Function IsOpen() As mdiMilesHisto
 
         ' Matches open windows by the Code column of the current row.
-        IsOpen = frmClient.IsOpenMilesHisto(TL.Columns(ELabel.ETitle).Text)
+        IsOpen = frmClient.IsOpenMilesHisto(TL.Columns(CCODE).Text)
     End Function
 
     Private Sub TDBGrid1_RowColChange(ByVal eventSender As Object, ByVal eventArgs As C1.Win.C1TrueDBGrid.RowColChangeEventArgs) Handles TDBGrid1.RowColChange
