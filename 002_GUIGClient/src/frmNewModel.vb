@@ -50,7 +50,7 @@ Friend Class frmNewModel
 		' The duplicate check keys on company, report type and code only, and the label is not
 		' compared.
 		If GGlobal.MGUIGClient.FindReport(GGlobal.UI.Company.Code, RType, New GBasic.GBString(Trim(mskCode.Text)), tmpReport) Then
-            GUI.GErrorMessage.DisplaySingleMessage(GGlobal.MMessage.FindMessage(9, 6))
+            GUI.GErrorMessage.DisplaySingleMessage(GGlobal.MMessage.FindMessage(9, ELabel.EMessageErr))
 			mskCode.Focus()
 			' Restore the cursor before leaving, since the dialog stays open for another try.
 			Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -225,15 +225,15 @@ MoveRelative_Error:
 	Private Sub LoadMessage()
 		
 		' Message indices 0 to 8 follow the ELabel order.
-		TL.Columns(CCODE).Caption = MMessage.FindMessage(10, 0)
-		TL.Columns(CLABEL).Caption = MMessage.FindMessage(10, 1)
-		Me.Text = MMessage.FindMessage(10, 2)
-		StatusMessage = MMessage.FindMessage(10, 3)
-		cmdOpen.Text = MMessage.FindMessage(10, 4)
-		cmdNew.Text = MMessage.FindMessage(10, 5)
-		cmdDelete.Text = MMessage.FindMessage(10, 6)
-		cmdClose.Text = MMessage.FindMessage(10, 7)
-		cmdDisplay.Text = MMessage.FindMessage(10, 8)
+		TL.Columns(CCODE).Caption = MMessage.FindMessage(10, ELabel.EColCode)
+		TL.Columns(CLABEL).Caption = MMessage.FindMessage(10, ELabel.EColLabel)
+		Me.Text = MMessage.FindMessage(10, ELabel.ETitle)
+		StatusMessage = MMessage.FindMessage(10, ELabel.EStatus)
+		cmdOpen.Text = MMessage.FindMessage(10, ELabel.ELOpen)
+		cmdNew.Text = MMessage.FindMessage(10, ELabel.ELNew)
+		cmdDelete.Text = MMessage.FindMessage(10, ELabel.ELDelete)
+		cmdClose.Text = MMessage.FindMessage(10, ELabel.ELClose)
+		cmdDisplay.Text = MMessage.FindMessage(10, ELabel.EcmdDisplay)
 	End Sub
 	
 	Private Function MakeReq() As String

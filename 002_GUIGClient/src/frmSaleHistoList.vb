@@ -198,15 +198,15 @@ MoveRelative_Error:
     End Sub
 
     Private Sub LoadMessage()
-        TL.Columns(CCODE).Caption = MMessage.FindMessage(8, 0)
-        TL.Columns(CLABEL).Caption = MMessage.FindMessage(8, 1)
-        Text = MMessage.FindMessage(8, 2)
-        StatusMessage = MMessage.FindMessage(8, 3)
-        cmdOpen.Text = MMessage.FindMessage(8, 4)
-        cmdNew.Text = MMessage.FindMessage(8, 5)
-        cmdDelete.Text = MMessage.FindMessage(8, 6)
-        cmdClose.Text = MMessage.FindMessage(8, 7)
-        cmdDisplay.Text = MMessage.FindMessage(8, 8)
+        TL.Columns(CCODE).Caption = MMessage.FindMessage(8, ELabel.EColCode)
+        TL.Columns(CLABEL).Caption = MMessage.FindMessage(8, ELabel.EColLabel)
+        Text = MMessage.FindMessage(8, ELabel.ETitle)
+        StatusMessage = MMessage.FindMessage(8, ELabel.EStatus)
+        cmdOpen.Text = MMessage.FindMessage(8, ELabel.ELOpen)
+        cmdNew.Text = MMessage.FindMessage(8, ELabel.ELNew)
+        cmdDelete.Text = MMessage.FindMessage(8, ELabel.ELDelete)
+        cmdClose.Text = MMessage.FindMessage(8, ELabel.ELClose)
+        cmdDisplay.Text = MMessage.FindMessage(8, ELabel.EcmdDisplay)
     End Sub
 
     Private Function MakeReq() As String
