@@ -186,7 +186,7 @@ MoveRelative_Error:
 		
         If Shift = 0 Then
             If KeyCode = System.Windows.Forms.Keys.Delete Then
-                If CBool(cmdDelete.Enabled) Then
+                If cmdDelete.Enabled Then
                     cmdDelete.PerformClick()
                     KeyCode = 0
                 End If

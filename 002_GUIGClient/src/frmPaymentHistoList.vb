@@ -241,7 +241,7 @@ MoveRelative_Error:
 		
 		Req = " SELECT Code, Label"
 		Req = Req & " FROM Report"
-		Req = Req & " WHERE CompanyCode" & CStr(UI.Company.Code.VBtoSQLEgal)
+		Req = Req & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
 		Req = Req & " AND RType=" & GDeclaration.EReportType.ERTPaymentHisto
 		Req = Req & " ORDER BY Code "
 		MakeReq = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(Req)
@@ -254,10 +254,10 @@ MoveRelative_Error:
 		
 		Req = " SELECT  COUNT(*) AS Nbr"
 		Req = Req & " FROM Report"
-		Req = Req & " WHERE CompanyCode" & CStr(UI.Company.Code.VBtoSQLEgal)
+		Req = Req & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal
 		Req = Req & " AND RType= " & GDeclaration.EReportType.ERTPaymentHisto
 		If MDB.ExecuteQueryWithResult(Req, Rs) Then
-			CountReq = CInt(Rs.rdoColumns("Nbr").Value)
+			CountReq = Rs.rdoColumns("Nbr").Value
 		Else 
 			' A failed query counts as an empty list.
 			CountReq = 0

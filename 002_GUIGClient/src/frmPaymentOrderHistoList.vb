@@ -49,7 +49,7 @@ Friend Class frmPaymentOrderHistoList
             cmdOpen.Enabled = True
             cmdDisplay.Enabled = True
             ' Delete stays off while this report is open in its own window.
-            If frmClient.IsOpenPaymentOrderHisto((TL.Columns(CCODE).Text)) Is Nothing Then
+            If frmClient.IsOpenPaymentOrderHisto(TL.Columns(CCODE).Text) Is Nothing Then
                 cmdDelete.Enabled = True
             Else
                 cmdDelete.Enabled = False
@@ -65,7 +65,7 @@ Friend Class frmPaymentOrderHistoList
     Private Sub cmdDisplay_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDisplay.Click
         Dim MI As mdiPaymentOrderHisto
         ' An already open window for this code is reused instead of opening a second one.
-        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(CCODE).Text))
+        MI = frmClient.IsOpenPaymentOrderHisto(TL.Columns.Item(CCODE).Text)
         If MI Is Nothing Then
             Dim Ctl As New mdiPaymentOrderHisto()
             Ctl.RCode.Value = TL.Columns.Item(CCODE).Text
@@ -120,7 +120,7 @@ Friend Class frmPaymentOrderHistoList
 
     Private Sub cmdOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOpen.Click
         Dim MI As mdiPaymentOrderHisto
-        MI = frmClient.IsOpenPaymentOrderHisto((TL.Columns.Item(CCODE).Text))
+        MI = frmClient.IsOpenPaymentOrderHisto(TL.Columns.Item(CCODE).Text)
         If MI Is Nothing Then
             Dim Ctl As New mdiPaymentOrderHisto
             Ctl.create = False
@@ -159,7 +159,7 @@ Friend Class frmPaymentOrderHistoList
         If MyList.RowCount = -1 Then
             MyList.RowCount = CountReq()
         End If
-        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, CStr(MyList.RowCount & " " & StatusMessage))
+        frmClient.DefInstance.MyStatusBar.State(GDeclaration.ES_MESSAGE, MyList.RowCount & " " & StatusMessage)
         If MyList.RowCount > 0 Then
             ' Key 15 must match SaveCurRows, ChangeCurRows and FindMessage. An empty value means
             ' no saved row.
@@ -242,7 +242,7 @@ MoveRelative_Error:
         Req = Req & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal
         Req = Req & " AND RType= " & GDeclaration.EReportType.ERTPayOrderHisto
         If GGlobal.MDB.ExecuteQueryWithResult(Req, Rs) Then
-            CountReq = CInt(Rs("Nbr").Value)
+            CountReq = Rs("Nbr").Value
         Else
             ' On query failure the count is 0, so the status shows 0 and no row is selected.
             CountReq = 0

@@ -216,7 +216,7 @@ MoveRelative_Error:
         ReqSelect = " SELECT Code, Label"
         ReqSelect = ReqSelect & " FROM Report"
         ReqSelect = ReqSelect & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal()
-        ReqSelect = ReqSelect & " AND RType=" & CStr(GDeclaration.EReportType.ERTSaleHisto)
+        ReqSelect = ReqSelect & " AND RType=" & GDeclaration.EReportType.ERTSaleHisto
         ReqSelect = ReqSelect & " ORDER BY Code "
 
         Req = GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(ReqSelect)
@@ -233,7 +233,7 @@ MoveRelative_Error:
         ReqSelect = ReqSelect & " WHERE CompanyCode" & UI.Company.Code.VBtoSQLEgal()
         ' The filter must stay the same as in MakeReq, otherwise the status bar count will not
         ' match the rows shown.
-        ReqSelect = ReqSelect & " AND RType= " & CStr(GDeclaration.EReportType.ERTSaleHisto)
+        ReqSelect = ReqSelect & " AND RType= " & GDeclaration.EReportType.ERTSaleHisto
 
         MySuccess = MDB.ExecuteQueryWithResult(ReqSelect, MyResultSet)
         If (MySuccess) Then
@@ -243,7 +243,7 @@ MoveRelative_Error:
             ' returned.
             CountReq = 0
         End If
-        If (MyResultSet Is Nothing) = False Then
+        If Not MyResultSet Is Nothing Then
             MyResultSet.Close()
         End If
     End Function
