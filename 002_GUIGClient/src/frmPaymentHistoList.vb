@@ -77,11 +77,10 @@ Friend Class frmPaymentHistoList
 		Dim R As GUIReport
 		Dim C As New GBasic.GBString
 		Dim Rep As Boolean
-		Dim MOk As GUI.GDeclaration.ETypeMessageBox
 		
 		R = New GUIReport
 		Rep = True
-		If GUI.GMessageBox.Display(MOk) = MsgBoxResult.Yes Then
+		If GUI.GMessageBox.Display() = MsgBoxResult.Yes Then
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 			C.Value = TL.Columns(CCODE).Text
 			

@@ -210,7 +210,6 @@ MoveRelative_Error:
     End Sub
 
     Private Function MakeReq() As String
-        Dim Req As String
         Dim ReqSelect As String
 
         ReqSelect = " SELECT Code, Label"
@@ -219,14 +218,12 @@ MoveRelative_Error:
         ReqSelect = ReqSelect & " AND RType=" & GDeclaration.EReportType.ERTSaleHisto
         ReqSelect = ReqSelect & " ORDER BY Code "
 
-        Req = GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(ReqSelect)
-        MakeReq = Req
+        MakeReq = GGCLientGGCGlobal_definst.GGC.MakeQueryUnicode(ReqSelect)
     End Function
 
     Private Function CountReq() As Integer
         Dim ReqSelect As String
         Dim MyResultSet As GBasic.GMDBResultSet = Nothing
-        Dim MySuccess As Boolean
 
         ReqSelect = " SELECT  COUNT(*) AS Nbr"
         ReqSelect = ReqSelect & " FROM Report"
@@ -235,8 +232,7 @@ MoveRelative_Error:
         ' match the rows shown.
         ReqSelect = ReqSelect & " AND RType= " & GDeclaration.EReportType.ERTSaleHisto
 
-        MySuccess = MDB.ExecuteQueryWithResult(ReqSelect, MyResultSet)
-        If (MySuccess) Then
+        If MDB.ExecuteQueryWithResult(ReqSelect, MyResultSet) Then
             CountReq = MyResultSet.rdoColumns("Nbr").Value
         Else
             ' If the query fails the count is 0. The result set is closed whenever one was

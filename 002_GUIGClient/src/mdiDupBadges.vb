@@ -170,7 +170,6 @@ Friend Class mdiDupBadges
 		Dim GReport As New GReportClient.GReportDupBadge
 		Dim GStartDate As New GBDate
 		Dim GEndDate As New GBDate
-		Dim GIsOk As New GBString
 		
 		
 		Me.Refresh()
