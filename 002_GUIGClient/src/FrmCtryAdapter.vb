@@ -65,7 +65,7 @@ Partial Public Class frmCtryAdapter
     ''' OnTop must be set before the other steps, and InitList must run before LoadGrid, which looks
     ''' codes up in LstCountry.
     ''' </summary>
-    Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCtryAdapter_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         If GGlobal.UI.Company.Allow("SDTAControl") Then
             OnTop = True
