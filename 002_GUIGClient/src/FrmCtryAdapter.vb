@@ -87,12 +87,12 @@ Partial Public Class frmCtryAdapter
         ' The captions swap with OnTop, so message 0 always labels the built-in list column and
         ' message 1 the configured one.
         If OnTop Then
-            Me.tdbCtry.Columns.Item(1).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
-            Me.tdbCtry.Columns.Item(0).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
+            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
+            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
 
         Else
-            Me.tdbCtry.Columns.Item(0).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
-            Me.tdbCtry.Columns.Item(1).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
+            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
+            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
         End If
         Text = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELTitle)
 
@@ -169,8 +169,8 @@ Partial Public Class frmCtryAdapter
         Rowi = 0
         For Each CountryPolymorph In TmpLstCountry
 
-            myArray.Value(Rowi, 2) = CountryPolymorph.Code
-            myArray.Value(Rowi, 0) = CountryPolymorph.Label
+            myArray.Value(Rowi, CCODE) = CountryPolymorph.Code
+            myArray.Value(Rowi, CVOLD) = CountryPolymorph.Label
             ' Column 1 starts with the stored link if there is one.
             If OnTop Then
 
@@ -178,11 +178,11 @@ Partial Public Class frmCtryAdapter
 
                 'Modification to replace the constant by welconfig
                 If FindT3.Find(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode, UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry, New GBasic.GBString(CountryPolymorph.Code)) Then
-                    myArray.Value(Rowi, 1) = FindT3.DCode.Value
+                    myArray.Value(Rowi, CVNEW) = FindT3.DCode.Value
                 ElseIf LstCountry.SearchItem(CountryPolymorph.Code) > 0 Then
                     'To avoid cases during migration when want to go from kgcc 2.0 to 2.2
 
-                    myArray.Value(Rowi, 1) = CountryPolymorph.Code
+                    myArray.Value(Rowi, CVNEW) = CountryPolymorph.Code
                     'This will set the Modify Property to True And if an Original
                     ' value is empty And an User set the control To this code, this will be able 
                     ' to create a link 
@@ -192,11 +192,11 @@ Partial Public Class frmCtryAdapter
             Else
                 Dim FindT5 As New GGCLient.GFlexTranslater
                 If FindT5.Find(New GBasic.GBString("COUNT"), New GBasic.GBString(CountryPolymorph.Code)) Then
-                    myArray.Value(Rowi, 1) = FindT5.FCode.Value
+                    myArray.Value(Rowi, CVNEW) = FindT5.FCode.Value
                 ElseIf UpgradeSupport.GDataGDGlobal_definst.GD.FindInfoListItem(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode, UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry, New GBasic.GBString(CountryPolymorph.Code), TempIL) Then
                     'To be able to switch from a flexible link to a SDTA Link after the migration
                     'Modification to replace the constant by welconfig
-                    myArray.Value(Rowi, 1) = TempIL.Code.Value
+                    myArray.Value(Rowi, CVNEW) = TempIL.Code.Value
                     'This will set the modified value to True wich means that
                     ' a new DTA link could be created during Form Unload (SetChange)
                     Modify = True
@@ -210,7 +210,7 @@ Partial Public Class frmCtryAdapter
         Next
 
         ' The code column stays in myArray for SetChange but is hidden from the user.
-        Me.tdbCtry.Splits(0).DisplayColumns(2).Visible = False
+        Me.tdbCtry.Splits(0).DisplayColumns(CCODE).Visible = False
         myArray.BindToGrid(Me.tdbCtry)
 
     End Sub
@@ -224,7 +224,7 @@ Partial Public Class frmCtryAdapter
 
 
         CountryPolymorph = New GBasic.GItem()
-        Dim ValuesCollection As C1.Win.C1TrueDBGrid.ValueItems = Me.tdbCtry.Columns.Item(1).ValueItems
+        Dim ValuesCollection As C1.Win.C1TrueDBGrid.ValueItems = Me.tdbCtry.Columns.Item(CVNEW).ValueItems
 
         CountryValueItem = New C1.Win.C1TrueDBGrid.ValueItem()
         'Wild card values 
@@ -397,16 +397,16 @@ Partial Public Class frmCtryAdapter
                     Exit For
                 End If
 
-                If Not IsDBNull(myArray.Value(index, 1)) Then
+                If Not IsDBNull(myArray.Value(index, CVNEW)) Then
                     Dim CountryDTALink As New GGCLient.GDTATranslater()
 
                     CountryDTALink.FCompanyCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode.Value
                     CountryDTALink.FListCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry.Value
                     ' Here the configured-list code is the F side and the chosen built-in code the
                     ' D side; the other branch swaps them.
-                    CountryDTALink.FCode.Value = myArray.Value(index, 2)
+                    CountryDTALink.FCode.Value = myArray.Value(index, CCODE)
                     CountryDTALink.DListType.Value = "COUNT"
-                    CountryDTALink.DCode.Value = myArray.Value(index, 1)
+                    CountryDTALink.DCode.Value = myArray.Value(index, CVNEW)
                     WebCheck = CountryDTALink.AddNew()
                 End If
             Next
@@ -419,16 +419,16 @@ Partial Public Class frmCtryAdapter
                 If WebCheck = False Then
                     Exit For
                 End If
-                If Not IsDBNull(myArray.Value(index, 1)) Then
+                If Not IsDBNull(myArray.Value(index, CVNEW)) Then
                     Dim FlexCountryTranslator As New GGCLient.GFlexTranslater()
 
                     ' Same "COUNT" list type as the GFlexTranslater lookup in LoadGrid.
                     FlexCountryTranslator.DListType.Value = "COUNT"
-                    FlexCountryTranslator.DCode.Value = myArray.Value(index, 2)
+                    FlexCountryTranslator.DCode.Value = myArray.Value(index, CCODE)
                     'Modification to replace the constant by welconfig
                     FlexCountryTranslator.FCompanyCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode.Value
                     FlexCountryTranslator.FListCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry.Value
-                    FlexCountryTranslator.FCode.Value = myArray.Value(index, 1)
+                    FlexCountryTranslator.FCode.Value = myArray.Value(index, CVNEW)
                     WebCheck = FlexCountryTranslator.AddNew()
                 End If
 
