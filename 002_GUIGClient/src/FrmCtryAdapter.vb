@@ -12,8 +12,7 @@ Partial Public Class frmCtryAdapter
 #Region "Private constants"
     ''' <summary>
     ''' Column indexes into myArray and tdbCtry: 0 shows the row's country, 1 holds the chosen
-    ''' matching code, and 2 keeps the row's own code hidden. CVOLD and CVNEW also serve as message
-    ''' indexes for the column captions.
+    ''' matching code, and 2 keeps the row's own code hidden.
     ''' </summary>
     Private Const CCODE As Short = 2
     Private Const CVOLD As Short = 0
@@ -87,12 +86,12 @@ Partial Public Class frmCtryAdapter
         ' The captions swap with OnTop, so message 0 always labels the built-in list column and
         ' message 1 the configured one.
         If OnTop Then
-            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
-            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
+            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELDTAValue)
+            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELFlexibleValue)
 
         Else
-            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVOLD)
-            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, CVNEW)
+            Me.tdbCtry.Columns.Item(CVOLD).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELDTAValue)
+            Me.tdbCtry.Columns.Item(CVNEW).Caption = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELFlexibleValue)
         End If
         Text = GGlobal.MMessage.FindMessage(GMessage.EGGCClientMessage.SDTAControl, Elabel.ELTitle)
 
