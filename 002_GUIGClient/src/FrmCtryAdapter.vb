@@ -50,11 +50,8 @@ Partial Public Class frmCtryAdapter
     ''' first, so after OK no prompt appears.
     ''' </summary>
     Private Sub frmCtryAdapter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Dim ReturnValue As Short
-
         If Modify Then
-            ReturnValue = (GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.MMB_YesNo))
-            If ReturnValue = MsgBoxResult.No Then
+            If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.MMB_YesNo) = MsgBoxResult.No Then
                 e.Cancel = True
             End If
         End If
