@@ -369,14 +369,14 @@ Partial Public Class frmCtryAdapter
 #Region "Functions"
 
     Private Function SetChange() As Boolean
-        Dim WebCheck As Boolean = False
+        Dim Ok As Boolean = False
 
         ' Start a new Transaction
-        WebCheck = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.BeginTransaction()
+        Ok = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.BeginTransaction()
 
         ' If no transaction could be started, nothing has been written, and EndTransaction is not
         ' called.
-        If WebCheck = False Then
+        If Ok = False Then
             Return False
         End If
 
@@ -384,12 +384,12 @@ Partial Public Class frmCtryAdapter
 
             ' All links of this direction are removed, and every row with a non-null column 1 is
             ' written again, so a row left null ends with no link.
-            WebCheck = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DeleteAllFlex2DTATranslation(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode)
+            Ok = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DeleteAllFlex2DTATranslation(UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode)
 
             For index As Integer = myArray.LowerBound(1) To myArray.UpperBound(1)
-                ' Stops at the first failed delete or insert, so WebCheck stays False once any
+                ' Stops at the first failed delete or insert, so Ok stays False once any
                 ' step fails.
-                If WebCheck = False Then
+                If Ok = False Then
                     Exit For
                 End If
 
@@ -403,16 +403,16 @@ Partial Public Class frmCtryAdapter
                     CountryDTALink.FCode.Value = myArray.Value(index, CCODE)
                     CountryDTALink.DListType.Value = "COUNT"
                     CountryDTALink.DCode.Value = myArray.Value(index, CVNEW)
-                    WebCheck = CountryDTALink.AddNew()
+                    Ok = CountryDTALink.AddNew()
                 End If
             Next
 
 
         Else
-            WebCheck = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DeleteAllDTA2FlexTranslation(New GBasic.GBString("COUNT"))
+            Ok = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.DeleteAllDTA2FlexTranslation(New GBasic.GBString("COUNT"))
 
             For index As Integer = myArray.LowerBound(1) To myArray.UpperBound(1)
-                If WebCheck = False Then
+                If Ok = False Then
                     Exit For
                 End If
                 If Not IsDBNull(myArray.Value(index, CVNEW)) Then
@@ -425,16 +425,16 @@ Partial Public Class frmCtryAdapter
                     FlexCountryTranslator.FCompanyCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.ILCountry_CompanyCode.Value
                     FlexCountryTranslator.FListCode.Value = UpgradeSupport.GGCLientGGCGlobal_definst.GGC.CConfig.InfoListCountry.Value
                     FlexCountryTranslator.FCode.Value = myArray.Value(index, CVNEW)
-                    WebCheck = FlexCountryTranslator.AddNew()
+                    Ok = FlexCountryTranslator.AddNew()
                 End If
 
             Next
         End If
         ' Receives the outcome of the last step, which is False if any step failed.
-        UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction(WebCheck)
+        UpgradeSupport.GGCLientGGCGlobal_definst.GGC.EndTransaction(Ok)
 
 
-        Return WebCheck
+        Return Ok
 
     End Function
 
