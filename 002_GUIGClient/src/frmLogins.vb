@@ -46,7 +46,7 @@ Friend Class frmLogins
     End Sub
 
     Private Sub LoadMessage()
-        Text = GGlobal.MMessage.FindMessage(24, 0)
+        Text = GGlobal.MMessage.FindMessage(24, ELabel.ETitle)
         cmdNew.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDGMNew)
         cmdDelete.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDGMDelete)
         cmdClose.Text = GUIGUIGlobal_definst.GU.Translator.GetGlobalMessage(EGGUIDglobalMessages.EDGMClose)
