@@ -74,7 +74,7 @@ Friend Class frmInfoClient
         Me.GEcboCorrespondTo.Language = UpgradeSupport.GBasicGBGlobal_definst.GB.Language
 
         ' type du combo
-        Me.GEcboCorrespondTo.Domain = CStr(18)
+        Me.GEcboCorrespondTo.Domain = "18"
 
         Modify = False
         ' Run once at load so the OK button starts in the state that matches the combo's initial
