@@ -46,7 +46,7 @@ Friend Class frmInfoClient
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 
         ' Cancel sets Code to 0, while OK sets it from the chosen entry.
-        Code = 0
+        Code = GGCLient.GDeclaration.EInfoClient.NoInfo
         Me.Close()
 
     End Sub
