@@ -94,7 +94,7 @@ Friend Class frmConnect
 	Private Sub frmConnect_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
         ' The result is set here so every way of closing maps to it: only a full sign-in sets
         ' mContinue, so Cancel, the close box and failures give Cancel.
-        Me.DialogResult = CInt(IIf(mContinue, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Cancel))
+        Me.DialogResult = If(mContinue, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.Cancel)
 		GComboExp.GConnectClose()
 	End Sub
 	
