@@ -114,10 +114,10 @@ Friend Class frmConnect
 		Dim mSQL As String
 
         ' Code "12 " with name "Nord" gives CCode "12" and CodeLabel "12 Nord".
-        mSQL = "SELECT LTRIM(RTRIM(" & "Code" & ")) AS CCode, "
-        mSQL = mSQL & "LTRIM(RTRIM(" & "Code" & "))+' '+LTRIM(RTRIM(" & "Name" & ")) As CodeLabel"
+        mSQL = "SELECT LTRIM(RTRIM(Code)) AS CCode, "
+        mSQL = mSQL & "LTRIM(RTRIM(Code))+' '+LTRIM(RTRIM(Name)) As CodeLabel"
 		mSQL = mSQL & " FROM Company "
-		mSQL = mSQL & " ORDER BY Code," & "Name"
+		mSQL = mSQL & " ORDER BY Code,Name"
         GComboExp.DSN = UpgradeSupport.GDataGDGlobal_definst.GD.DSN
 		GComboExp.SQL = mSQL
 		GComboExp.BoundColumn = "CCode"

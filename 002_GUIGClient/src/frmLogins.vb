@@ -78,7 +78,7 @@ Friend Class frmLogins
     End Sub
 
     Function MakeReq() As String
-        MakeReq = "SELECT CashDeskCode, CompanyCode, [User], Password FROM WebLogin" & " WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal & " ORDER BY [User]"
+        MakeReq = "SELECT CashDeskCode, CompanyCode, [User], Password FROM WebLogin WHERE CompanyCode" & GGlobal.UI.Company.Code.VBtoSQLEgal & " ORDER BY [User]"
     End Function
 
     Private Sub RefreshList()
