@@ -70,7 +70,7 @@ Partial Class frmConnect
         'mskUserCode
         '
         Me.mskUserCode.BackColor = System.Drawing.SystemColors.Window
-        Me.mskUserCode.BorderStyle = CShort(1)
+        Me.mskUserCode.BorderStyle = 1
         Me.mskUserCode.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskUserCode.FontBold = False
         Me.mskUserCode.FontSize = CType(10, Short)
@@ -90,7 +90,7 @@ Partial Class frmConnect
         Me.mskPassword.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.mskPassword.BackColor = System.Drawing.SystemColors.Window
-        Me.mskPassword.BorderStyle = CShort(1)
+        Me.mskPassword.BorderStyle = 1
         Me.mskPassword.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.mskPassword.FontBold = False
         Me.mskPassword.FontSize = CType(10, Short)
@@ -99,7 +99,7 @@ Partial Class frmConnect
         Me.mskPassword.Mask = Nothing
         Me.mskPassword.MaxLength = CType(10, Short)
         Me.mskPassword.Name = "mskPassword"
-        Me.mskPassword.PasswordChar = CType("*", String)
+        Me.mskPassword.PasswordChar = "*"
         Me.mskPassword.PromptInclude = False
         Me.mskPassword.Size = New System.Drawing.Size(164, 23)
         Me.mskPassword.TabIndex = 6
