@@ -127,9 +127,9 @@ Partial Friend Class frmConfig
 		' The Change handlers fire while the combos are filled above, and DeliveryNoteValid also
 		' sets Modify, so the flag is cleared only after every control has been loaded.
 		Modify = False
-		' Only Cancel sets cal, so the closing prompt appears only when the form is left through
+		' Only Cancel sets Cancelled, so the closing prompt appears only when the form is left through
 		' Cancel.
-		cal = False
+		Cancelled = False
 	End Sub
 	
 	''' <summary>
@@ -205,12 +205,12 @@ Partial Friend Class frmConfig
 	
 	Private Sub frmConfig_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
 		' The prompt needs three things: a pending change, a Cancel click, and update rights.
-		' Answering No keeps the form open and clears cal, so a later close does not ask again
+		' Answering No keeps the form open and clears Cancelled, so a later close does not ask again
 		' unless Cancel is clicked again.
-		If Modify And cal And UI.Cashier.Allow("SGDConfigurationUpd") Then
+		If Modify And Cancelled And UI.Cashier.Allow("SGDConfigurationUpd") Then
 			If GUI.GMessageBox.Display(GUI.GDeclaration.ETypeMessageBox.Question) = MsgBoxResult.No Then
 				e.Cancel = True
-				cal = False
+				Cancelled = False
 			End If
 		End If
 	End Sub
@@ -489,7 +489,7 @@ Partial Friend Class frmConfig
 	End Sub
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-		cal = True
+		Cancelled = True
 		Close()
 	End Sub
 	

@@ -9,7 +9,7 @@ Partial Friend Class frmConfig
     Inherits System.Windows.Forms.Form
 
     Public Modify As Boolean
-    Public cal As Boolean
+    Public Cancelled As Boolean
 
     Private MyForm As New GForm
     Private ErrorDate As String

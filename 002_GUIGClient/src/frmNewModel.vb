@@ -8,7 +8,7 @@ Friend Class frmNewModel
 	Public Report As GUIReport
 	Public RDefaultCode As String
 	Public RDefaultLabel As String
-	Public cal As Boolean
+	Public Cancelled As Boolean
 	
 	Public Sub New()
 		MyBase.New()
@@ -34,7 +34,7 @@ Friend Class frmNewModel
 	' Annulation
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		
-		cal = True
+		Cancelled = True
 		Me.Close()
 		
 	End Sub
@@ -76,7 +76,7 @@ Friend Class frmNewModel
 		LoadMessage()
 		
 		
-		cal = False
+		Cancelled = False
 		UpdateContext()
 	End Sub
 	

@@ -121,8 +121,8 @@ Friend Class mdiMilesHisto
                 .RDefaultCode = Trim(Me.RCode.Value)
                 .RDefaultLabel = Trim(Me.RLabel)
                 .ShowDialog()
-                ' When .cal is set, nothing is saved and Create keeps its value.
-                If .cal Then
+                ' When .Cancelled is set, nothing is saved and Create keeps its value.
+                If .Cancelled Then
                     .Dispose()
                     Exit Sub
                 Else
@@ -334,7 +334,7 @@ CmdDelete_Click_Error:
                 MySaveAs.RType = GDeclaration.EReportType.ERTMilesHisto
                 With MySaveAs
                     .ShowDialog()
-                    If .cal Then
+                    If .Cancelled Then
                         Exit Sub
                     Else
                         MySaveAs.Dispose()

@@ -32,7 +32,7 @@ Friend Class mdiOrderHisto
 	Private nbrcomp, nbrUser, nbrPV, nbrCD As Short
 	
 	
-	Private se1, se2 As String
+	Private se1, sErrorMessage As String
 	
 	Private Companys As GBasic.GBString
 	
@@ -94,7 +94,7 @@ Friend Class mdiOrderHisto
 		EDateDeb
 		EDateFin
 		E1
-		E2
+		ErrorMessage
 		EcmdSave
         EchkDetail
 		ElblCalendar
@@ -142,9 +142,9 @@ Friend Class mdiOrderHisto
 		rDlg.RDefaultLabel = RLabel
 		rDlg.ShowDialog()
 		
-		' When rDlg.cal is False the settings are stored as a new model. Create is set so
+		' When rDlg.Cancelled is False the settings are stored as a new model. Create is set so
 		' SaveChange adds rather than updates.
-		If Not rDlg.cal Then
+		If Not rDlg.Cancelled Then
 			Create = True
 			SaveChange()
 		End If
@@ -254,10 +254,10 @@ CmdDelete_Click_Error:
 		DateDeb.Value = CDate(mskDateDeb.Text)
 		DateFin.Value = CDate(mskDateEnd.Text)
 		
-		' A start later than the end, even by one second, shows se2 and stops. Equal dates pass
+		' A start later than the end, even by one second, shows sErrorMessage and stops. Equal dates pass
 		' and give a one-day report.
 		If DateDiff(Microsoft.VisualBasic.DateInterval.Second, DateFin.Value, DateDeb.Value) > 0 Then
-			GUI.GErrorMessage.DisplaySingleMessage(se2)
+			GUI.GErrorMessage.DisplaySingleMessage(sErrorMessage)
 			Exit Sub
 		End If
 		
@@ -318,7 +318,7 @@ CmdDelete_Click_Error:
 	Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
 		Dim R As frmNewModel
 		
-		' A model not yet stored needs a code and label first. Closing the dialog with cal set
+		' A model not yet stored needs a code and label first. Closing the dialog with Cancelled set
 		' leaves nothing saved.
 		If Create Then
 			R = New frmNewModel
@@ -327,7 +327,7 @@ CmdDelete_Click_Error:
 			R.RType = GDeclaration.EReportType.ERTOrderHisto
 			R.ShowDialog()
 			
-			If R.cal Then
+			If R.Cancelled Then
 				Exit Sub
 			End If
 		End If
@@ -738,7 +738,7 @@ CmdDelete_Click_Error:
 		lblDeb.Text = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.EDateDeb)
 		lblEnd.Text = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.EDateFin)
 		se1 = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.E1)
-		se2 = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.E2)
+		sErrorMessage = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.ErrorMessage)
 
 		List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.EColCrit)
 		List.Columns(CVALUE).Caption = GGlobal.MMessage.FindMessage(14, mdiOrderHisto.ELabel.EColvalue)

@@ -60,7 +60,7 @@ Friend Class mdiPaymentHisto
     Dim nbrCD As Short
 
     Dim se1 As String
-    Dim se2 As String
+    Dim sErrorMessage As String
 
     Public Create As Boolean 'True If Create
     Public Display As Boolean 'True If Create from Desktop
@@ -93,7 +93,7 @@ Friend Class mdiPaymentHisto
         EDateDeb
         EDateFin
         E1
-        E2
+        ErrorMessage
         EchkDetail
         ElblCalendar
         EchkDetailGroup
@@ -118,9 +118,9 @@ Friend Class mdiPaymentHisto
         NewModel.RDefaultCode = RCode.Value
         NewModel.RDefaultLabel = RLabel.Value
         NewModel.ShowDialog()
-        ' cal is False when the dialog was not cancelled. Create is set so SaveData adds the
+        ' Cancelled is False when the dialog was not cancelled. Create is set so SaveData adds the
         ' report under the new model instead of updating the current one.
-        If NewModel.cal = False Then
+        If NewModel.Cancelled = False Then
             Create = True
             Call SaveData()
         End If
@@ -221,7 +221,7 @@ Friend Class mdiPaymentHisto
         lblDeb.Text = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.EDateDeb)
         lblEnd.Text = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.EDateFin)
         se1 = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.E1)
-        se2 = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.E2)
+        sErrorMessage = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.ErrorMessage)
         cmdSave.Text = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.EcmdSave)
         chkDetail.Text = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.EchkDetail)
         List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(GMessage.EcfcPaymentHisto, ELabel.EColCrit)
@@ -501,7 +501,7 @@ EndFor:
             NewModel.Report = Report
             NewModel.RType = GDeclaration.EReportType.ERTPaymentHisto
             NewModel.ShowDialog()
-            If NewModel.cal Then Exit Sub 'Exit as user has cancelled
+            If NewModel.Cancelled Then Exit Sub 'Exit as user has cancelled
         End If
         Call SaveData()
 
@@ -606,7 +606,7 @@ EndFor:
 
         'Verification of the Dates
         If DateDiff(Microsoft.VisualBasic.DateInterval.Second, dateEnd.Value, dateDeb.Value, Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1) > 0 Then
-            GUI.GErrorMessage.DisplaySingleMessage(se2)
+            GUI.GErrorMessage.DisplaySingleMessage(sErrorMessage)
             Exit Sub
         End If
 

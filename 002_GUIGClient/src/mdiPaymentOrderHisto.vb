@@ -24,7 +24,7 @@ Friend Class mdiPaymentOrderHisto
         EDateDeb = 13
         EDateFin = 14
         E1 = 15
-        E2 = 16
+        ErrorMessage = 16
         EchkDetail = 17
         ElblCalendar = 18
         EchkDetailGroup = 19
@@ -72,7 +72,7 @@ Friend Class mdiPaymentOrderHisto
     Dim nbrUser As Short
     Dim nbrPV As Short
     Dim nbrCD As Short
-    Dim se1, se2 As String
+    Dim se1, sErrorMessage As String
 
     'Public
     Public Create As Boolean
@@ -130,9 +130,9 @@ Friend Class mdiPaymentOrderHisto
         F.RDefaultLabel = RLabel.Value
         F.ShowDialog()
 
-        ' The model is written only when F.cal is False. Create is set so that SaveData adds a new
+        ' The model is written only when F.Cancelled is False. Create is set so that SaveData adds a new
         ' model instead of updating the current one.
-        If F.cal = False Then
+        If F.Cancelled = False Then
             Create = True
             SaveData()
         End If
@@ -258,7 +258,7 @@ Friend Class mdiPaymentOrderHisto
         lblDeb.Text = GGlobal.MMessage.FindMessage(16, ELabel.EDateDeb) 'lbl deb
         lblEnd.Text = GGlobal.MMessage.FindMessage(16, ELabel.EDateFin) 'lbl end
         se1 = GGlobal.MMessage.FindMessage(16, ELabel.E1)               'msgbox 1
-        se2 = GGlobal.MMessage.FindMessage(16, ELabel.E2)               'msgbox 2
+        sErrorMessage = GGlobal.MMessage.FindMessage(16, ELabel.ErrorMessage)               'msgbox 2
         cmdSave.Text = GGlobal.MMessage.FindMessage(16, ELabel.EcmdSave) 'cmd save
         chkDetail.Text = GGlobal.MMessage.FindMessage(16, ELabel.EchkDetail) 'chk detail
         List.Columns.Item(CCRIT).Caption = GGlobal.MMessage.FindMessage(16, ELabel.EColCrit) ' Colonne Critere
@@ -599,8 +599,8 @@ err_del:
             F.RType = GDeclaration.EReportType.ERTPayOrderHisto
             F.ShowDialog()
 
-            ' When F.cal is set, nothing is saved and the form stays in create mode.
-            If F.cal Then Exit Sub
+            ' When F.Cancelled is set, nothing is saved and the form stays in create mode.
+            If F.Cancelled Then Exit Sub
         End If
 
         SaveData()
@@ -739,7 +739,7 @@ err_del:
         ' The report is refused when the start is later than the end. Equal dates are accepted
         ' because the difference is then zero.
         If DateDiff(Microsoft.VisualBasic.DateInterval.Second, EndDate.Value, StartDate.Value) > 0 Then
-            GUI.GErrorMessage.DisplaySingleMessage(se2)
+            GUI.GErrorMessage.DisplaySingleMessage(sErrorMessage)
             Exit Sub
         End If
 

@@ -44,7 +44,7 @@ Friend Class mdiSaleHisto
 		EDateDeb
 		EDateFin
 		E1
-		E2
+		ErrorMessage
 		EcmdSave
 		EchkDetail
         ElblCalendar
@@ -71,7 +71,7 @@ Friend Class mdiSaleHisto
     Private nbrCD As Short
 
     Private se1 As String
-    Private se2 As String
+    Private sErrorMessage As String
     Private Companys As GBasic.GBString
 
     Private Codes As GReportClient.GCollectionGCriteria
@@ -136,7 +136,7 @@ Friend Class mdiSaleHisto
 	End Sub
 	
 	''' <summary>
-	''' Saves the current settings as a new model. Unless fNew.cal is set, Create becomes True so
+	''' Saves the current settings as a new model. Unless fNew.Cancelled is set, Create becomes True so
 	''' that SaveChange adds rather than updates.
 	''' </summary>
 	Private Sub cmdCopy_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCopy.Click
@@ -146,7 +146,7 @@ Friend Class mdiSaleHisto
 		fNew.RDefaultCode = RCode.Value
 		fNew.RDefaultLabel = RLabel
 		fNew.ShowDialog()
-		If Not fNew.cal Then
+		If Not fNew.Cancelled Then
 			Create = True
 			SaveChange()
 		End If
@@ -250,7 +250,7 @@ CmdDelete_Click_Error:
 		' A positive result means the start is later than the end. The method returns before the
 		' wait cursor is set, so the cursor is not left busy.
 		If DateDiff(Microsoft.VisualBasic.DateInterval.Second, D2.Value, D1.Value) > 0 Then
-			GUI.GErrorMessage.DisplaySingleMessage(se2)
+			GUI.GErrorMessage.DisplaySingleMessage(sErrorMessage)
 			
 			Exit Sub
 		End If
@@ -304,14 +304,14 @@ CmdDelete_Click_Error:
 
     Private Sub CmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
         ' For a new model, the model dialog must be confirmed first. Nothing is saved when
-        ' fCopy.cal is set.
+        ' fCopy.Cancelled is set.
         Dim fCopy As frmNewModel
         If Create Then
             fCopy = New frmNewModel
             fCopy.Report = Report
             fCopy.RType = GDeclaration.EReportType.ERTSaleHisto
             fCopy.ShowDialog()
-            If fCopy.cal Then Exit Sub
+            If fCopy.Cancelled Then Exit Sub
         End If
         SaveChange()
 
@@ -319,14 +319,14 @@ CmdDelete_Click_Error:
     Private Sub SaveChange()
         Dim Crit As GReportClient.GCriteria
         Dim i As Short
-        Dim Value As Boolean = True
+        Dim Ok As Boolean = True
         frmClient.DefInstance.Cursor = Cursors.WaitCursor
         InitCollections()
         GGCLientGGCGlobal_definst.GGC.BeginTransaction()
         ' An existing model has all its criteria deleted and then re-added from the grid, so the
         ' stored set mirrors the grid exactly. A new model has nothing to delete.
-        If Create = False Then Value = Report.DeleteAllCriteria(False)
-        If Value = True Then
+        If Create = False Then Ok = Report.DeleteAllCriteria(False)
+        If Ok = True Then
             ' Report.detail stores chkDetail and Report.Check stores chkDetailGroup. Load reads
             ' them back with this same pairing, so changing only one side crosses the two boxes.
             Report.CumulType = CShort(lstGrp1.BoundText)
@@ -337,114 +337,114 @@ CmdDelete_Click_Error:
             'UPGRADE_WARNING: Couldn't resolve default property of object Report.CalendarCode.Value. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             Report.CalendarCode.Value = GcmbCalendar.BoundText
             If Create Then
-                Value = Report.AddNew(False)
+                Ok = Report.AddNew(False)
             Else
-                Value = Report.Update(False)
+                Ok = Report.Update(False)
             End If
 
             ' A company criterion is written only when a company is chosen.
-            If Value = True And Companys.Value <> "" Then
+            If Ok = True And Companys.Value <> "" Then
                 Crit = New GReportClient.GCriteria
                 Crit.Egality.Value = True
                 Crit.Value.Value = Companys.Value
-                Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCompany, Crit, GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCompany, Crit, GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
             End If
 
-            If Value = True And Not (Codes Is Nothing) Then
-                ' Each loop stops at the first failed link, and Value then skips every remaining
+            If Ok = True And Not (Codes Is Nothing) Then
+                ' Each loop stops at the first failed link, and Ok then skips every remaining
                 ' block.
                 For i = 1 To Codes.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, Codes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCodeName, Codes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Names Is Nothing) Then
+            If Ok = True And Not (Names Is Nothing) Then
                 For i = 1 To Names.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, Names.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFirstName, Names.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Surnames Is Nothing) Then
+            If Ok = True And Not (Surnames Is Nothing) Then
                 For i = 1 To Surnames.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportSurname, Surnames.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportSurname, Surnames.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Types Is Nothing) Then
+            If Ok = True And Not (Types Is Nothing) Then
                 For i = 1 To Types.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportType, Types.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportType, Types.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Badges Is Nothing) Then
+            If Ok = True And Not (Badges Is Nothing) Then
                 For i = 1 To Badges.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportBadge, Badges.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportBadge, Badges.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Cards Is Nothing) Then
+            If Ok = True And Not (Cards Is Nothing) Then
                 For i = 1 To Cards.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCard, Cards.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCard, Cards.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Tickets Is Nothing) Then
+            If Ok = True And Not (Tickets Is Nothing) Then
                 For i = 1 To Tickets.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportTicket, Tickets.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportTicket, Tickets.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Units Is Nothing) Then
+            If Ok = True And Not (Units Is Nothing) Then
                 For i = 1 To Units.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportGeskiUnit, Units.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportGeskiUnit, Units.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (ProductTypes Is Nothing) Then
+            If Ok = True And Not (ProductTypes Is Nothing) Then
                 For i = 1 To ProductTypes.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportProduct, ProductTypes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportProduct, ProductTypes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (CustomerTypes Is Nothing) Then
+            If Ok = True And Not (CustomerTypes Is Nothing) Then
                 For i = 1 To CustomerTypes.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCustomerType, CustomerTypes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCustomerType, CustomerTypes.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Validities Is Nothing) Then
+            If Ok = True And Not (Validities Is Nothing) Then
                 For i = 1 To Validities.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCardValidity, Validities.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCardValidity, Validities.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (PGs Is Nothing) Then
+            If Ok = True And Not (PGs Is Nothing) Then
                 For i = 1 To PGs.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportPG, PGs.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportPG, PGs.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (CCS Is Nothing) Then
+            If Ok = True And Not (CCS Is Nothing) Then
                 For i = 1 To CCS.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCCS, CCS.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportCCS, CCS.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
-            If Value = True And Not (Families Is Nothing) Then
+            If Ok = True And Not (Families Is Nothing) Then
                 For i = 1 To Families.Count
-                    Value = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFamilyCard, Families.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
-                    If Value = False Then Exit For
+                    Ok = Report.AddLinkCriteria(GUIGeski.GDeclaration.EReportCriteria.EReportFamilyCard, Families.Item(i), GUIGeski.GDeclaration.ECriteriaType.ECTPersonal, False)
+                    If Ok = False Then Exit For
                 Next i
             End If
         End If
-        ' EndTransaction receives the final Value. Any failed step sets Value to False, and every
+        ' EndTransaction receives the final Ok. Any failed step sets Ok to False, and every
         ' later block is skipped, so the whole save is reported to it once.
-        GGCLientGGCGlobal_definst.GGC.EndTransaction(Value)
+        GGCLientGGCGlobal_definst.GGC.EndTransaction(Ok)
         If IsDate(mskDateDeb.Text) Then GGlobal.UI.StartDate.Value = CDate(mskDateDeb.Text)
         If IsDate(mskDateEnd.Text) Then GGlobal.UI.EndDate.Value = CDate(mskDateEnd.Text)
         ' Once saved, the form works on a stored model, so later saves go through Update instead
         ' of AddNew.
-        If Value Then Create = False
+        If Ok Then Create = False
         frmClient.DefInstance.Cursor = Cursors.Default
     End Sub
 
@@ -618,7 +618,7 @@ CmdDelete_Click_Error:
         lblDeb.Text = GGlobal.MMessage.FindMessage(7, ELabel.EDateDeb)
         lblEnd.Text = GGlobal.MMessage.FindMessage(7, ELabel.EDateFin)
         se1 = GGlobal.MMessage.FindMessage(7, ELabel.E1)
-        se2 = GGlobal.MMessage.FindMessage(7, ELabel.E2)
+        sErrorMessage = GGlobal.MMessage.FindMessage(7, ELabel.ErrorMessage)
         ' Column 1 (CEGAL) keeps its designer caption.
         List.Columns(CCRIT).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColCrit)
         List.Columns(CVALUE).Caption = GGlobal.MMessage.FindMessage(7, ELabel.EColvalue)

@@ -198,7 +198,7 @@ Public Class HistoTests
         f.mskCode.Text = "HTFREE"
         f.cmdOK.PerformClick()
         Assert.True(f.IsDisposed)
-        Assert.False(f.cal)
+        Assert.False(f.Cancelled)
         Assert.Equal("HTFREE", report.Code.Value)
     End Sub
 
